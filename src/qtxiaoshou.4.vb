@@ -1,0 +1,16 @@
+Partial Public Class qtxiaoshou
+    Inherits System.Windows.Forms.Form
+
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim Msg, Style, Title, Help, Ctxt As String, Response As Integer, MyString As String
+        Msg = "请输入打折比例 如：85 代表原价的85% 即85折，输入完成按回车键！ " ' 定义消息。
+        Title = "输入提示框！" ' 定义标题。
+        ' The box starts empty; Cancel or an empty entry makes CInt throw, so no rate is shown.
+        MyString = ""
+        ' 显示 InputBox，取得用户输入。
+        Response = CInt(InputBox(Msg, Title, MyString, 300, 100))
+        ' A rate of 85 shows as "85", meaning 85% of the original price.
+        Label29.Text = CStr(Response)    ' 把用户输入赋值给组件
+        bianhao.Focus()
+    End Sub
+End Class

@@ -1,0 +1,544 @@
+Partial Class qtxiaoshou
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.DataGridView2 = New System.Windows.Forms.DataGridView
+        Me.DataGridView1 = New System.Windows.Forms.DataGridView
+        Me.Label30 = New System.Windows.Forms.Label
+        Me.Button2 = New System.Windows.Forms.Button
+        Me.Label29 = New System.Windows.Forms.Label
+        Me.Label17 = New System.Windows.Forms.Label
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.ComboBox2 = New System.Windows.Forms.ComboBox
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox
+        Me.RadioButton2 = New System.Windows.Forms.RadioButton
+        Me.RadioButton1 = New System.Windows.Forms.RadioButton
+        Me.Label27 = New System.Windows.Forms.Label
+        Me.Label26 = New System.Windows.Forms.Label
+        Me.Label25 = New System.Windows.Forms.Label
+        Me.Label24 = New System.Windows.Forms.Label
+        Me.Label23 = New System.Windows.Forms.Label
+        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.Button1 = New System.Windows.Forms.Button
+        Me.Label22 = New System.Windows.Forms.Label
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.bianhao = New System.Windows.Forms.TextBox
+        Me.shuliang = New System.Windows.Forms.TextBox
+        Me.yingshou = New System.Windows.Forms.TextBox
+        Me.danjia = New System.Windows.Forms.TextBox
+        Me.Label16 = New System.Windows.Forms.Label
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.Label19 = New System.Windows.Forms.Label
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument
+        Me.PrintDocument2 = New System.Drawing.Printing.PrintDocument
+        Me.PrintDocument3 = New System.Drawing.Printing.PrintDocument
+        Me.leibie = New System.Windows.Forms.Label
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.PrintDocument4 = New System.Drawing.Printing.PrintDocument
+        Me.MenuItem8 = New System.Windows.Forms.MenuItem
+        Me.MenuItem11 = New System.Windows.Forms.MenuItem
+        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.MenuItem4 = New System.Windows.Forms.MenuItem
+        Me.MenuItem16 = New System.Windows.Forms.MenuItem
+        Me.MenuItem17 = New System.Windows.Forms.MenuItem
+        Me.MenuItem3 = New System.Windows.Forms.MenuItem
+        Me.MenuItem12 = New System.Windows.Forms.MenuItem
+        Me.MenuItem29 = New System.Windows.Forms.MenuItem
+        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.MainMenu1 = New System.Windows.Forms.MainMenu(Me.components)
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Label11 = New System.Windows.Forms.Label
+        CType(Me.DataGridView2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'Label9
+        '
+        Me.Label9.AutoSize = True
+        Me.Label9.ForeColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.Label9.Location = New System.Drawing.Point(311, 212)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(354, 15)
+        Me.Label9.TabIndex = 229
+        Me.Label9.Text = "单价可以先按F1修改或按F9打折；否则不用输入单价"
+        '
+        'DataGridView2
+        '
+        Me.DataGridView2.AllowUserToDeleteRows = False
+        Me.DataGridView2.BackgroundColor = System.Drawing.Color.White
+        Me.DataGridView2.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridView2.Location = New System.Drawing.Point(26, 330)
+        Me.DataGridView2.Name = "DataGridView2"
+        Me.DataGridView2.RowHeadersVisible = False
+        Me.DataGridView2.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders
+        Me.DataGridView2.RowTemplate.Height = 23
+        Me.DataGridView2.ShowEditingIcon = False
+        Me.DataGridView2.Size = New System.Drawing.Size(282, 373)
+        Me.DataGridView2.TabIndex = 228
+        '
+        'DataGridView1
+        '
+        Me.DataGridView1.AllowUserToDeleteRows = False
+        Me.DataGridView1.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridView1.Location = New System.Drawing.Point(325, 330)
+        Me.DataGridView1.Name = "DataGridView1"
+        Me.DataGridView1.RowHeadersVisible = False
+        Me.DataGridView1.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders
+        Me.DataGridView1.RowTemplate.Height = 23
+        Me.DataGridView1.ShowEditingIcon = False
+        Me.DataGridView1.Size = New System.Drawing.Size(996, 373)
+        Me.DataGridView1.TabIndex = 227
+        '
+        'Label30
+        '
+        Me.Label30.AutoSize = True
+        Me.Label30.ForeColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.Label30.Location = New System.Drawing.Point(108, 123)
+        Me.Label30.Name = "Label30"
+        Me.Label30.Size = New System.Drawing.Size(713, 15)
+        Me.Label30.TabIndex = 226
+        Me.Label30.Text = "手工输入时：入库中软件生成的条码号按回车键；忘记条码时输入前几位编码按回车键选择，或点击""查询"""
+        '
+        'Button2
+        '
+        Me.Button2.Enabled = False
+        Me.Button2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Button2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.Button2.Location = New System.Drawing.Point(76, 170)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(17, 30)
+        Me.Button2.TabIndex = 225
+        Me.Button2.Text = "查找"
+        Me.Button2.UseVisualStyleBackColor = True
+        Me.Button2.Visible = False
+        '
+        'Label29
+        '
+        Me.Label29.AutoSize = True
+        Me.Label29.Location = New System.Drawing.Point(23, 77)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(0, 15)
+        Me.Label29.TabIndex = 224
+        '
+        'Label17
+        '
+        Me.Label17.Location = New System.Drawing.Point(1208, 25)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(78, 24)
+        Me.Label17.TabIndex = 223
+        '
+        'Label13
+        '
+        Me.Label13.Location = New System.Drawing.Point(423, 59)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(41, 22)
+        Me.Label13.TabIndex = 222
+        Me.Label13.Text = "客户"
+        '
+        'ComboBox2
+        '
+        Me.ComboBox2.Items.AddRange(New Object() {"批发", "零售"})
+        Me.ComboBox2.Location = New System.Drawing.Point(314, 54)
+        Me.ComboBox2.Name = "ComboBox2"
+        Me.ComboBox2.Size = New System.Drawing.Size(103, 23)
+        Me.ComboBox2.TabIndex = 221
+        Me.ComboBox2.Text = "零售"
+        '
+        'Label8
+        '
+        Me.Label8.Location = New System.Drawing.Point(267, 50)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(42, 41)
+        Me.Label8.TabIndex = 220
+        Me.Label8.Text = "销售类型"
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1.Location = New System.Drawing.Point(469, 52)
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(164, 23)
+        Me.ComboBox1.TabIndex = 219
+        '
+        'RadioButton2
+        '
+        Me.RadioButton2.Location = New System.Drawing.Point(656, 54)
+        Me.RadioButton2.Name = "RadioButton2"
+        Me.RadioButton2.Size = New System.Drawing.Size(80, 26)
+        Me.RadioButton2.TabIndex = 218
+        Me.RadioButton2.Text = "手机号"
+        '
+        'RadioButton1
+        '
+        Me.RadioButton1.Checked = True
+        Me.RadioButton1.Location = New System.Drawing.Point(657, 20)
+        Me.RadioButton1.Name = "RadioButton1"
+        Me.RadioButton1.Size = New System.Drawing.Size(65, 25)
+        Me.RadioButton1.TabIndex = 217
+        Me.RadioButton1.TabStop = True
+        Me.RadioButton1.Text = "卡号"
+        '
+        'Label27
+        '
+        Me.Label27.BackColor = System.Drawing.Color.SteelBlue
+        Me.Label27.Location = New System.Drawing.Point(39, 103)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(1250, 1)
+        Me.Label27.TabIndex = 216
+        '
+        'Label26
+        '
+        Me.Label26.BackColor = System.Drawing.Color.SteelBlue
+        Me.Label26.Location = New System.Drawing.Point(39, 268)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(1250, 2)
+        Me.Label26.TabIndex = 215
+        '
+        'Label25
+        '
+        Me.Label25.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.Label25.Location = New System.Drawing.Point(750, 65)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(276, 16)
+        Me.Label25.TabIndex = 214
+        Me.Label25.Text = "结账之前输入卡号或手机号按回车键"
+        '
+        'Label24
+        '
+        Me.Label24.Location = New System.Drawing.Point(912, 30)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(90, 23)
+        Me.Label24.TabIndex = 213
+        '
+        'Label23
+        '
+        Me.Label23.Location = New System.Drawing.Point(1022, 27)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Size = New System.Drawing.Size(163, 25)
+        Me.Label23.TabIndex = 212
+        '
+        'TextBox1
+        '
+        Me.TextBox1.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.TextBox1.Location = New System.Drawing.Point(750, 26)
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(140, 25)
+        Me.TextBox1.TabIndex = 211
+        '
+        'Label15
+        '
+        Me.Label15.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label15.Location = New System.Drawing.Point(118, 59)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(44, 18)
+        Me.Label15.TabIndex = 210
+        Me.Label15.Text = "数量"
+        '
+        'Button1
+        '
+        Me.Button1.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Button1.ForeColor = System.Drawing.Color.Blue
+        Me.Button1.Location = New System.Drawing.Point(180, 212)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(92, 32)
+        Me.Button1.TabIndex = 209
+        Me.Button1.TabStop = False
+        Me.Button1.Text = "结 账"
+        '
+        'Label22
+        '
+        Me.Label22.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label22.ForeColor = System.Drawing.Color.Green
+        Me.Label22.Location = New System.Drawing.Point(99, 189)
+        Me.Label22.Name = "Label22"
+        Me.Label22.Size = New System.Drawing.Size(69, 16)
+        Me.Label22.TabIndex = 208
+        Me.Label22.Text = "+ 回车"
+        '
+        'Label1
+        '
+        Me.Label1.ForeColor = System.Drawing.Color.Blue
+        Me.Label1.Location = New System.Drawing.Point(1208, 65)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(70, 22)
+        Me.Label1.TabIndex = 207
+        '
+        'bianhao
+        '
+        Me.bianhao.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.bianhao.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.bianhao.Location = New System.Drawing.Point(174, 168)
+        Me.bianhao.Name = "bianhao"
+        Me.bianhao.Size = New System.Drawing.Size(116, 27)
+        Me.bianhao.TabIndex = 195
+        '
+        'shuliang
+        '
+        Me.shuliang.BackColor = System.Drawing.SystemColors.Window
+        Me.shuliang.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.shuliang.Location = New System.Drawing.Point(174, 52)
+        Me.shuliang.Name = "shuliang"
+        Me.shuliang.Size = New System.Drawing.Size(87, 27)
+        Me.shuliang.TabIndex = 201
+        Me.shuliang.Text = "1"
+        '
+        'yingshou
+        '
+        Me.yingshou.BackColor = System.Drawing.Color.AliceBlue
+        Me.yingshou.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.yingshou.Font = New System.Drawing.Font("宋体", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.yingshou.Location = New System.Drawing.Point(831, 171)
+        Me.yingshou.Name = "yingshou"
+        Me.yingshou.Size = New System.Drawing.Size(96, 19)
+        Me.yingshou.TabIndex = 200
+        Me.yingshou.Text = "0"
+        '
+        'danjia
+        '
+        Me.danjia.BackColor = System.Drawing.Color.White
+        Me.danjia.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.danjia.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.danjia.Location = New System.Drawing.Point(347, 168)
+        Me.danjia.Name = "danjia"
+        Me.danjia.Size = New System.Drawing.Size(70, 27)
+        Me.danjia.TabIndex = 198
+        '
+        'Label16
+        '
+        Me.Label16.Font = New System.Drawing.Font("宋体", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label16.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.Label16.Location = New System.Drawing.Point(60, 282)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(1059, 43)
+        Me.Label16.TabIndex = 206
+        Me.Label16.Text = "操作方法：手工输入入库时软件生成的条码号时按回车键,现金卡刷卡2, 积分时先输入卡号，每次可销售多件商品。编号回车""结账""完成销售。" & _
+            "打折先按F9；退货先按F5，修改单价F1"
+        '
+        'Label12
+        '
+        Me.Label12.BackColor = System.Drawing.Color.AliceBlue
+        Me.Label12.Location = New System.Drawing.Point(638, 166)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(153, 28)
+        Me.Label12.TabIndex = 205
+        Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.SystemColors.ControlLight
+        Me.Label7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Label7.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Label7.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label7.Location = New System.Drawing.Point(524, 168)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(94, 28)
+        Me.Label7.TabIndex = 204
+        Me.Label7.Text = "0"
+        '
+        'Label19
+        '
+        Me.Label19.Font = New System.Drawing.Font("宋体", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label19.Location = New System.Drawing.Point(941, 170)
+        Me.Label19.Name = "Label19"
+        Me.Label19.Size = New System.Drawing.Size(71, 24)
+        Me.Label19.TabIndex = 203
+        Me.Label19.Text = "0"
+        '
+        'Label10
+        '
+        Me.Label10.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label10.Location = New System.Drawing.Point(106, 166)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(63, 19)
+        Me.Label10.TabIndex = 199
+        Me.Label10.Text = "条码号"
+        '
+        'Label5
+        '
+        Me.Label5.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label5.Location = New System.Drawing.Point(435, 171)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(68, 26)
+        Me.Label5.TabIndex = 197
+        Me.Label5.Text = "总金额"
+        '
+        'Label2
+        '
+        Me.Label2.Font = New System.Drawing.Font("宋体", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label2.Location = New System.Drawing.Point(295, 176)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(47, 20)
+        Me.Label2.TabIndex = 196
+        Me.Label2.Text = "单价"
+        '
+        'leibie
+        '
+        Me.leibie.Location = New System.Drawing.Point(1053, 167)
+        Me.leibie.Name = "leibie"
+        Me.leibie.Size = New System.Drawing.Size(55, 27)
+        Me.leibie.TabIndex = 230
+        '
+        'Label4
+        '
+        Me.Label4.Location = New System.Drawing.Point(942, 216)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(104, 21)
+        Me.Label4.TabIndex = 231
+        '
+        'MenuItem8
+        '
+        Me.MenuItem8.Index = 0
+        Me.MenuItem8.Shortcut = System.Windows.Forms.Shortcut.F2
+        Me.MenuItem8.Text = "现金卡刷卡F2"
+        '
+        'MenuItem11
+        '
+        Me.MenuItem11.Index = 1
+        Me.MenuItem11.Shortcut = System.Windows.Forms.Shortcut.F5
+        Me.MenuItem11.Text = "退货F5"
+        '
+        'MenuItem1
+        '
+        Me.MenuItem1.Index = 2
+        Me.MenuItem1.Shortcut = System.Windows.Forms.Shortcut.F9
+        Me.MenuItem1.Text = "商品打折F9"
+        '
+        'MenuItem4
+        '
+        Me.MenuItem4.Index = 3
+        Me.MenuItem4.Shortcut = System.Windows.Forms.Shortcut.F1
+        Me.MenuItem4.Text = "修改单价F1"
+        '
+        'MenuItem16
+        '
+        Me.MenuItem16.Index = 4
+        Me.MenuItem16.Shortcut = System.Windows.Forms.Shortcut.F8
+        Me.MenuItem16.Text = "修改数量F8"
+        '
+        'MenuItem17
+        '
+        Me.MenuItem17.Index = 5
+        Me.MenuItem17.Text = "打印当班汇总F6"
+        '
+        'MenuItem3
+        '
+        Me.MenuItem3.Index = 6
+        Me.MenuItem3.Shortcut = System.Windows.Forms.Shortcut.F4
+        Me.MenuItem3.Text = "开钱箱F4"
+        '
+        'MenuItem12
+        '
+        Me.MenuItem12.Index = 7
+        Me.MenuItem12.Shortcut = System.Windows.Forms.Shortcut.F12
+        Me.MenuItem12.Text = "退出F12"
+        '
+        'MenuItem29
+        '
+        Me.MenuItem29.Index = 8
+        Me.MenuItem29.Text = "."
+        '
+        'MenuItem2
+        '
+        Me.MenuItem2.Index = 9
+        Me.MenuItem2.Shortcut = System.Windows.Forms.Shortcut.F8
+        Me.MenuItem2.Text = "."
+        '
+        'MainMenu1
+        '
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem8, Me.MenuItem11, Me.MenuItem1, Me.MenuItem4, Me.MenuItem16, Me.MenuItem17, Me.MenuItem3, Me.MenuItem12, Me.MenuItem29, Me.MenuItem2})
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.Location = New System.Drawing.Point(31, 717)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(157, 15)
+        Me.Label6.TabIndex = 232
+        Me.Label6.Text = "双击选择条码即可销售"
+        '
+        'Label11
+        '
+        Me.Label11.AutoSize = True
+        Me.Label11.Location = New System.Drawing.Point(1213, 718)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(97, 15)
+        Me.Label11.TabIndex = 233
+        Me.Label11.Text = "当前销售记录"
+        '
+        'qtxiaoshou
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 15.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.AliceBlue
+        Me.ClientSize = New System.Drawing.Size(1342, 743)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.leibie)
+        Me.Controls.Add(Me.Label9)
+        Me.Controls.Add(Me.DataGridView2)
+        Me.Controls.Add(Me.DataGridView1)
+        Me.Controls.Add(Me.Label30)
+        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.Label29)
+        Me.Controls.Add(Me.Label17)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.ComboBox2)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.ComboBox1)
+        Me.Controls.Add(Me.RadioButton2)
+        Me.Controls.Add(Me.RadioButton1)
+        Me.Controls.Add(Me.Label27)
+        Me.Controls.Add(Me.Label26)
+        Me.Controls.Add(Me.Label25)
+        Me.Controls.Add(Me.Label24)
+        Me.Controls.Add(Me.Label23)
+        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.Label15)
+        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.Label22)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.bianhao)
+        Me.Controls.Add(Me.shuliang)
+        Me.Controls.Add(Me.yingshou)
+        Me.Controls.Add(Me.danjia)
+        Me.Controls.Add(Me.Label16)
+        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.Label19)
+        Me.Controls.Add(Me.Label10)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Label2)
+        Me.Menu = Me.MainMenu1
+        Me.Name = "qtxiaoshou"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "前台销售"
+        CType(Me.DataGridView2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+
+End Class

@@ -1,0 +1,473 @@
+Imports System.Data.OleDb
+Imports System.Data.OleDb.OleDbCommand
+Imports System.Drawing.Printing
+Partial Public Class qtxiaoshou
+    Inherits System.Windows.Forms.Form
+
+    Dim count As Integer
+    Dim cshishou As Decimal
+    Dim dj As Decimal
+    Dim xmm As String
+    Dim kushu As Decimal
+    Dim kudan As Decimal
+    Dim kumoney As Decimal
+    Dim dayinkong As String
+    Dim danjuh As String
+    Dim pjifen As String
+    Dim pzongjifen As String
+    Dim pgonghao As String
+    Dim guakehu As String
+    Dim youhui As String
+    Dim pdanming As String
+    Dim pdiming As String
+    Dim pdianhming As String
+    Dim jilushu As Integer
+    Dim pkehu As String
+    Dim linshidj As Decimal
+    Dim pzongheji As String
+    Dim qtai As String
+    Dim pxm As String
+    Dim pshul As String
+    Dim pjine As String
+
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents bianhao As System.Windows.Forms.TextBox
+    Friend WithEvents shuliang As System.Windows.Forms.TextBox
+    Friend WithEvents yingshou As System.Windows.Forms.TextBox
+    Friend WithEvents danjia As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents leibie As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+
+    Private Sub xiaoshou_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        ' Runs only while a barcode is waiting in sptiaoma. Clearing it at the end keeps the next
+        ' activation of the form from recording the same sale again.
+        If sptiaoma <> "" Then
+            Try
+                bianhao.Text = sptiaoma
+                Dim sk As New zhucebiao
+                qtai = sk.tai
+                Dim classty As Integer
+                Dim geshu As String
+                Dim a As Integer
+                Dim c As String
+
+                Dim conn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
+                conn.Open()
+                Dim comm As New OleDbCommand
+                comm.Connection = conn
+                comm.CommandText = "select count(bianhao) from kucun where tiaoma=?"
+                comm.Parameters.AddWithValue("?", sptiaoma)
+                Dim ty As OleDbDataReader
+                ty = comm.ExecuteReader()
+                ty.Read()
+                a = ty(0)
+                ty.Close()
+                comm.Parameters.Clear()
+                Dim dahuan As OleDbDataAdapter
+                dahuan = New OleDbDataAdapter
+                dahuan.SelectCommand = New OleDbCommand
+                dahuan.SelectCommand.Connection = conn
+                Dim word As String
+                comm.CommandText = "select dayin from ziliao"
+                Dim ctiao As OleDbDataReader
+                ctiao = comm.ExecuteReader()
+                If ctiao.Read() Then
+                    word = ctiao(0)
+                End If
+                ctiao.Close()
+                count = count + 1
+                Dim g As Integer
+                For g = 0 To 1000
+                    g = g + 1
+                Next
+                ' A wholesale sale is priced from the pifa column. Every other sale type is priced
+                ' from shoujia. The other columns are read in the same order either way.
+                If Trim(ComboBox2.Text) = "批发" Then
+                    comm.CommandText = "select pifa,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
+                Else
+                    comm.CommandText = "select shoujia,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
+                End If
+                comm.Parameters.AddWithValue("?", sptiaoma)
+                Dim bi As OleDbDataReader
+                Try
+
+                    bi = comm.ExecuteReader()
+
+                    Dim chuguiliu As String
+                    Dim yanse As String
+                    Dim wzlsh As String  '物资零售货号从库存中取出
+                    Dim wmc As String
+                    Dim tiaom As String
+                    ' If several kucun rows share the barcode, the last row's values win. If no
+                    ' row matches, dj, kudan and kushu keep the values from the previous scan,
+                    ' because they are form fields.
+                    While bi.Read()
+                        dj = bi(0)
+                        kushu = bi(1)
+                        wmc = bi(2)
+                        kumoney = bi(3)
+                        chuguiliu = bi(4)
+                        kudan = bi(5)
+                        geshu = bi(6)
+                        tiaom = bi(7)
+                        yanse = bi(8)
+                        wzlsh = bi(9)
+
+                    End While
+                    bi.Close()
+                    Label12.Text = wmc
+                    leibie.Text = geshu
+                    linshidj = dj
+                    Label4.Text = wzlsh
+                    If danjia.Text = "" Then
+                        danjia.Text = Math.Round(dj, 1)
+                        classty = Convert.ToInt32(dj)
+                    Else
+                        classty = CStr(Math.Round(CType(danjia.Text, Decimal), 1))
+                    End If
+
+                    Dim jibie As String
+                    jibie = sk.jibie
+                    ' Card discounts apply only when sk.jibie is "是". The levels are 80, 85, 90
+                    ' and 95 percent of dj. For example, dj 199 on 金卡 gives 169.2 shown and 169 in
+                    ' classty.
+                    If Trim(jibie) = "是" Then
+                        If (Trim(Label17.Text) = "白金卡") Then
+                            danjia.Text = Math.Round(dj * 80 / 100, 1)
+                            classty = Convert.ToInt32(Math.Round(dj * 80 / 100, 1))
+                        ElseIf (Trim(Label17.Text) = "金卡") Then
+                            danjia.Text = Math.Round(dj * 85 / 100, 1)
+                            classty = Convert.ToInt32(Math.Round(dj * 85 / 100, 1))
+                        ElseIf (Trim(Label17.Text) = "银卡") Then
+                            danjia.Text = Math.Round(dj * 90 / 100, 1)
+                            classty = Convert.ToInt32(Math.Round(dj * 90 / 100, 1))
+                        ElseIf (Trim(Label17.Text) = "普通卡") Then
+                            danjia.Text = Math.Round(dj * 95 / 100, 1)
+                            classty = Convert.ToInt32(Math.Round(dj * 95 / 100, 1))
+                        End If
+                    End If
+                    ' Label29 holds a whole-number percentage, and either branch overwrites danjia
+                    ' and classty. For example, 75 on dj 200 gives 150.
+                    If (Trim(Label29.Text) <> "") Then
+                        danjia.Text = Math.Round(dj * CType(Label29.Text, Integer) / 100, 2)
+                        ' classty is an Integer, so Convert.ToInt32 rounds to whole units, with
+                        ' halves going to the even number. For example, 79.5 becomes 80 and 78.5
+                        ' becomes 78. Every amount below is built from this whole-unit price.
+                        classty = Convert.ToInt32(Math.Round(dj * CType(Label29.Text, Integer) / 100, 2))
+                    Else
+                        danjia.Text = Math.Round(dj, 2)
+                        classty = Convert.ToInt32(dj)
+                    End If
+
+                    Dim zhixiao As String
+                    zhixiao = Math.Round(classty * CType(shuliang.Text, Decimal), 1)
+                    jilushu = jilushu + 1
+                    Dim woiuc As String
+                    woiuc = bianhao.Text
+                    Dim clw As String
+                    clw = Now.ToString
+                    Try
+                        yingshou.Text = Math.Round(classty * CType(shuliang.Text, Decimal), 1)
+                        Dim yj As String
+                        yj = Math.Round(classty * CType(shuliang.Text, Decimal), 1)
+                        ' Label7 is the running total of the current receipt. It is printed as the
+                        ' grand total and reset to 0 after printing.
+                        Label7.Text = Math.Round(classty * CType(shuliang.Text, Decimal) + CType(Label7.Text, Decimal), 1)
+                        Dim danheshouyinyuan As String = sk.name
+                        qtai = sk.tai
+                        jilushu = jilushu + 1
+                        Dim sd As String
+                        sd = sk.shouhuo
+                        If Trim(sd) = "yes" Then
+                            c = ""
+                        End If
+                        Dim shr As String
+                        shr = classty
+                        Dim byyc As String
+                        byyc = yanse
+                        Dim tiaomw As String
+                        tiaomw = tiaom
+
+                        Dim zhuangtai As String
+                        zhuangtai = "未打印"
+                        Dim fangshi As String
+                        fangshi = "01"
+                        Dim mao As Decimal
+                        ' mao is the discount given on this line: list price minus charged price,
+                        ' times quantity. For example, dj 100, classty 80 and quantity 2 give 40.
+                        mao = dj * CType(shuliang.Text, Decimal) - classty * CType(shuliang.Text, Decimal)
+                        mao = Math.Round(mao, 1)
+
+
+                        Dim maoli As Decimal
+                        ' maoli is the margin over cost price kudan. For example, classty 80,
+                        ' kudan 50 and quantity 2 give 60.
+                        maoli = classty * CType(shuliang.Text, Decimal) - kudan * CType(shuliang.Text, Decimal)
+                        Dim jinjia As Decimal
+                        jinjia = kudan * CType(shuliang.Text, Decimal)
+
+                        Dim zjmc16 As String
+                        ' The time is placed in the SQL as a Jet date literal between # signs.
+                        ' Only the remaining 23 columns take parameters.
+                        comm.CommandText = "insert into xiaoshou(shijian,xiangmu,haoma,shuliang,danjia,yingshou,[money],chengben,zhiban,zhuangtai,guige,cangku,leibie,danwei,youhui,qiantai,jinjia,maoli,yingyeyuan,yanse,kehu,fangshi,huohao,pinpai)values(#" & Convert.ToDateTime(Now.ToString) & "#,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
+                        comm.Parameters.Clear()
+                        ' OLE DB matches parameters by position, not by name. This array must keep
+                        ' exactly the order of the column list above, 23 values for 23
+                        ' placeholders. Numbers are turned into strings on the way in.
+                        For Each zhi As String In New String() {wmc, sptiaoma, shuliang.Text, shr, zhixiao, yj, jinjia, danheshouyinyuan, zhuangtai, tiaomw, fangshi, geshu, chuguiliu, mao, qtai, kudan, maoli, c, byyc, fangshi, fangshi, wzlsh, zjmc16}
+                            ' Variables never assigned, such as zjmc16, are Nothing and are sent
+                            ' as empty strings.
+                            comm.Parameters.AddWithValue("?", If(zhi, ""))
+                        Next
+
+                        comm.ExecuteNonQuery()
+                        Dim shdj As Decimal 'shdj
+                        Dim shje As Decimal 'shje
+                        Dim khhd As Decimal '库存
+                        Dim zzhje As Decimal
+                        Dim fafa As Integer
+                        Dim zongjia As Decimal
+                        comm.CommandText = "select shuliang,money,danjia,shoujiamoney,shoujia from kucun where tiaoma =?"
+                        comm.Parameters.Clear()
+                        comm.Parameters.AddWithValue("?", sptiaoma)
+                        Dim shk As OleDbDataReader
+                        shk = comm.ExecuteReader()
+                        While shk.Read()
+                            khhd = shk(0)
+                            zzhje = shk(1)
+                            shdj = shk(2)
+                            zongjia = shk(3)
+                            shje = shk(4)
+                        End While
+                        shk.Close()
+                        ' Stock is reduced without checking it is sufficient, so selling more than
+                        ' khhd leaves a negative quantity. fafa is an Integer, so fractional
+                        ' quantities are rounded.
+                        fafa = khhd - CType(shuliang.Text, Decimal)
+                        Dim dfgjk As Decimal
+                        ' The remaining stock is valued at the charged price classty. For example,
+                        ' 10 in stock with 1 sold at 80 gives 720.
+                        dfgjk = (khhd - CType(shuliang.Text, Decimal)) * classty
+                        Dim jinjiakucun As Decimal
+                        ' The remaining stock is also valued at cost shdj. For example, 9 left at
+                        ' 50 gives 450.
+                        jinjiakucun = (khhd - CType(shuliang.Text, Decimal)) * shdj
+                        comm.CommandText = "update kucun set shuliang='" & fafa & "',[money]='" & jinjiakucun & "',shoujiamoney='" & dfgjk & "' where tiaoma =?"
+                        comm.Parameters.Clear()
+                        comm.Parameters.AddWithValue("?", sptiaoma)
+                        comm.ExecuteNonQuery()
+                        Dim yushu As Integer
+                        yushu = 0
+                        Dim zhujia As String
+                        zhujia = " 0"
+                        Dim jinzong As Decimal
+                        ' FormatNumber returns text rounded to 2 decimals, which is converted back
+                        ' to Decimal here.
+                        jinzong = FormatNumber(CType(shuliang.Text, Decimal) * shdj, 2)
+                        ' The summary row takes 18 positional values, and the array below must
+                        ' follow the column list in the same order. yushu fills the purchase
+                        ' quantity, purchase amount and unit price columns with 0 for a sale.
+                        comm.CommandText = "insert into huizong(shijian,guige,xiangmu,bianhao,caigoushu,caigoujin,danwei,danjia,xiaoshoujin,shoujia,xiaoshoushu,yushuliang,[money],yumoney,leibie,cangku,yanse,jinjiacaigou,jinjiaxiaoshou) values (#" & Convert.ToDateTime(Now.ToString) & "#,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
+                        comm.Parameters.Clear()
+                        For Each zhi As String In New String() {tiaomw, wmc, sptiaoma, yushu, yushu, chuguiliu, yushu, zhixiao, shr, shuliang.Text, fafa, jinjiakucun, dfgjk, geshu, fangshi, byyc, zhujia, jinzong}
+                            comm.Parameters.AddWithValue("?", If(zhi, ""))
+                        Next
+                        comm.ExecuteNonQuery()
+
+                        Dim ds As New DataSet
+                        dahuan.SelectCommand.Parameters.Add("@zt", SqlDbType.NChar).Value = ("未打印")
+                        dahuan.SelectCommand.Parameters.Add("@qiantai", SqlDbType.VarChar).Value = (qtai)
+                        dahuan.SelectCommand.Parameters.Add("@cang", SqlDbType.NChar).Value = (Trim(Label1.Text))
+                        ' The grid lists every row still marked 未打印. These are the lines that the
+                        ' next receipt will print.
+                        dahuan.SelectCommand.CommandText = "select haoma as 条码,xiangmu as 项目,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 单价,yingshou as 金额,huohao as 货号 from xiaoshou where zhuangtai='" & zhuangtai & "'"
+                        dahuan.Fill(ds, "xiaoshou")
+                        DataGridView1.DataSource = ds.Tables("xiaoshou")
+
+                        ' Label19 accumulates the discount given on this receipt. The text operand
+                        ' is converted to a number before adding. It is reset to 0 after printing.
+                        Label19.Text = CType(Convert.ToDouble((dj * CType(shuliang.Text, Decimal)) - (classty * CType(shuliang.Text, Decimal))), Double) + Label19.Text
+                        conn.Close()
+                        conn.Dispose()
+
+
+                        Dim shy As Integer
+                        shy = sk.baojing
+                        ' The barcode box is cleared and focused so the next scan starts fresh.
+                        bianhao.Text = ""
+                        bianhao.Focus()
+                    Catch ex As Exception
+                        bianhao.Text = ""
+                        bianhao.Focus()
+                        Exit Sub
+                    End Try
+
+                    Label29.Text = ""
+                    danjia.Text = ""
+                    ' Quantity goes back to 1 after each scan, so the next sale defaults to a
+                    ' single item.
+                    shuliang.Text = "1"
+                    bianhao.Text = ""
+                    bianhao.Focus()
+                Catch ex As Exception
+                    dj = Nothing
+                    kushu = Nothing
+                    xmm = ""
+                    Label12.Text = ""
+                    danjia.Text = ""
+                    leibie.Text = ""
+                    kumoney = Nothing
+                    kudan = Nothing
+                    bianhao.Text = ""
+                    bianhao.Focus()
+                    Exit Sub
+                End Try
+
+                bi.Close()
+                conn.Close()
+                sptiaoma = ""
+
+                bianhao.Text = ""
+                bianhao.Focus()
+
+            Catch ex As Exception
+                MessageBox.Show(ex.ToString)
+            End Try
+            sptiaoma = ""
+            bianhao.Focus()
+        Else
+            bianhao.Focus()
+        End If
+        bianhao.Text = ""
+        bianhao.Focus()
+
+    End Sub
+
+    Private Sub MenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
+        Dispose()
+        Close()
+        Dispose()
+    End Sub
+
+    Private Sub PrintDocument2_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2.PrintPage
+
+        Dim font1 As New Font("宋体", 12)
+        Dim font2 As New Font("宋体", 10)
+        ' Item rows start below the header at y 105 and move down 25 per line. The footer is
+        ' positioned from the final y.
+        Dim y As Integer = 105
+        Dim x As Integer
+        Dim h As String
+        Dim ht As Integer = 5
+        Dim ztc As String
+
+
+        Dim sh As New zhucebiao
+        qtai = sh.tai
+        Dim conn As OleDbConnection
+        conn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
+        conn.Open()
+        Dim comm2 As New OleDbCommand
+        comm2.Connection = conn
+        Dim zhuangtai As String
+        zhuangtai = "未打印"
+        comm2.Parameters.Add("@qiant", SqlDbType.VarChar).Value = (qtai)
+        comm2.Parameters.Add("@cang", SqlDbType.NVarChar).Value = (Label1.Text)
+        ' Reads the same 未打印 rows shown in the grid, so the printed lines match the on-screen
+        ' list.
+        comm2.CommandText = "select xiangmu,shuliang,yingshou from xiaoshou where zhuangtai='" & zhuangtai & "'"
+        Dim dhk As OleDbDataReader 'dhk
+        dhk = comm2.ExecuteReader()
+        e.Graphics.DrawString(pdanming & "销售单", font1, Brushes.Black, 25, 10)
+        e.Graphics.DrawString("单号： " & danjuh, font1, Brushes.Black, 10, 33)
+        e.Graphics.DrawString(Now.ToString, font1, Brushes.Black, 5, 55)
+        e.Graphics.DrawString("==========================================", font1, Brushes.Black, ht, 75)
+        e.Graphics.DrawString("名称", font2, Brushes.Black, 5, 105) '名称
+        e.Graphics.DrawString("数量", font2, Brushes.Black, 75, 105) '数量
+        e.Graphics.DrawString("金额", font2, Brushes.Black, 115, 105) '金额
+        While dhk.Read()
+            pxm = dhk(0)
+            pshul = FormatNumber(dhk(1), 2)
+            pjine = FormatNumber(dhk(2), 2)
+            e.Graphics.DrawString(pxm, font2, Brushes.Black, 5, y + 20) '名称
+            e.Graphics.DrawString(pshul, font2, Brushes.Black, 75, y + 20) '数量
+            e.Graphics.DrawString(pjine, font2, Brushes.Black, 115, y + 20) '金额
+            y = y + 25
+        End While
+        dhk.Close()
+        pzongheji = Label7.Text
+        pkehu = guakehu
+
+        e.Graphics.DrawString("-----------------------------------------------------------", font1, Brushes.Black, 10, y + 20)
+        e.Graphics.DrawString("总计：" & pzongheji, font2, Brushes.Black, ht, y + 20 + 20)
+        ' With a member number entered, points lines are printed and the address lines sit 40
+        ' higher. Without one, that space is left blank.
+        If TextBox1.Text <> "" Then
+            e.Graphics.DrawString("本次积分：" & pjifen & " 总积分：" & pzongjifen, font2, Brushes.Black, ht, y + 20 + 40)
+            e.Graphics.DrawString(pdiming, font2, Brushes.Black, ht, y + 20 + 60)
+            e.Graphics.DrawString(pdianhming, font2, Brushes.Black, ht, y + 20 + 80)
+        Else
+            e.Graphics.DrawString(pdiming, font2, Brushes.Black, ht, y + 20 + 100)
+            e.Graphics.DrawString(pdianhming, font2, Brushes.Black, ht, y + 20 + 120)
+        End If
+
+        pgonghao = sh.name
+        dayinkong = "."
+        e.Graphics.DrawString("前台收银：" & pgonghao, font2, Brushes.Black, ht, y + 20 + 140)
+        e.Graphics.DrawString(dayinkong, font2, Brushes.Black, ht, y + 20 + 140 + 50)
+
+        h = sh.ruku
+        x = h.Length
+        ztc = "已打印"
+        ' Marks every unprinted row as printed, not only the ones drawn above. It runs during
+        ' PrintPage, so rows added after this point start a new receipt.
+        comm2.CommandText = "update xiaoshou set zhuangtai='" & ztc & "' where zhuangtai='" & zhuangtai & "'"
+        comm2.ExecuteNonQuery()
+        qtai = sh.tai
+        Dim xk As New DataSet
+        Dim comm3 As OleDbCommand
+        comm3 = New OleDbCommand
+        comm3.Connection = conn
+
+        comm3.Parameters.Add("@ztc", SqlDbType.NVarChar).Value = ("未打印")
+        comm3.Parameters.Add("@cangc", SqlDbType.NVarChar).Value = (Label1.Text)
+        comm3.Parameters.Add("@qiantc", SqlDbType.VarChar).Value = (qtai)
+
+
+        ' Clearing the grid and the totals below resets the screen for the next customer once the
+        ' receipt is produced.
+        xk = Nothing
+        DataGridView1.DataSource = xk
+        shuliang.Text = "1"
+        bianhao.Text = ""
+        cshishou = Nothing
+        count = 0
+        Label12.Text = ""
+        Label7.Text = "0"
+        leibie.Text = ""
+        Label19.Text = "0"
+        conn.Close()
+        conn.Dispose()
+        TextBox1.Text = ""
+        Label23.Visible = False
+        Label24.Visible = False
+        pjifen = ""
+        pzongjifen = ""
+        bianhao.Focus()
+
+    End Sub
+
+    Private Sub cangku_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        ' Enter (Chr(13)) sends focus back to the barcode box.
+        If e.KeyChar = Chr(13) Then
+            bianhao.Focus()
+        End If
+    End Sub
+
+End Class

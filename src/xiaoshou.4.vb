@@ -1,0 +1,516 @@
+Partial Public Class xiaoshou
+    Inherits System.Windows.Forms.Form
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim form As New shangpin
+        form.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Double-clicking a row sells one line item. Cell 0 is the barcode used for every lookup
+    ''' below. The handler checks stock, prices the item, inserts a xiaoshou row, lowers kucun, logs
+    ''' to huizong and refreshes the unprinted-ticket grid.
+    ''' </summary>
+    Private Sub DataGridView2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellDoubleClick
+        ' A header-row double-click reports a negative RowIndex.
+        If e.RowIndex < 0 Then Exit Sub
+        Dim tiaom As String = DataGridView2.Rows(e.RowIndex).Cells(0).Value.ToString()
+        If tiaom = "" Then Exit Sub
+        Dim scon As String = tiaom
+        Dim mytsm As New zhucebiao
+        qtai = mytsm.tai()
+        Dim kucunconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
+        kucunconn.Open()
+
+        Dim Kucuncomm As New OleDb.OleDbCommand
+        Kucuncomm.Connection = kucunconn
+        Dim conbh As String
+        Dim conname As String
+        Dim constandar As String
+        Dim xiangm As String
+        Dim dwei As String
+        Dim kuyanse As String
+        Dim pinpaimy As String
+        Dim gongyingmy As String
+        Dim bsReader As OleDb.OleDbDataReader
+
+        Try
+            Kucuncomm.Parameters.Add("@your", SqlDbType.NVarChar).Value = tiaom
+            Kucuncomm.Parameters.Add("@cangr", SqlDbType.NVarChar).Value = Label1.Text
+            Kucuncomm.CommandText = "select count(bianhao) from kucun where tiaoma=?"
+            ' Clear drops the two named parameters added above. OleDb binds "?" by position, so
+            ' only the barcode value reaches this query.
+            Kucuncomm.Parameters.Clear()
+            Kucuncomm.Parameters.AddWithValue("?", scon)
+            ''判断库存中是否有该商品的库存
+            Dim dtreader As OleDb.OleDbDataReader = Kucuncomm.ExecuteReader
+
+            dtreader.Read()
+            ' A count query always returns one row; zero means no kucun row carries this barcode.
+            Dim total As Integer = dtreader.Item(0)
+            dtreader.Close()
+            If total = 0 Then
+                MessageBox.Show("当前条码没有库存，请选择正确条码")
+                Exit Sub
+            End If
+
+            ''根据条码查找单价
+            Dim imp As Integer
+            Dim saddtime As String = Now.ToString
+
+            Dim myda As New OleDb.OleDbDataAdapter
+            myda.SelectCommand = New OleDb.OleDbCommand
+            myda.SelectCommand.Connection = kucunconn
+            Dim zt As String
+
+            Dim my1 As Integer
+            Dim rr As String
+            Kucuncomm.CommandText = "select dayin from ziliao"
+            Dim my2X As OleDb.OleDbDataReader = Kucuncomm.ExecuteReader
+            If my2X.Read = True Then
+                rr = my2X(0)
+            End If
+            my2X.Close()
+
+            count = count + 1
+
+            For my1 = 0 To 1000
+                my1 = my1 + 1
+            Next
+            ' Wholesale ("批发") takes pifa as the base price, otherwise shoujia. Both sit in column
+            ' 0, so the reader indexes below stay the same.
+            If Trim(ComboBox2.Text) = "批发" Then
+                Kucuncomm.CommandText = "select pifa,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai,gongying from kucun where tiaoma=?"
+            Else
+                Kucuncomm.CommandText = "select shoujia,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai,gongying from kucun where tiaoma=?"
+            End If
+            Kucuncomm.Parameters.Clear()
+            Kucuncomm.Parameters.AddWithValue("?", scon)
+            Try
+                bsReader = Kucuncomm.ExecuteReader
+
+                ' If several kucun rows share the barcode, the last row's values win.
+                While bsReader.Read
+
+                    dj = bsReader(0)
+                    kushu = bsReader(1)
+                    xiangm = bsReader(2)
+                    kumoney = bsReader(3)
+                    dwei = bsReader(4)
+                    kudan = bsReader(5)
+                    constandar = bsReader(6)
+                    conname = bsReader(7)
+                    kuyanse = bsReader(8)
+                    conbh = bsReader(9)
+                    pinpaimy = bsReader(10)
+                    gongyingmy = bsReader(11)
+                End While
+
+                bsReader.Close()
+                ''获取到商品的名称
+                Label12.Text = xiangm
+                leibie.Text = constandar
+                linshidj = dj
+                Label4.Text = conbh
+
+                ' Price precedence: a percentage in Label29 wins, then a typed danjia, then the
+                ' stock price. For example, dj 200 with Label29 "80" gives 160. CInt drops any
+                ' fraction, so imp is always a whole number.
+                If Trim(Label29.Text) <> "" Then
+                    imp = CInt(Math.Round((dj * CInt(Label29.Text)) / 100, 2))
+                ElseIf danjia.Text = "" Then
+                    danjia.Text = CStr(Math.Round(dj, 1))
+                    imp = CInt(dj)
+                Else
+                    imp = CInt(CStr(Math.Round(CDec(danjia.Text), 1)))
+                End If
+                ''如果采用的卡消费。那么首先获取到卡类型
+                Dim kahuh As String = mytsm.jibie()
+                If Trim(kahuh) = "是" Then
+                    If Trim(Label17.Text) = "钻石卡" Then
+                        ''根据系统设置的不同折扣
+
+                        danjia.Text = CStr(Math.Round(dj * 75 / 100, 1))
+
+                        imp = CInt(Math.Round(dj * 75 / 100, 1))
+                    ElseIf Trim(Label17.Text) = "白金卡" Then
+                        danjia.Text = CStr(Math.Round(dj * 80 / 100, 1))
+
+                        imp = CInt(Math.Round(dj * 80 / 100, 1))
+
+                    ElseIf Trim(Label17.Text) = "金卡" Then
+                        danjia.Text = CStr(Math.Round(dj * 85 / 100, 1))
+
+                        imp = CInt(Math.Round(dj * 85 / 100, 1))
+
+                    ElseIf Trim(Label17.Text) = "银卡" Then
+                        danjia.Text = CStr(Math.Round(dj * 90 / 100, 1))
+
+                        imp = CInt(Math.Round(dj * 90 / 100, 1))
+
+                    ElseIf Trim(Label17.Text) = "普通卡" Then
+                        danjia.Text = CStr(Math.Round(dj * 95 / 100, 1))
+
+                        imp = CInt(Math.Round(dj * 95 / 100, 1))
+                    End If
+
+                End If
+
+                ' All totals use the whole-number imp, not the one-decimal figure shown in danjia.
+                zt = CStr(Math.Round(imp * CDec(shuliang.Text), 1))
+                jilushu = jilushu + 1
+                Dim htiaom As String = tiaom
+                Dim caddtime As String = Now.ToString
+                Try
+                    ''计算商品折扣过后的应该付款的金额
+
+                    yingshou.Text = CStr(Math.Round(imp * CDec(shuliang.Text), 1))
+                    Dim tmone As String = CStr(Math.Round(imp * CDec(shuliang.Text), 1))
+                    ''单价乘取数量求取总金额
+
+                    Label7.Text = CStr(Math.Round(imp * CDec(shuliang.Text) + CDec(Label7.Text), 1))
+                    Dim xsh As String = mytsm.name()
+                    qtai = mytsm.tai()
+                    jilushu = jilushu + 1
+                    Dim mysh As String = mytsm.shouhuo()
+                    Dim bb As String
+
+                    If Trim(mysh) = "yes" Then
+                        bb = InputBox("请输入销售员编号连续按回车键结账", "输入提示", "", 300, 100)
+                    End If
+
+                    Dim sbianhao As String
+                    sbianhao = CStr(imp)
+                    Dim strzt As String = "未打印"
+                    Dim jinlifang As String = "01"
+                    Dim x As Decimal
+                    Dim guige As String = conname
+                    Dim yanse As String = kuyanse
+                    Dim kuney As Decimal
+                    Dim kesh As Decimal
+
+                    ' kesh is the discount given: (list − charged) × quantity. For example, dj
+                    ' 199, imp 159, qty 2 gives 80.
+                    kesh = (dj * CDec(shuliang.Text)) - (imp * CDec(shuliang.Text))
+
+                    kesh = Math.Round(kesh, 1)
+
+                    ' x is the margin over the cost price kudan for this quantity.
+                    x = (imp * CDec(shuliang.Text)) - (kudan * CDec(shuliang.Text))
+                    kuney = kudan * CDec(shuliang.Text)
+
+                    ' OleDb fills "?" by position. The Date parameter plus the 24 array items must
+                    ' follow this column list exactly, or values land in the wrong columns.
+                    Kucuncomm.CommandText = "insert into xiaoshou(shijian,xiangmu,haoma,shuliang,danjia,yingshou,[money],chengben,zhiban,zhuangtai,guige,cangku,leibie,danwei,youhui,qiantai,jinjia,maoli,yingyeyuan,yanse,kehu,fangshi,huohao,pinpai,gongying)values(?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
+                    Kucuncomm.Parameters.Clear()
+                    Kucuncomm.Parameters.Add("?", OleDb.OleDbType.Date).Value = Convert.ToDateTime(Now.ToString)
+                    For Each xsz As Object In New Object() {xiangm, scon, shuliang.Text, sbianhao, zt, tmone, CStr(kuney), xsh, strzt, guige, jinlifang, constandar, dwei, CStr(kesh), qtai, CStr(kudan), CStr(x), bb, yanse, jinlifang, jinlifang, conbh, pinpaimy, gongyingmy}
+                        ' Nothing becomes "" so every placeholder gets a value; bb stays Nothing
+                        ' when the salesperson prompt is skipped.
+                        Kucuncomm.Parameters.AddWithValue("?", If(xsz, ""))
+                    Next
+                    Kucuncomm.ExecuteNonQuery()
+
+                    Dim knum As Integer
+                    Dim knums As Decimal
+                    Dim kmoney As Decimal
+                    ' Remaining stock. money is revalued at cost and shoujiamoney at the price
+                    ' just charged, so shoujiamoney follows the latest sale price.
+                    knum = CInt(kushu - CDec(shuliang.Text))
+                    knums = (kushu - CDec(shuliang.Text)) * imp
+                    kmoney = (kushu - CDec(shuliang.Text)) * kudan
+                    ''更新盘库
+                    Kucuncomm.CommandText = "update kucun set shuliang=?,[money]=?,shoujiamoney=? where tiaoma =?"
+                    Kucuncomm.Parameters.Clear()
+                    For Each xsz As Object In New Object() {CStr(knum), CStr(kmoney), CStr(knums), scon}
+                        Kucuncomm.Parameters.AddWithValue("?", If(xsz, ""))
+                    Next
+                    Kucuncomm.ExecuteNonQuery()
+
+                    Dim jya As Integer = 0
+
+                    Dim sdvdf As String = " 0"
+
+                    Dim cd As Decimal
+                    cd = CDec(FormatNumber(CDec(shuliang.Text) * kudan, 2))
+
+                    ' Summary row for a sale: the purchase columns get 0 and the remaining
+                    ' quantity and values mirror the kucun update above.
+                    Kucuncomm.CommandText = "insert into huizong(shijian,guige,xiangmu,bianhao,caigoushu,caigoujin,danwei,danjia,xiaoshoujin,shoujia,xiaoshoushu,yushuliang,[money],yumoney,leibie,cangku,yanse,jinjiacaigou,jinjiaxiaoshou) values (?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
+                    Kucuncomm.Parameters.Clear()
+                    Kucuncomm.Parameters.Add("?", OleDb.OleDbType.Date).Value = Convert.ToDateTime(Now.ToString)
+                    For Each xsz As Object In New Object() {guige, xiangm, scon, CStr(jya), CStr(jya), dwei, CStr(jya), zt, sbianhao, shuliang.Text, CStr(knum), CStr(kmoney), CStr(knums), constandar, jinlifang, yanse, sdvdf, CStr(cd)}
+                        Kucuncomm.Parameters.AddWithValue("?", If(xsz, ""))
+                    Next
+                    Kucuncomm.ExecuteNonQuery()
+                    Dim bsds As New DataSet
+                    ''存放数据到列表中
+                    myda.SelectCommand.Parameters.Add("@zt", SqlDbType.NChar).Value = "未打印"
+                    myda.SelectCommand.Parameters.Add("@qiantai", SqlDbType.VarChar).Value = qtai
+                    myda.SelectCommand.Parameters.Add("@cang", SqlDbType.NChar).Value = Trim(Label1.Text)
+                    ' The grid shows every row still marked 未打印, which is the ticket awaiting
+                    ' print.
+                    myda.SelectCommand.CommandText = "select haoma as 条码,xiangmu as 项目,guige as 尺码,yanse as 颜色,shuliang as 数量,yingshou as 金额,huohao as 货号 from xiaoshou where zhuangtai='" & strzt & "'"
+                    myda.Fill(bsds, "xiaoshou")
+                    DataGridView1.DataSource = bsds.Tables("xiaoshou")
+
+                    ' With a numeric left operand, VB adds Label19's text as a number, so Label19
+                    ' accumulates the ticket's total discount until printing resets it.
+                    Label19.Text = CDbl(dj * CDec(shuliang.Text) - imp * CDec(shuliang.Text)) + Label19.Text
+
+                    kucunconn.Close()
+                    kucunconn.Dispose()
+                    Dim chk As Integer = mytsm.baojing()
+
+                    Dim sh As String = "库存数量还剩：" & knum
+                    ' Warns when the remaining quantity is at or below the threshold from baojing;
+                    ' zero or negative stock also triggers it.
+                    If knum <= chk Then
+                        MessageBox.Show(sh)
+                    End If
+                    ''初始化
+                    bianhao.Text = ""
+                    bianhao.Focus()
+
+                Catch ex1 As Exception
+                    MessageBox.Show(ex1.ToString)
+                    Exit Sub
+
+
+                End Try
+
+
+                ' After a successful sale the per-item override and quantity are reset so the next
+                ' item starts from the stock price and qty 1.
+                Label29.Text = ""
+                danjia.Text = ""
+                shuliang.Text = "1"
+                bianhao.Focus()
+            Catch ex2 As Exception
+                ' A reader or data error clears the cached item fields so stale values are not
+                ' reused by the next scan.
+                dj = 0
+                kushu = 0
+                xmm = ""
+                Label12.Text = ""
+                danjia.Text = ""
+                leibie.Text = ""
+                kumoney = 0
+                kudan = 0
+
+                MessageBox.Show("此商品数据有错误！")
+                Exit Sub
+            End Try
+
+            bsReader.Close()
+
+            bianhao.Focus()
+            kucunconn.Close()
+
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString)
+        End Try
+        kucunconn.Close()
+
+        sptiaoma = ""
+        bianhao.Focus()
+
+
+    End Sub
+
+    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+        Dim strPrompt As String
+        Dim strDefault As String
+        Dim strTitle As String
+
+        strPrompt = "输入实际销售价格后按回车键，然后收入编号按回车键"
+        strTitle = "输入提示框！"
+        strDefault = ""
+
+        Dim retParam As Integer
+        ' The entry is stored as an Integer, so a decimal price is rounded to a whole number
+        ' before reaching danjia.
+        retParam = InputBox(strPrompt, strTitle, strDefault, 300, 100)
+        danjia.Text = CStr(retParam)
+
+        bianhao.Focus()
+    End Sub
+
+    Private Sub xiaoshou_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        bianhao.Focus()
+        Dim mytsm As New zhucebiao
+        qtai = mytsm.tai()
+
+        Dim bsconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
+        bsconn.Open()
+        Dim bscomm As New OleDb.OleDbCommand
+        bscomm.Connection = bsconn
+
+
+        ''记录是否打印，如果已经打印就付值成“已经打印”
+
+        bscomm.Parameters.Add("@wei", SqlDbType.NVarChar).Value = "未打印"
+        bscomm.Parameters.Add("@qiant", SqlDbType.VarChar).Value = qtai
+        bscomm.Parameters.Add("@yijing", SqlDbType.NVarChar).Value = "已打印"
+        bscomm.CommandText = "update xiaoshou set zhuangtai=" & "已打印" & " where zhuangtai=" & "未打印"
+        bscomm.ExecuteNonQuery()
+        Dim myda As New OleDb.OleDbDataAdapter
+        myda.SelectCommand = New OleDb.OleDbCommand
+        myda.SelectCommand.Connection = bsconn
+        ' The customer list comes from distinct kehu values in past sales.
+        myda.SelectCommand.CommandText = "select DISTINCT kehu from xiaoshou order by kehu"
+
+        Dim ds As New DataSet
+        myda.Fill(ds, "xiaoshou")
+        ComboBox1.DataSource = ds.Tables("xiaoshou")
+        ComboBox1.DisplayMember = "kehu"
+        bsconn.Close()
+        bsconn.Dispose()
+        ' jilushu restarts at zero for each opening of the form.
+        jilushu = 0
+        bianhao.Focus()
+    End Sub
+
+
+
+    ''' <summary>
+    ''' Prints every 未打印 sale line, then marks them 已打印 and deletes any still 未打印, then clears the
+    ''' screen for the next ticket. The lines must be read before the status update, or the receipt
+    ''' would be empty.
+    ''' </summary>
+    Private Sub PrintDocument4_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument4.PrintPage
+
+        Dim printFont As New Font("宋体", 14)
+        Dim prnFont As New Font("宋体", 9)
+
+        prdazhe = "0"
+        Dim nhhh As Integer = 105
+        Dim myd As Integer = 5
+        Dim mytsm As New zhucebiao
+        qtai = mytsm.tai()
+
+
+        Dim conn As OleDb.OleDbConnection
+        conn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
+        conn.Open()
+        Dim comm As OleDb.OleDbCommand
+        comm = New OleDb.OleDbCommand
+        comm.Connection = conn
+        Dim rdr As OleDb.OleDbDataReader
+        Dim str3 As String = "未打印"
+        comm.Parameters.Add("@qiant", SqlDbType.VarChar).Value = qtai
+        comm.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Label1.Text
+
+        comm.CommandText = "select huohao,shuliang,yingshou,guige,yanse,youhui from xiaoshou where zhuangtai='" & str3 & "'"
+        rdr = comm.ExecuteReader
+
+        e.Graphics.DrawString(pdanming & "销售单", printFont, Brushes.Black, 35, 10)
+        e.Graphics.DrawString("单号： " & danjuh, printFont, Brushes.Black, 10, 33)
+        e.Graphics.DrawString("时间： " & Now.ToString(), printFont, Brushes.Black, 10, 55)
+        e.Graphics.DrawString("==========================================", printFont, Brushes.Black, myd, 75)
+
+        e.Graphics.DrawString("货号", prnFont, Brushes.Black, 5, nhhh)
+        e.Graphics.DrawString("尺码", prnFont, Brushes.Black, 70, nhhh)
+        e.Graphics.DrawString("颜色", prnFont, Brushes.Black, 120, nhhh)
+        e.Graphics.DrawString("数量", prnFont, Brushes.Black, 170, nhhh)
+        e.Graphics.DrawString("金额", prnFont, Brushes.Black, 220, nhhh)
+        Do While rdr.Read
+            phuohao = rdr.Item(0)
+            pshul = FormatNumber(rdr(1), 2)
+            pjine = FormatNumber(rdr(2), 2)
+            pguige = rdr(3)
+            pyanse = rdr(4)
+
+            ' prdazhe sums youhui across the printed lines; the discount text appears only when
+            ' that sum is above zero.
+            prdazhe = CStr(CDec(prdazhe) + FormatNumber(rdr(5), 2))
+
+            e.Graphics.DrawString(phuohao, prnFont, Brushes.Black, 5, nhhh + 20)
+            e.Graphics.DrawString(pguige, prnFont, Brushes.Black, 70, nhhh + 20)
+            e.Graphics.DrawString(pyanse, prnFont, Brushes.Black, 120, nhhh + 20)
+            e.Graphics.DrawString(pshul, prnFont, Brushes.Black, 170, nhhh + 20)
+            e.Graphics.DrawString(pjine, prnFont, Brushes.Black, 220, nhhh + 20)
+            ' Each item row is drawn 25 units below the previous one on a single page.
+            nhhh = nhhh + 25
+
+        Loop
+
+        ' The reader must be closed before the update below runs on the same connection.
+        rdr.Close()
+        pzongheji = Label7.Text
+        pkehu = guakehu
+        e.Graphics.DrawString("-----------------------------------------------------------", printFont, Brushes.Black, 10, nhhh + 20)
+        If CDec(prdazhe) > 0 Then
+            e.Graphics.DrawString("总计：" & pzongheji & " ,已优惠：" & prdazhe, prnFont, Brushes.Black, myd, nhhh + 40)
+        Else
+            e.Graphics.DrawString("总计：" & pzongheji, prnFont, Brushes.Black, myd, nhhh + 40)
+        End If
+        ' A non-empty TextBox1 adds the points line. The address and phone lines then sit higher
+        ' than when no points are printed.
+        If TextBox1.Text <> "" Then
+            e.Graphics.DrawString("本次积分：" & pjifen & " 总积分：" & pzongjifen, prnFont, Brushes.Black, myd, nhhh + 60)
+            e.Graphics.DrawString("地址：" & pdiming, prnFont, Brushes.Black, myd, nhhh + 80)
+            e.Graphics.DrawString("电话：" & pdianhming, prnFont, Brushes.Black, myd, nhhh + 100)
+        Else
+            e.Graphics.DrawString("地址：" & pdiming, prnFont, Brushes.Black, myd, nhhh + 120)
+            e.Graphics.DrawString("电话：" & pdianhming, prnFont, Brushes.Black, myd, nhhh + 140)
+        End If
+
+
+        ''获取到打印时候的员工姓名
+        pgonghao = mytsm.name()
+
+        ''获取打印分隔
+        dayinkong = "."
+        e.Graphics.DrawString("前台收银：" & pgonghao, prnFont, Brushes.Black, myd, nhhh + 160)
+        e.Graphics.DrawString(dayinkong, prnFont, Brushes.Black, myd, nhhh + 210)
+
+        Dim rk As String
+        rk = mytsm.ruku()
+        Dim len As Integer
+        len = rk.Length
+        Dim qt As String = "已打印"
+
+        ' This runs after the lines are drawn, so the delete that follows finds only rows inserted
+        ' in between.
+        comm.CommandText = "update xiaoshou set zhuangtai='" & qt & "' where zhuangtai='" & str3 & "'"
+        comm.ExecuteNonQuery()
+        qtai = mytsm.tai()
+        Dim dsb As New DataSet
+        Dim comm1 As New OleDb.OleDbCommand
+        comm1.Connection = conn
+        comm1.Parameters.Add("@ztc", SqlDbType.NVarChar).Value = "未打印"
+        comm1.Parameters.Add("@cangc", SqlDbType.NVarChar).Value = Label1.Text
+        comm1.Parameters.Add("@qiantc", SqlDbType.VarChar).Value = qtai
+
+        comm1.CommandText = "delete from xiaoshou where zhuangtai='" & str3 & "'"
+        comm1.ExecuteNonQuery()
+
+
+        ' The grid, totals and discount counters go back to their starting values so the next
+        ' ticket begins empty.
+        dsb = Nothing
+        DataGridView1.DataSource = dsb
+        prdazhe = "0"
+        shuliang.Text = "1"
+        bianhao.Text = ""
+        cshishou = 0
+        count = 0
+        Label12.Text = ""
+
+        Label3.Text = ""
+
+        Label7.Text = "0"
+        leibie.Text = ""
+        Label19.Text = "0"
+        conn.Close()
+        conn.Dispose()
+        TextBox1.Text = ""
+        Label23.Visible = False
+        Label24.Visible = False
+        pjifen = ""
+        pzongjifen = ""
+        bianhao.Focus()
+    End Sub
+
+End Class
