@@ -1,0 +1,160 @@
+Imports System.IO
+Imports System.Reflection
+Imports Mono.Data.Sqlite
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What every test stands on: new data and export folders, the default settings, a way to put rows
+''' into the databases and read them back, and answers for the dialogs a job passes through.
+''' </summary>
+Public MustInherit Class Changjing
+    Implements IDisposable
+
+    Protected Const App As String = "至赢服装销售管理系统"
+    Protected ReadOnly Mulu As String = Path.Combine(Path.GetTempPath(), "zhiying-" & Guid.NewGuid().ToString("N"))
+    ''' <summary>Caption and text of each dialog answered, in order.</summary>
+    Protected ReadOnly Duihua As New List(Of String)
+    Private ReadOnly daan As New Queue(Of Object)
+    Private ReadOnly jiu As String(,) = GetAllSettings(App, "zhucebiao")
+    Private WithEvents jishiqi As New Timer With {.Interval = 50}
+
+    Protected Sub New()
+        Environment.SetEnvironmentVariable("ZHIYING_DATA", Path.Combine(Mulu, "Data"))
+        Environment.SetEnvironmentVariable("ZHIYING_EXCEL", Path.Combine(Mulu, "Excel"))
+        If jiu IsNot Nothing Then DeleteSetting(App, "zhucebiao")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        jishiqi.Stop()
+        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+            f.Dispose()
+        Next
+        If GetAllSettings(App, "zhucebiao") IsNot Nothing Then DeleteSetting(App, "zhucebiao")
+        If jiu IsNot Nothing Then
+            For k As Integer = 0 To jiu.GetLength(0) - 1
+                SaveSetting(App, "zhucebiao", jiu(k, 0), jiu(k, 1))
+            Next
+        End If
+        Directory.Delete(Mulu, True)
+    End Sub
+
+    Protected Sub Sheding(ByVal jian As String, ByVal zhi As String)
+        SaveSetting(App, "zhucebiao", jian, zhi)
+    End Sub
+
+    ''' <summary>Runs SQL on zhyof or elbefen (made from schema.sql when new), ? taking the values.</summary>
+    Protected Function Sql(ByVal ku As String, ByVal yuju As String, ParamArray zhi() As Object) As DataTable
+        Dim wenjian As String = Path.Combine(Mulu, "Data", ku & ".mdb")
+        Dim xin As Boolean = Not File.Exists(wenjian)
+        Directory.CreateDirectory(Path.GetDirectoryName(wenjian))
+        Using cn As New SqliteConnection("Data Source=" & wenjian & ";Version=3;")
+            cn.Open()
+            If xin Then
+                Using c As New SqliteCommand(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql")), cn)
+                    c.ExecuteNonQuery()
+                End Using
+            End If
+            Using cmd As New SqliteCommand(yuju, cn)
+                For Each v As Object In zhi
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = v})
+                Next
+                Dim dt As New DataTable
+                Using dr As SqliteDataReader = cmd.ExecuteReader()
+                    dt.Load(dr)
+                End Using
+                Return dt
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>A stock row in warehouse 01: cost 50, retail shoujia, wholesale 90.</summary>
+    Protected Sub Kucun(ByVal ku As String, ByVal tiaoma As String, ByVal xiangmu As String, ByVal shuliang As Integer, Optional ByVal shoujia As Decimal = 100, Optional ByVal leibie As String = "上衣")
+        Sql(ku, "insert into kucun values (?,?,?,'件','L','红',?,'品牌甲','供货商甲','01',?,50,?,?,?,90)",
+            "B" & tiaoma, tiaoma, xiangmu, leibie, shuliang, shuliang * 50, shoujia, shuliang * shoujia)
+    End Sub
+
+    Protected Function Zhi(ByVal ku As String, ByVal yuju As String, ParamArray canshu() As Object) As Object
+        Return Sql(ku, yuju, canshu).Rows(0)(0)
+    End Function
+
+    ''' <summary>
+    ''' Queues answers for the dialogs to come: an InputBox gets the text typed and OK; a message box
+    ''' gets the button of that text (Yes, No, OK), or its first button for ""; an Action(Of Form)
+    ''' works a window of the program shown with ShowDialog.
+    ''' </summary>
+    Protected Sub Huida(ParamArray zhi() As Object)
+        For Each z As Object In zhi
+            daan.Enqueue(z)
+        Next
+        jishiqi.Start()
+    End Sub
+
+    Private Sub jishiqi_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles jishiqi.Tick
+        For Each f As Form In Application.OpenForms
+            If Not f.Modal OrElse Not f.Visible OrElse f.Tag = "答" Then Continue For
+            f.Tag = "答"
+            Dim wenzi As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Duihua.Add(f.Text & "|" & If(wenzi Is Nothing, "", wenzi.GetValue(f)))
+            Dim z As Object = If(daan.Count > 0, daan.Dequeue(), "")
+            If TypeOf z Is Action(Of Form) Then
+                DirectCast(z, Action(Of Form))(f)
+                Exit For
+            End If
+            Dim kuang As TextBox = Zhaodao(Of TextBox)(f).FirstOrDefault()
+            Dim anniu As List(Of Button) = Zhaodao(Of Button)(f)
+            If kuang IsNot Nothing Then
+                kuang.Text = z
+                f.DialogResult = DialogResult.OK
+            Else
+                Dim b As Button = anniu.FirstOrDefault(Function(a) a.Text.Replace("&", "") = z)
+                If b Is Nothing Then b = anniu.First()
+                b.PerformClick()
+            End If
+            Exit For
+        Next
+    End Sub
+
+    Protected Shared Function Zhaodao(Of T As Control)(ByVal c As Control) As List(Of T)
+        Dim jieguo As New List(Of T)
+        For Each zi As Control In c.Controls
+            If TypeOf zi Is T Then jieguo.Add(zi)
+            jieguo.AddRange(Zhaodao(Of T)(zi))
+        Next
+        Return jieguo
+    End Function
+
+    ''' <summary>The control of that name on the window.</summary>
+    Protected Shared Function Kj(ByVal f As Form, ByVal name As String) As Object
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    ''' <summary>Raises a protected On... event method, as a key, click or double-click would.</summary>
+    Protected Shared Sub Shijian(ByVal c As Object, ByVal fangfa As String, ByVal e As EventArgs)
+        c.GetType().GetMethod(fangfa, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    End Sub
+
+    Protected Shared Sub Huiche(ByVal c As Control)
+        Shijian(c, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+    End Sub
+
+    Protected Shared Sub Shuangji(ByVal grid As DataGridView, ByVal hang As Integer)
+        Shijian(grid, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, hang))
+    End Sub
+
+    ''' <summary>Opens a window of the program as its menu would, and lets it load.</summary>
+    Protected Function Dakai(Of T As {Form, New})() As T
+        Dim f As New T
+        f.Show()
+        Dengdai()
+        Return f
+    End Function
+
+    Protected Shared Sub Dengdai(Optional ByVal haomiao As Integer = 300)
+        Dim jieshu As Date = Now.AddMilliseconds(haomiao)
+        While Now < jieshu
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+End Class
