@@ -17,7 +17,7 @@ Public MustInherit Class Changjing
     Protected ReadOnly Duihua As New List(Of String)
     Private ReadOnly daan As New Queue(Of Object)
     Private ReadOnly jiu As String(,) = GetAllSettings(App, "zhucebiao")
-    Private WithEvents jishiqi As New Timer With {.Interval = 50}
+    Private WithEvents jishiqi As New Timer With {.Interval = 50, .Enabled = True}
 
     Protected Sub New()
         Environment.SetEnvironmentVariable("ZHIYING_DATA", Path.Combine(Mulu, "Data"))
@@ -123,6 +123,27 @@ Public MustInherit Class Changjing
         Next
         Return jieguo
     End Function
+
+    ''' <summary>The lines of the CSV file the one export of this test wrote.</summary>
+    Protected Function Daochu() As String()
+        Dim wenjian() As String = Directory.GetFiles(Path.Combine(Mulu, "Excel"))
+        Assert.Single(wenjian)
+        Return File.ReadAllLines(wenjian(0))
+    End Function
+
+    ''' <summary>The rows a grid shows, each as its values joined by commas.</summary>
+    Protected Shared Function Hang(ByVal grid As Object) As List(Of String)
+        Return DirectCast(grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) String.Join(",", r.ItemArray)).ToList()
+    End Function
+
+    Protected Shared Function Lie(ByVal grid As Object) As String
+        Return String.Join(",", DirectCast(grid.DataSource, DataTable).Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
+    End Function
+
+    Protected Shared Sub Dian(ByVal f As Form, ByVal anniu As String)
+        DirectCast(Kj(f, anniu), Button).PerformClick()
+        Dengdai(100)
+    End Sub
 
     ''' <summary>The control of that name on the window.</summary>
     Protected Shared Function Kj(ByVal f As Form, ByVal name As String) As Object

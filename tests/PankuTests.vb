@@ -4,14 +4,10 @@ Imports 至赢服装销售管理系统
 Public Class PankuTests
     Inherits Changjing
 
-    Private Function Saomiao(ByVal f As panku, ByVal ma As String) As DataTable
+    Private Function Saomiao(ByVal f As panku, ByVal ma As String) As DataGrid
         Kj(f, "TextBox1").Text = ma
         Huiche(Kj(f, "TextBox1"))
-        Return DirectCast(DirectCast(Kj(f, "DataGrid1"), DataGrid).DataSource, DataTable)
-    End Function
-
-    Private Shared Function Hang(ByVal dt As DataTable) As List(Of String)
-        Return dt.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(",", r.ItemArray)).ToList()
+        Return Kj(f, "DataGrid1")
     End Function
 
     <Fact>
@@ -23,6 +19,13 @@ Public Class PankuTests
         Assert.Equal({"B6901,衬衫,10,2,-8", "X1,,0,1,1"}, Hang(Saomiao(f, "X1")))
         Assert.Equal("", Kj(f, "TextBox1").Text)
         Assert.Empty(Duihua)
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesTheCountWithItsColumnNames()
+        Sql("elbefen", "insert into panku values ('B1','裤子',4,5,1)")
+        Dian(Dakai(Of panku)(), "Button1")
+        Assert.Equal({"条码号,名称,电脑库存数量,盘点数量,盘点与库存差", "B1,裤子,4,5,1"}, Daochu())
     End Sub
 
     <Fact>
@@ -39,16 +42,16 @@ Public Class PankuTests
         Sql("elbefen", "insert into panku values ('B1','裤子',4,5,1)")
         Dim f As panku = Dakai(Of panku)()
         Dim grid As DataGrid = Kj(f, "DataGrid1")
-        DirectCast(Kj(f, "Button3"), Button).PerformClick()
-        Assert.Equal({"B1,裤子,4,5,1"}, Hang(grid.DataSource))
+        Dian(f, "Button3")
+        Assert.Equal({"B1,裤子,4,5,1"}, Hang(grid))
         Huida("No")
-        DirectCast(Kj(f, "Button4"), Button).PerformClick()
+        Dian(f, "Button4")
         Assert.Equal(1L, Zhi("elbefen", "select count(*) from panku"))
         Huida("Yes", "")
-        DirectCast(Kj(f, "Button4"), Button).PerformClick()
+        Dian(f, "Button4")
         Assert.Equal(0L, Zhi("elbefen", "select count(*) from panku"))
-        DirectCast(Kj(f, "Button3"), Button).PerformClick()
-        Assert.Empty(Hang(grid.DataSource))
+        Dian(f, "Button3")
+        Assert.Empty(Hang(grid))
         Assert.Equal({"提示信息|删除后数据不能恢复，是否确认删除?", "提示信息|删除后数据不能恢复，是否确认删除?", "|删除成功！"}, Duihua)
     End Sub
 End Class
