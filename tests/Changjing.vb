@@ -133,11 +133,16 @@ Public MustInherit Class Changjing
 
     ''' <summary>The rows a grid shows, each as its values joined by commas.</summary>
     Protected Shared Function Hang(ByVal grid As Object) As List(Of String)
-        Return DirectCast(grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) String.Join(",", r.ItemArray)).ToList()
+        Return Biao(grid).Rows.Cast(Of DataRow)().Select(Function(r) String.Join(",", r.ItemArray)).ToList()
+    End Function
+
+    Private Shared Function Biao(ByVal grid As Object) As DataTable
+        If TypeOf grid.DataSource Is DataSet Then Return grid.DataSource.Tables(grid.DataMember)
+        Return grid.DataSource
     End Function
 
     Protected Shared Function Lie(ByVal grid As Object) As String
-        Return String.Join(",", DirectCast(grid.DataSource, DataTable).Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
+        Return String.Join(",", Biao(grid).Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
     End Function
 
     Protected Shared Sub Dian(ByVal f As Form, ByVal anniu As String)
