@@ -97,7 +97,7 @@ Partial Public Class qtxiaoshou
         qtai = mzhucebiao.tai()
         ' Jet 4.0 OLE DB is a 32-bit provider only, so the process must run as x86 to open this
         ' file.
-        Dim sqlconston As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
+        Dim sqlconston As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         '打开数据库
         sqlconston.Open()
         Dim zh As String
@@ -204,7 +204,7 @@ Partial Public Class qtxiaoshou
             Exit Sub
         End If
         Dim mzhucebiao As New zhucebiao
-        Dim SqlConst As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb") '打开数据库
+        Dim SqlConst As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb") '打开数据库
         SqlConst.Open() '打开数据库
 
         Dim SqlCmd As New OleDbDataAdapter
@@ -270,7 +270,7 @@ Partial Public Class qtxiaoshou
             zhiban = mzhucebiao.name
             pzhidan = zhiban
             qtai = mzhucebiao.tai()
-            Dim sqlconston As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
+            Dim sqlconston As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             '打开数据库
             sqlconston.Open()
 
@@ -555,6 +555,7 @@ Partial Public Class qtxiaoshou
                 sqlconston.Close()
                 sqlconston.Dispose()
                 shuliang.Text = "1"
+                Label7.Text = "0"
                 Label19.Text = "0"
                 bianhao.Text = ""
                 cshishou = 0

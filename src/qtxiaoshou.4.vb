@@ -1,6 +1,21 @@
 Partial Public Class qtxiaoshou
     Inherits System.Windows.Forms.Form
 
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim form As New shangpin
+        form.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Double-clicking a listed barcode sells it through the same code as a barcode chosen in
+    ''' shangpin.
+    ''' </summary>
+    Private Sub DataGridView2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
+        sptiaoma = DataGridView2.Rows(e.RowIndex).Cells(0).Value.ToString()
+        xiaoshou_Activated(sender, e)
+    End Sub
+
     Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim Msg, Style, Title, Help, Ctxt As String, Response As Integer, MyString As String
         Msg = "请输入打折比例 如：85 代表原价的85% 即85折，输入完成按回车键！ " ' 定义消息。

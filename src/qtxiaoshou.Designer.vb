@@ -165,16 +165,14 @@ Partial Class qtxiaoshou
         '
         'Button2
         '
-        Me.Button2.Enabled = False
         Me.Button2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.Button2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.Button2.Location = New System.Drawing.Point(76, 170)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(17, 30)
+        Me.Button2.Size = New System.Drawing.Size(60, 30)
         Me.Button2.TabIndex = 225
         Me.Button2.Text = "查找"
         Me.Button2.UseVisualStyleBackColor = True
-        Me.Button2.Visible = False
         '
         'Label29
         '

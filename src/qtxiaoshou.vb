@@ -152,17 +152,14 @@ Partial Public Class qtxiaoshou
                             classty = Convert.ToInt32(Math.Round(dj * 95 / 100, 1))
                         End If
                     End If
-                    ' Label29 holds a whole-number percentage, and either branch overwrites danjia
-                    ' and classty. For example, 75 on dj 200 gives 150.
+                    ' Label29 holds a whole-number percentage, which overrides the price above. For
+                    ' example, 75 on dj 200 gives 150.
                     If (Trim(Label29.Text) <> "") Then
                         danjia.Text = Math.Round(dj * CType(Label29.Text, Integer) / 100, 2)
                         ' classty is an Integer, so Convert.ToInt32 rounds to whole units, with
                         ' halves going to the even number. For example, 79.5 becomes 80 and 78.5
                         ' becomes 78. Every amount below is built from this whole-unit price.
                         classty = Convert.ToInt32(Math.Round(dj * CType(Label29.Text, Integer) / 100, 2))
-                    Else
-                        danjia.Text = Math.Round(dj, 2)
-                        classty = Convert.ToInt32(dj)
                     End If
 
                     Dim zhixiao As String

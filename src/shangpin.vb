@@ -20,13 +20,16 @@ Public Class shangpin
         Me.Label1 = New System.Windows.Forms.Label
         Me.TextBox1 = New System.Windows.Forms.TextBox
         Me.DataGridView1 = New System.Windows.Forms.DataGridView
+        Me.Label1.Name = "Label1"
         Me.Label1.Location = New System.Drawing.Point(12, 15)
         Me.Label1.Size = New System.Drawing.Size(260, 20)
         Me.Label1.Text = "条码或名称，双击选择商品"
+        Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Location = New System.Drawing.Point(280, 12)
         Me.TextBox1.Size = New System.Drawing.Size(200, 25)
         Me.DataGridView1.AllowUserToAddRows = False
         Me.DataGridView1.ReadOnly = True
+        Me.DataGridView1.Name = "DataGridView1"
         Me.DataGridView1.Location = New System.Drawing.Point(12, 45)
         Me.DataGridView1.Size = New System.Drawing.Size(600, 380)
         Me.ClientSize = New System.Drawing.Size(625, 440)

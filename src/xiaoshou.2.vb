@@ -199,9 +199,6 @@ Partial Public Class xiaoshou
                     If Trim(Label29.Text) <> "" Then
                         danjia.Text = Math.Round(dj * CInt(Label29.Text) / 100, 2)
                         t = System.Convert.ToInt32(Math.Round(dj * CInt(Label29.Text) / 100, 2))
-                    Else
-                        danjia.Text = System.Math.Round(dj, 2)
-                        t = System.Convert.ToInt32(dj)
                     End If
 
                     Dim jj As String

@@ -516,6 +516,7 @@ Partial Public Class xiaoshou
                 conn.Dispose()
                 shuliang.Text = "1"
 
+                Label7.Text = "0"
                 Label19.Text = "0"
                 bianhao.Text = ""
                 cshishou = 0

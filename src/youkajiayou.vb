@@ -18,12 +18,15 @@ Public Class youkajiayou
         Me.Label1 = New System.Windows.Forms.Label
         Me.TextBox1 = New System.Windows.Forms.TextBox
         Me.Label2 = New System.Windows.Forms.Label
+        Me.Label1.Name = "Label1"
         Me.Label1.Location = New System.Drawing.Point(20, 23)
         Me.Label1.Size = New System.Drawing.Size(60, 20)
         Me.Label1.Text = "卡号"
         Me.TextBox1.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Location = New System.Drawing.Point(90, 20)
         Me.TextBox1.Size = New System.Drawing.Size(180, 25)
+        Me.Label2.Name = "Label2"
         Me.Label2.Location = New System.Drawing.Point(20, 65)
         Me.Label2.Size = New System.Drawing.Size(250, 25)
         Me.Label2.Text = "输入卡号后按回车键"

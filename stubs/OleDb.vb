@@ -19,6 +19,12 @@ Namespace Global.System.Data.OleDb
         Friend sqlite As SqliteConnection
         Private wenjian As String
 
+        Shared Sub New()
+            SqliteFunction.RegisterFunction(GetType(RiHanshu))
+            SqliteFunction.RegisterFunction(GetType(YueHanshu))
+            SqliteFunction.RegisterFunction(GetType(NianHanshu))
+        End Sub
+
         Public Sub New(ByVal connectionString As String)
             Dim m As Match = Regex.Match(connectionString, "Data Source\s*=\s*([^;]+)", RegexOptions.IgnoreCase)
             wenjian = Path.GetFileName(m.Groups(1).Value.Trim().Replace("\", "/"))
@@ -221,6 +227,45 @@ Namespace Global.System.Data.OleDb
                 dt.Rows.Add(r)
             Next
             Return rows.Count
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Jet's day(), month() and year() of a date column, which SQLite lacks. They give text, since the
+    ''' code compares them with quoted numbers.
+    ''' </summary>
+    Public MustInherit Class RiqiHanshu
+        Inherits SqliteFunction
+
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            If args(0) Is DBNull.Value Then Return DBNull.Value
+            Return Qu(Date.Parse(args(0).ToString(), CultureInfo.InvariantCulture)).ToString()
+        End Function
+
+        Protected MustOverride Function Qu(ByVal d As Date) As Integer
+    End Class
+
+    <SqliteFunction(Name:="day", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Public Class RiHanshu
+        Inherits RiqiHanshu
+        Protected Overrides Function Qu(ByVal d As Date) As Integer
+            Return d.Day
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="month", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Public Class YueHanshu
+        Inherits RiqiHanshu
+        Protected Overrides Function Qu(ByVal d As Date) As Integer
+            Return d.Month
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="year", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Public Class NianHanshu
+        Inherits RiqiHanshu
+        Protected Overrides Function Qu(ByVal d As Date) As Integer
+            Return d.Year
         End Function
     End Class
 

@@ -17,6 +17,7 @@ Public MustInherit Class Changjing
     Protected ReadOnly Duihua As New List(Of String)
     Private ReadOnly daan As New Queue(Of Object)
     Private ReadOnly jiu As String(,) = GetAllSettings(App, "zhucebiao")
+    Private ReadOnly kaishi As Date = Now
     Private WithEvents jishiqi As New Timer With {.Interval = 50, .Enabled = True}
 
     Protected Sub New()
@@ -129,6 +130,26 @@ Public MustInherit Class Changjing
         Dim wenjian() As String = Directory.GetFiles(Path.Combine(Mulu, "Excel"))
         Assert.Single(wenjian)
         Return File.ReadAllLines(wenjian(0))
+    End Function
+
+    ''' <summary>
+    ''' The text of the pages this test printed: the PDF printer (cups-pdf) writes each job into
+    ''' ~/PDF. With zhang 0 it waits a while and gives what came, so that no print can be checked.
+    ''' </summary>
+    Protected Function Dayin(Optional ByVal zhang As Integer = 1) As String
+        Dim pdf As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim jieshu As Date = Now.AddSeconds(If(zhang = 0, 3, 30))
+        Dim xin As New List(Of String)
+        While Now < jieshu AndAlso (zhang = 0 OrElse xin.Count < zhang)
+            Dengdai(200)
+            If Directory.Exists(pdf) Then xin = Directory.GetFiles(pdf, "*.pdf").Where(Function(w) File.GetLastWriteTime(w) >= kaishi).OrderBy(Function(w) File.GetLastWriteTime(w)).ToList()
+        End While
+        Assert.Equal(If(zhang = 0, xin.Count, zhang), xin.Count)
+        Dengdai(500)
+        Return String.Join(vbLf, xin.Select(Function(w)
+                                                Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & w & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                                                Return p.StandardOutput.ReadToEnd()
+                                            End Function))
     End Function
 
     ''' <summary>The rows a grid shows, each as its values joined by commas.</summary>
