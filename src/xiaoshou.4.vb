@@ -7,6 +7,22 @@ Partial Public Class xiaoshou
     End Sub
 
     ''' <summary>
+    ''' 结 账: the payment code is asked for when zhucebiao.fangshi is "是", else cash (1); code 4
+    ''' puts the sale on ComboBox1's customer. dayin settles and prints the open ticket.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim fangshi As Integer = 1
+        guakehu = ""
+        If Trim(New zhucebiao().fangshi) = "是" Then
+            fangshi = InputBox("请输入付款方式数字代码后按回车键   1 现金； 2 银行卡； 3 现金卡； 4 挂账；5 现金+银行卡; 0 退出", "输入提示框！", "1", 300, 100)
+        End If
+        If fangshi = 4 Then
+            guakehu = ComboBox1.Text
+        End If
+        dayin(fangshi)
+    End Sub
+
+    ''' <summary>
     ''' Double-clicking a row sells one line item. Cell 0 is the barcode used for every lookup
     ''' below. The handler checks stock, prices the item, inserts a xiaoshou row, lowers kucun, logs
     ''' to huizong and refreshes the unprinted-ticket grid.
@@ -19,7 +35,7 @@ Partial Public Class xiaoshou
         Dim scon As String = tiaom
         Dim mytsm As New zhucebiao
         qtai = mytsm.tai()
-        Dim kucunconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
+        Dim kucunconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         kucunconn.Open()
 
         Dim Kucuncomm As New OleDb.OleDbCommand
@@ -341,7 +357,7 @@ Partial Public Class xiaoshou
         Dim mytsm As New zhucebiao
         qtai = mytsm.tai()
 
-        Dim bsconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
+        Dim bsconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         bsconn.Open()
         Dim bscomm As New OleDb.OleDbCommand
         bscomm.Connection = bsconn
@@ -391,7 +407,7 @@ Partial Public Class xiaoshou
 
 
         Dim conn As OleDb.OleDbConnection
-        conn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
+        conn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         conn.Open()
         Dim comm As OleDb.OleDbCommand
         comm = New OleDb.OleDbCommand

@@ -12,10 +12,7 @@ Public Class CaigouTests
             r(0) = CDate(r(0)).ToString("yyyy-MM-dd HH:mm:ss")
             Sql(ku, "insert into caigou(shijian,bianhao,tiaoma,xiangmu,guige,yanse,leibie,pinpai,gongying,shuliang,jinjia,money,danwei,cangku,shoujia,pifa) values (?,?,?,?,?,?,?,?,?,?,?,?,'件','01',100,90)", r)
         Next
-        Dim f As Form = Activator.CreateInstance(chuang)
-        f.Show()
-        Dengdai()
-        Return f
+        Return Xianshi(Of Form)(Activator.CreateInstance(chuang))
     End Function
 
     <Theory, InlineData(GetType(caigoubaobiao)), InlineData(GetType(dcaigoubaobiao))>

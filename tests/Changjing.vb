@@ -1,3 +1,4 @@
+Imports 至赢服装销售管理系统
 Imports System.IO
 Imports System.Reflection
 Imports Mono.Data.Sqlite
@@ -18,7 +19,7 @@ Public MustInherit Class Changjing
     Private ReadOnly daan As New Queue(Of Object)
     Private ReadOnly jiu As String(,) = GetAllSettings(App, "zhucebiao")
     Private ReadOnly kaishi As Date = Now
-    Private WithEvents jishiqi As New Timer With {.Interval = 50, .Enabled = True}
+    Private WithEvents jishiqi As Timer
 
     Protected Sub New()
         Environment.SetEnvironmentVariable("ZHIYING_DATA", Path.Combine(Mulu, "Data"))
@@ -27,7 +28,7 @@ Public MustInherit Class Changjing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        jishiqi.Stop()
+        If jishiqi IsNot Nothing Then jishiqi.Stop()
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
             f.Dispose()
         Next
@@ -37,7 +38,7 @@ Public MustInherit Class Changjing
                 SaveSetting(App, "zhucebiao", jiu(k, 0), jiu(k, 1))
             Next
         End If
-        Directory.Delete(Mulu, True)
+        If Directory.Exists(Mulu) Then Directory.Delete(Mulu, True)
     End Sub
 
     Protected Sub Sheding(ByVal jian As String, ByVal zhi As String)
@@ -88,7 +89,7 @@ Public MustInherit Class Changjing
         For Each z As Object In zhi
             daan.Enqueue(z)
         Next
-        jishiqi.Start()
+        Jishi()
     End Sub
 
     Private Sub jishiqi_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles jishiqi.Tick
@@ -191,11 +192,38 @@ Public MustInherit Class Changjing
 
     ''' <summary>Opens a window of the program as its menu would, and lets it load.</summary>
     Protected Function Dakai(Of T As {Form, New})() As T
-        Dim f As New T
+        Return Xianshi(New T)
+    End Function
+
+    ''' <summary>
+    ''' Shows a window and lets it load. Windows and the dialog timer belong to the thread that makes
+    ''' them, so both are made on the test method's thread, never in a constructor.
+    ''' </summary>
+    Protected Function Xianshi(Of T As Form)(ByVal f As T) As T
+        Jishi()
         f.Show()
         Dengdai()
         Return f
     End Function
+
+    ''' <summary>
+    ''' 查找 as a user works it: Button2 opens shangpin, the first row holding the text is double-clicked,
+    ''' and the sale comes when the sale window is active again. Under Xvfb the window manager does not
+    ''' always hand the activation back, so the test raises it as the manager would.
+    ''' </summary>
+    Protected Sub Chazhao(ByVal f As Form, ByVal wenzi As String)
+        Huida(New Action(Of Form)(Sub(w)
+                                      Kj(w, "TextBox1").Text = wenzi
+                                      Shuangji(Kj(w, "DataGridView1"), 0)
+                                  End Sub))
+        Dian(f, "Button2")
+        Shijian(f, "OnActivated", EventArgs.Empty)
+    End Sub
+
+    Private Sub Jishi()
+        If jishiqi Is Nothing Then jishiqi = New Timer With {.Interval = 50}
+        jishiqi.Start()
+    End Sub
 
     Protected Shared Sub Dengdai(Optional ByVal haomiao As Integer = 300)
         Dim jieshu As Date = Now.AddMilliseconds(haomiao)

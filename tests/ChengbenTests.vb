@@ -14,10 +14,7 @@ Public Class ChengbenTests
             Sql(ku, "insert into xiaoshou(shijian,xiangmu,haoma,huohao,guige,yanse,leibie,pinpai,gongying,yingyeyuan,kehu,fangshi,shuliang,danjia,yingshou,money,chengben,maoli,youhui,danwei,zhiban,zhuangtai) values (?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,'件','001','已打印')", r)
         Next
         Sql(ku, "insert into chengben values (?,120)", Today.AddHours(9).ToString("yyyy-MM-dd HH:mm:ss"))
-        Dim f As Form = Activator.CreateInstance(chuang)
-        f.Show()
-        Dengdai()
-        Return f
+        Return Xianshi(Of Form)(Activator.CreateInstance(chuang))
     End Function
 
     Private Shared Function Yuan(ByVal jine As Decimal) As String

@@ -4,12 +4,19 @@ Imports 至赢服装销售管理系统
 Public Class QtxiaoshouTests
     Inherits Changjing
 
-    Private ReadOnly f As qtxiaoshou
+    Private chuang As qtxiaoshou
+
+    ''' <summary>The window, opened on the test's own thread at first use.</summary>
+    Private ReadOnly Property f As qtxiaoshou
+        Get
+            If chuang Is Nothing Then chuang = Dakai(Of qtxiaoshou)()
+            Return chuang
+        End Get
+    End Property
 
     Public Sub New()
         Kucun("zhyof", "6901", "衬衫", 10)
         Kucun("zhyof", "6902", "裤子", 5, 80, "裤装")
-        f = Dakai(Of qtxiaoshou)()
     End Sub
 
     ''' <summary>Types the barcode and double-clicks it in the list, as the window says to.</summary>
@@ -51,12 +58,7 @@ Public Class QtxiaoshouTests
 
     <Fact>
     Public Sub FindSellsTheChosenItemWhenTheWindowIsActiveAgain()
-        Huida(New Action(Of Form)(Sub(w)
-                                      Kj(w, "TextBox1").Text = "裤"
-                                      Shuangji(Kj(w, "DataGridView1"), 0)
-                                  End Sub))
-        Dian(f, "Button2")
-        Dengdai(1500)
+        Chazhao(f, "裤")
         Assert.Equal({"裤子,1,80"}, Piaohang())
         Assert.Equal(4D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6902'"))
         Assert.Equal("", sptiaoma)

@@ -7,8 +7,7 @@ Public Class ZhujiemianTests
     Public Sub MenuOpensEachWindowWithItsControls()
         Kucun("zhyof", "6901", "衬衫", 10)
         Kucun("elbefen", "6901", "衬衫", 10)
-        Dim zhu As New zhujiemian
-        zhu.Show()
+        Dim zhu As zhujiemian = Dakai(Of zhujiemian)()
         Dim biaoti As New List(Of String)
         For Each m As MenuItem In zhu.Menu.MenuItems
             Dim qian As Integer = Application.OpenForms.Count
