@@ -4,6 +4,9 @@ Partial Public Class qtxiaoshou
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim form As New shangpin
         form.ShowDialog()
+        ' Mono raises no Activated for this window when the dialog closes, as Windows does, so the
+        ' chosen item is sold here.
+        OnActivated(EventArgs.Empty)
     End Sub
 
     ''' <summary>

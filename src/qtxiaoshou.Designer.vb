@@ -128,6 +128,7 @@ Partial Class qtxiaoshou
         'DataGridView2
         '
         Me.DataGridView2.AllowUserToDeleteRows = False
+        Me.DataGridView2.ReadOnly = True
         Me.DataGridView2.BackgroundColor = System.Drawing.Color.White
         Me.DataGridView2.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGridView2.Location = New System.Drawing.Point(26, 330)
@@ -167,7 +168,7 @@ Partial Class qtxiaoshou
         '
         Me.Button2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.Button2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.Button2.Location = New System.Drawing.Point(76, 170)
+        Me.Button2.Location = New System.Drawing.Point(100, 212)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(60, 30)
         Me.Button2.TabIndex = 225

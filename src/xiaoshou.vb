@@ -501,6 +501,7 @@ Partial Public Class xiaoshou
         'DataGridView2
         '
         Me.DataGridView2.AllowUserToDeleteRows = False
+        Me.DataGridView2.ReadOnly = True
         Me.DataGridView2.BackgroundColor = System.Drawing.Color.White
         Me.DataGridView2.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGridView2.Location = New System.Drawing.Point(12, 327)

@@ -208,8 +208,7 @@ Public MustInherit Class Changjing
 
     ''' <summary>
     ''' 查找 as a user works it: Button2 opens shangpin, the first row holding the text is double-clicked,
-    ''' and the sale comes when the sale window is active again. Under Xvfb the window manager does not
-    ''' always hand the activation back, so the test raises it as the manager would.
+    ''' and the window sells it.
     ''' </summary>
     Protected Sub Chazhao(ByVal f As Form, ByVal wenzi As String)
         Huida(New Action(Of Form)(Sub(w)
@@ -217,7 +216,6 @@ Public MustInherit Class Changjing
                                       Shuangji(Kj(w, "DataGridView1"), 0)
                                   End Sub))
         Dian(f, "Button2")
-        Shijian(f, "OnActivated", EventArgs.Empty)
     End Sub
 
     Private Sub Jishi()
