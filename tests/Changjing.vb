@@ -138,7 +138,7 @@ Public MustInherit Class Changjing
     ''' ~/PDF. With zhang 0 it waits a while and gives what came, so that no print can be checked.
     ''' </summary>
     Protected Function Dayin(Optional ByVal zhang As Integer = 1) As String
-        Dim pdf As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim pdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim jieshu As Date = Now.AddSeconds(If(zhang = 0, 3, 30))
         Dim xin As New List(Of String)
         While Now < jieshu AndAlso (zhang = 0 OrElse xin.Count < zhang)
@@ -205,6 +205,14 @@ Public MustInherit Class Changjing
         Dengdai()
         Return f
     End Function
+
+    ''' <summary>Types the barcode in a sale window and double-clicks it in the list, as the window says to.</summary>
+    Protected Shared Sub Maichu(ByVal f As Form, ByVal tiaoma As String)
+        Kj(f, "bianhao").Text = tiaoma
+        Dim grid As DataGridView = Kj(f, "DataGridView2")
+        Shuangji(grid, grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) tiaoma.Equals(r.Cells(0).Value)).Index)
+        Dengdai(100)
+    End Sub
 
     ''' <summary>
     ''' 查找 as a user works it: Button2 opens shangpin, the first row holding the text is double-clicked,

@@ -19,14 +19,6 @@ Public Class QtxiaoshouTests
         Kucun("zhyof", "6902", "裤子", 5, 80, "裤装")
     End Sub
 
-    ''' <summary>Types the barcode and double-clicks it in the list, as the window says to.</summary>
-    Private Sub Maichu(ByVal tiaoma As String)
-        Kj(f, "bianhao").Text = tiaoma
-        Dim grid As DataGridView = Kj(f, "DataGridView2")
-        Shuangji(grid, grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) tiaoma.Equals(r.Cells(0).Value)).Index)
-        Dengdai(100)
-    End Sub
-
     Private Sub Huiyuan(ByVal ka As String, ByVal jifen As Integer, ByVal jibie As String)
         Sql("zhyof", "insert into huiyuanka values (?,?,?,?,?,0)", ka, "1390000" & ka, jibie, jifen, jifen)
     End Sub
@@ -45,8 +37,8 @@ Public Class QtxiaoshouTests
 
     <Fact>
     Public Sub DoubleClickSellsTheLineAndLowersStock()
-        Maichu("6901")
-        Maichu("6901")
+        Maichu(f, "6901")
+        Maichu(f, "6901")
         Assert.Equal({"衬衫,1,100", "衬衫,1,100"}, Piaohang())
         Assert.Equal("200", Kj(f, "Label7").Text)
         Assert.Equal("", Kj(f, "bianhao").Text)
@@ -67,18 +59,18 @@ Public Class QtxiaoshouTests
     <Fact>
     Public Sub PriceFollowsSaleTypeCardLevelAndDiscount()
         DirectCast(Kj(f, "ComboBox2"), ComboBox).Text = "批发"
-        Maichu("6901")
+        Maichu(f, "6901")
         DirectCast(Kj(f, "ComboBox2"), ComboBox).Text = "零售"
         Kj(f, "Label17").Text = "金卡"
-        Maichu("6901")
+        Maichu(f, "6901")
         Huida("80")
         f.Menu.MenuItems(2).PerformClick()
-        Maichu("6902")
+        Maichu(f, "6902")
         Assert.Equal({"衬衫,1,90", "衬衫,1,85", "裤子,1,64"}, Piaohang())
         Assert.Equal("239", Kj(f, "Label7").Text)
         Assert.Equal("31", Kj(f, "Label19").Text)
         Sheding("jibie", "否")
-        Maichu("6901")
+        Maichu(f, "6901")
         Assert.Equal("衬衫,1,100", Piaohang().Last())
     End Sub
 
@@ -86,13 +78,13 @@ Public Class QtxiaoshouTests
     Public Sub ReturnAndQuantityKeys()
         f.Menu.MenuItems(1).PerformClick()
         Assert.Equal("-1", Kj(f, "shuliang").Text)
-        Maichu("6901")
+        Maichu(f, "6901")
         Assert.Equal(11D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6901'"))
         Assert.Equal("-100", Kj(f, "Label7").Text)
         Assert.Equal("1", Kj(f, "shuliang").Text)
         Huida("3")
         f.Menu.MenuItems(4).PerformClick()
-        Maichu("6902")
+        Maichu(f, "6902")
         Assert.Equal({"衬衫,-1,-100", "裤子,3,240"}, Piaohang())
     End Sub
 
@@ -115,8 +107,8 @@ Public Class QtxiaoshouTests
         Huiyuan("K1", 900, "普通卡")
         Kj(f, "TextBox1").Text = "K1"
         Huiche(Kj(f, "TextBox1"))
-        Maichu("6901")
-        Maichu("6902")
+        Maichu(f, "6901")
+        Maichu(f, "6902")
         Huida("1")
         Dian(f, "Button1")
         Dim piao As String = Dayin()
@@ -139,7 +131,7 @@ Public Class QtxiaoshouTests
         Dim jibie As New List(Of String)
         For Each jifen As Integer In {850, 950, 2950, 4950}
             Huiyuan("K" & jifen, jifen, "")
-            Maichu("6901")
+            Maichu(f, "6901")
             Kj(f, "TextBox1").Text = "K" & jifen
             Huida("1")
             Dian(f, "Button1")
@@ -153,18 +145,18 @@ Public Class QtxiaoshouTests
         Dian(f, "Button1")
         Assert.Equal("|没有未结账的销售单", Duihua.Last())
         Sql("zhyof", "update ziliao set dayin='不打印'")
-        Maichu("6901")
+        Maichu(f, "6901")
         Huida("0")
         Dian(f, "Button1")
         Assert.Equal("未打印", Zhi("zhyof", "select zhuangtai from xiaoshou"))
         Huida("4")
         Kj(f, "ComboBox1").Text = "客户甲"
         Dian(f, "Button1")
-        Maichu("6902")
+        Maichu(f, "6902")
         Huida("2")
         Dian(f, "Button1")
         Sheding("fangshi", "否")
-        Maichu("6902")
+        Maichu(f, "6902")
         Dian(f, "Button1")
         Assert.Equal({"已打印,挂账", "已打印,银行卡", "已打印,现金"}, Sql("zhyof", "select zhuangtai,fangshi from xiaoshou").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "," & r(1)))
         Assert.Equal(3D, Zhi("zhyof", "select hao from danju"))
@@ -173,8 +165,8 @@ Public Class QtxiaoshouTests
     <Fact>
     Public Sub InvoicePrintsTheAmountInCapitals()
         Sql("zhyof", "update ziliao set dayin='发票'")
-        Maichu("6901")
-        Maichu("6902")
+        Maichu(f, "6901")
+        Maichu(f, "6902")
         Huida("1")
         Dian(f, "Button1")
         Dim piao As String = Dayin()
@@ -187,7 +179,7 @@ Public Class QtxiaoshouTests
     <Fact>
     Public Sub WithoutAPrintModeTheLinesAreSettledUnprinted()
         Sql("zhyof", "update ziliao set dayin='不打印'")
-        Maichu("6901")
+        Maichu(f, "6901")
         Huida("1")
         Dian(f, "Button1")
         Assert.Equal("", Dayin(0))
@@ -198,7 +190,7 @@ Public Class QtxiaoshouTests
 
     <Fact>
     Public Sub QuickCheckoutSettlesByCash()
-        Maichu("6901")
+        Maichu(f, "6901")
         f.Menu.MenuItems(9).PerformClick()
         Assert.Contains("总计：100", Dayin())
         Assert.Equal("已打印,现金", String.Join(",", Sql("zhyof", "select zhuangtai,fangshi from xiaoshou").Rows(0).ItemArray))

@@ -20,13 +20,6 @@ Public Class XiaoshouTests
         Sql("zhyof", "insert into xiaoshou(kehu,zhuangtai) values ('客户甲','已打印')")
     End Sub
 
-    Private Sub Maichu(ByVal tiaoma As String)
-        Kj(f, "bianhao").Text = tiaoma
-        Dim grid As DataGridView = Kj(f, "DataGridView2")
-        Shuangji(grid, grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) tiaoma.Equals(r.Cells(0).Value)).Index)
-        Dengdai(100)
-    End Sub
-
     Private Function Xiaoshouhang(ByVal lie As String) As List(Of String)
         Return Sql("zhyof", "select " & lie & " from xiaoshou where haoma is not null order by id").Rows.Cast(Of DataRow)().Select(Function(r) String.Join(",", r.ItemArray)).ToList()
     End Function
@@ -48,7 +41,7 @@ Public Class XiaoshouTests
     Public Sub DoubleClickSellsAndAsksForTheSalesperson()
         Sheding("shouhuo", "yes")
         Huida("张三")
-        Maichu("6901")
+        Maichu(f, "6901")
         Assert.Equal({"衬衫,1,100,张三,供货商甲,未打印"}, Xiaoshouhang("xiangmu,shuliang,yingshou,yingyeyuan,gongying,zhuangtai"))
         Assert.Equal(9D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6901'"))
         Assert.Equal("9,1,100", String.Join(",", Sql("zhyof", "select yushuliang,xiaoshoushu,xiaoshoujin from huizong").Rows(0).ItemArray))
@@ -59,9 +52,9 @@ Public Class XiaoshouTests
 
     <Fact>
     Public Sub LowStockWarnsAtTheSetLevel()
-        Maichu("6901")
+        Maichu(f, "6901")
         Assert.Empty(Duihua)
-        Maichu("6902")
+        Maichu(f, "6902")
         Assert.Equal({"|库存数量还剩：3"}, Duihua)
     End Sub
 
@@ -77,9 +70,9 @@ Public Class XiaoshouTests
         Huida("66")
         f.Menu.MenuItems(3).PerformClick()
         Assert.Equal("66", Kj(f, "danjia").Text)
-        Maichu("6901")
+        Maichu(f, "6901")
         f.Menu.MenuItems(1).PerformClick()
-        Maichu("6902")
+        Maichu(f, "6902")
         Assert.Equal({"1,66,66", "-1,80,-80"}, Xiaoshouhang("shuliang,danjia,yingshou"))
         Assert.Equal(5D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6902'"))
     End Sub
@@ -93,7 +86,7 @@ Public Class XiaoshouTests
 
     <Fact>
     Public Sub CheckoutPrintsOneReceiptForBothLines()
-        Maichu("6901")
+        Maichu(f, "6901")
         Chazhao(f, "裤")
         Huida("1")
         Dian(f, "Button1")
@@ -109,7 +102,7 @@ Public Class XiaoshouTests
     <Fact>
     Public Sub PaymentCodeAndCustomer()
         Sql("zhyof", "update ziliao set dayin='不打印'")
-        Maichu("6901")
+        Maichu(f, "6901")
         Huida("0")
         Dian(f, "Button1")
         Assert.Equal({"未打印"}, Xiaoshouhang("zhuangtai"))
@@ -120,7 +113,7 @@ Public Class XiaoshouTests
         Dayin()
         Sheding("fangshi", "否")
         Sql("zhyof", "update ziliao set dayin='不打印'")
-        Maichu("6901")
+        Maichu(f, "6901")
         Dian(f, "Button1")
         Assert.Equal({"已打印,挂账,客户乙", "已打印,现金,01"}, Xiaoshouhang("zhuangtai,fangshi,kehu"))
         Assert.Equal("0", Kj(f, "Label7").Text)
@@ -129,8 +122,8 @@ Public Class XiaoshouTests
     <Fact>
     Public Sub InvoiceModePrintsTheInvoice()
         Sql("zhyof", "update ziliao set dayin='发票'")
-        Maichu("6901")
-        Maichu("6901")
+        Maichu(f, "6901")
+        Maichu(f, "6901")
         Huida("1")
         Dian(f, "Button1")
         Dim piao As String = Dayin()
