@@ -16,7 +16,7 @@ Partial Public Class qtxiaoshou
     Private Sub DataGridView2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellDoubleClick
         If e.RowIndex < 0 Then Exit Sub
         sptiaoma = DataGridView2.Rows(e.RowIndex).Cells(0).Value.ToString()
-        xiaoshou_Activated(sender, e)
+        OnActivated(EventArgs.Empty)
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs)

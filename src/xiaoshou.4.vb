@@ -16,7 +16,8 @@ Partial Public Class xiaoshou
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim fangshi As Integer = 1
         guakehu = ""
-        If Trim(New zhucebiao().fangshi) = "是" Then
+        Dim mzhucebiao As New zhucebiao
+        If Trim(mzhucebiao.fangshi) = "是" Then
             fangshi = InputBox("请输入付款方式数字代码后按回车键   1 现金； 2 银行卡； 3 现金卡； 4 挂账；5 现金+银行卡; 0 退出", "输入提示框！", "1", 300, 100)
         End If
         If fangshi = 4 Then

@@ -7,7 +7,6 @@
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
-Imports System.Text
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
@@ -45,13 +44,6 @@ Namespace Global.System.Data.OleDb
             End If
         End Sub
 
-        Public ReadOnly Property State As ConnectionState
-            Get
-                If sqlite Is Nothing Then Return ConnectionState.Closed
-                Return sqlite.State
-            End Get
-        End Property
-
         Public Sub Close()
             If sqlite IsNot Nothing Then sqlite.Close()
             sqlite = Nothing
@@ -63,11 +55,9 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Public Class OleDbParameter
-        Public ParameterName As String
         Public Value As Object
 
         Public Sub New(ByVal name As String, ByVal value As Object)
-            ParameterName = name
             Me.Value = value
         End Sub
     End Class
@@ -206,7 +196,7 @@ Namespace Global.System.Data.OleDb
         ''' numbers in one result, so it takes Decimal; the connection is opened if it is closed.
         ''' </summary>
         Public Function Fill(ByVal ds As DataSet, ByVal srcTable As String) As Integer
-            Dim guan As Boolean = SelectCommand.Connection.State <> ConnectionState.Open
+            Dim guan As Boolean = SelectCommand.Connection.sqlite Is Nothing
             If guan Then SelectCommand.Connection.Open()
             Dim mingzi() As String = Nothing
             Dim rows As List(Of Object()) = SelectCommand.ExecuteReader().Hang(mingzi)

@@ -60,8 +60,10 @@ Public Class XiaoshouTests
 
     <Fact>
     Public Sub FindSellsTheChosenItemWhenTheWindowIsActiveAgain()
+        Huida("66")
+        f.Menu.MenuItems(3).PerformClick()
         Chazhao(f, "衬衫")
-        Assert.Equal({"衬衫,1,100"}, Xiaoshouhang("xiangmu,shuliang,yingshou"))
+        Assert.Equal({"衬衫,1,66"}, Xiaoshouhang("xiangmu,shuliang,yingshou"))
         Assert.Equal(9D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6901'"))
     End Sub
 
