@@ -44,10 +44,10 @@ Public Class caigoubaobiao
             ca.SelectCommand = New OleDbCommand
             ca.SelectCommand.Connection = cn1
             Dim datagd As New DataSet
-            ' The range starts at 01:01:01 on the start day and ends at 23:59:59 on the end day,
-            ' and both ends are inclusive. Picking 3 to 5 March covers 3 March 01:01:01 through 5
+            ' The range starts at 00:00:01 on the start day and ends at 23:59:59 on the end day,
+            ' and both ends are inclusive. Picking 3 to 5 March covers 3 March 00:00:01 through 5
             ' March 23:59:59.
-            Dim day As New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 1, 1, 1)
+            Dim day As New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
             Dim jiezhi As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             Dim cday1 As DateTime
             Dim cday2 As DateTime

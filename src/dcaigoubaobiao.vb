@@ -38,9 +38,9 @@ Public Class dcaigoubaobiao
             da.SelectCommand.Connection = cn
             Dim ds As DataSet = New DataSet
             Dim K1, K2 As DateTime
-            ' This range starts at 01:01:01 on the start day and ends at 23:59:59 on the end day,
+            ' This range starts at 00:00:01 on the start day and ends at 23:59:59 on the end day,
             ' with both bounds inclusive.
-            K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 1, 1, 1)
+            K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
             K2 = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             Dim day As Date = DateTimePicker1.Value
             Dim jz As Date = DateTimePicker2.Value

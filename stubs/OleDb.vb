@@ -3,7 +3,8 @@
 ' "Data Source" is opened by its name in the folder given by ZHIYING_DATA (default: the Data folder
 ' beside the program); a missing file is made from schema.sql. What the given SQL relies on from
 ' Jet is done here: ? and @name markers, and names that name no column, take the parameters by
-' position; #date# literals are read in the current culture; day(), month() and year().
+' position; #date# literals are read in the current culture; day(), month() and year(). As in Jet,
+' a reader left open does not stop other connections' writes: the file keeps SQLite's WAL journal.
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
@@ -35,7 +36,7 @@ Namespace Global.System.Data.OleDb
             Directory.CreateDirectory(mulu)
             Dim lujing As String = Path.Combine(mulu, wenjian)
             Dim xin As Boolean = Not File.Exists(lujing)
-            sqlite = New SqliteConnection("Data Source=" & lujing & ";Version=3;")
+            sqlite = New SqliteConnection("Data Source=" & lujing & ";Version=3;Journal Mode=Wal;")
             sqlite.Open()
             If xin Then
                 Using cmd As New SqliteCommand(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql")), sqlite)

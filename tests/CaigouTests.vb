@@ -8,7 +8,7 @@ Public Class CaigouTests
         Dim ku As String = If(chuang Is GetType(caigoubaobiao), "elbefen", "zhyof")
         For Each r As Object() In {({Today.AddHours(10), "B6901", "6901", "衬衫", "L", "红", "上衣", "品牌甲", "供货商甲", 10, 50, 500}),
                                    ({Today.AddHours(11), "B6902", "6902", "裤子", "M", "黑", "裤装", "品牌乙", "供货商乙", 4, 40, 160}),
-                                   ({Today.AddDays(-3).AddHours(12), "B6901", "6901", "衬衫", "L", "红", "上衣", "品牌甲", "供货商甲", 7, 50, 350})}
+                                   ({Today.AddDays(-3).AddMinutes(30), "B6901", "6901", "衬衫", "L", "红", "上衣", "品牌甲", "供货商甲", 7, 50, 350})}
             r(0) = CDate(r(0)).ToString("yyyy-MM-dd HH:mm:ss")
             Sql(ku, "insert into caigou(shijian,bianhao,tiaoma,xiangmu,guige,yanse,leibie,pinpai,gongying,shuliang,jinjia,money,danwei,cangku,shoujia,pifa) values (?,?,?,?,?,?,?,?,?,?,?,?,'件','01',100,90)", r)
         Next
@@ -32,6 +32,7 @@ Public Class CaigouTests
         DirectCast(Kj(f, "DateTimePicker1"), DateTimePicker).Value = Today.AddDays(-3)
         Dian(f, "Button1")
         Assert.Equal(3, Hang(Kj(f, "DataGrid1")).Count)
+        Assert.Equal({"总金额：" & FormatNumber(1010, 2), "总件数：21"}, {Kj(f, "Label8").Text, Kj(f, "Label13").Text})
         Assert.Empty(Duihua)
     End Sub
 
@@ -46,6 +47,19 @@ Public Class CaigouTests
             Assert.Contains(FormatNumber(500, 2), Kj(f, "Label8").Text & Kj(f, "Label13").Text)
         Next
         Assert.Empty(Duihua)
+    End Sub
+
+    <Fact>
+    Public Sub AReaderLeftOpenByAnErrorDoesNotLockTheFile()
+        Kucun("zhyof", "6903", "外套", 0)
+        Dim baobiao As dkucun = Dakai(Of dkucun)()
+        Dim f As Form = Kaichuang(GetType(dcaigoubaobiao))
+        Kj(f, "TextBox1").Text = "Z"
+        Dian(f, "Button6")
+        Assert.StartsWith("|缺少数据", Duihua.Single())
+        Huida("Yes", "")
+        Dian(baobiao, "Button13")
+        Assert.Equal(0L, Zhi("zhyof", "select count(*) from kucun"))
     End Sub
 
     <Theory, InlineData(GetType(caigoubaobiao)), InlineData(GetType(dcaigoubaobiao))>

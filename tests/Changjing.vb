@@ -50,7 +50,7 @@ Public MustInherit Class Changjing
         Dim wenjian As String = Path.Combine(Mulu, "Data", ku & ".mdb")
         Dim xin As Boolean = Not File.Exists(wenjian)
         Directory.CreateDirectory(Path.GetDirectoryName(wenjian))
-        Using cn As New SqliteConnection("Data Source=" & wenjian & ";Version=3;")
+        Using cn As New SqliteConnection("Data Source=" & wenjian & ";Version=3;Journal Mode=Wal;")
             cn.Open()
             If xin Then
                 Using c As New SqliteCommand(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql")), cn)
