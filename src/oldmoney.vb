@@ -15,7 +15,7 @@ Public Class oldmoney
             Dim myread As OleDb.OleDbDataReader
             Dim mymoney As Decimal
             Dim mycard As String
-            mycn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
+            mycn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             mycn.Open()
             mycm = New OleDb.OleDbCommand
             mycm.Connection = mycn

@@ -188,6 +188,7 @@ Partial Public Class qtxiaoshou
 
         Label12.Text = ""
         leibie.Text = ""
+        TextBox1.Text = ""
         bianhao.Focus()
 
         '关闭并释放SQLCONSTON
@@ -489,15 +490,17 @@ Partial Public Class qtxiaoshou
                 PrintDocument2.Print()
                 bianhao.Focus()
             ElseIf Trim(dayinf) = "发票" Then
-                Dim xianjin, yinhangk, xianjink, guazhang, yijdy, weidy As String
+                Dim xianjin, yinhangk, xianjink, guazhang, lsstr, yijdy, weidy As String
                 xianjin = "现金"
                 yinhangk = "银行卡"
                 xianjink = "现金卡"
                 guazhang = "挂账"
+                lsstr = "现金+银行卡"
                 yijdy = "已打印"
                 weidy = "未打印"
-                mycomd.CommandText = "update xiaoshou set kehu=@kkh where zhuangtai=@zh"
-                mycomd.ExecuteNonQuery()
+                Dim kehucomd As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidy & "'", sqlconston)
+                kehucomd.Parameters.AddWithValue("@kehu", If(guakehu, ""))
+                kehucomd.ExecuteNonQuery()
                 If piaoshu = 1 Then
                     mycomd.CommandText = "update xiaoshou set fangshi='" & xianjin & "' where zhuangtai='" & weidy & "'"
                     mycomd.ExecuteNonQuery()
@@ -510,6 +513,9 @@ Partial Public Class qtxiaoshou
                 ElseIf piaoshu = 4 Then
                     mycomd.CommandText = "update xiaoshou set fangshi='" & guazhang & "' where zhuangtai='" & weidy & "'"
                     mycomd.ExecuteNonQuery()
+                ElseIf piaoshu = 5 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & lsstr & "' where zhuangtai='" & weidy & "'"
+                    mycomd.ExecuteNonQuery()
                 End If
                 PrintDocument3.Print()
             Else
@@ -521,9 +527,10 @@ Partial Public Class qtxiaoshou
                 yijdy = "已打印"
                 weidy = "未打印"
                 lsstr = "现金+银行卡"
-                mycomd.CommandText = "update xiaoshou set kehu=@kkh where zhuangtai=@zh and zhiban=@zhiban"
-
-                mycomd.ExecuteNonQuery()
+                Dim kehucomd As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidy & "' and zhiban=?", sqlconston)
+                kehucomd.Parameters.AddWithValue("@kehu", If(guakehu, ""))
+                kehucomd.Parameters.AddWithValue("@zhiban", myzhiban)
+                kehucomd.ExecuteNonQuery()
                 If piaoshu = 1 Then
                     mycomd.CommandText = "update xiaoshou set fangshi='" & xianjin & "' where zhuangtai='" & weidy & "'"
                     mycomd.ExecuteNonQuery()

@@ -349,6 +349,8 @@ Partial Public Class qtxiaoshou
                 Dim tzzzz As String = CDec(Label7.Text) + CDec(kths)
 
                 Label23.Text = "总积分：" + FormatNumber(CDec(kths) + CDec(Label7.Text), 2)
+                Label23.Visible = True
+                Label24.Visible = True
                 pzongjifen = FormatNumber(CDec(kths) + CDec(Label7.Text), 2)
 
                 ' The two ? placeholders take the card key and then the cashier, in the order the
@@ -589,6 +591,9 @@ Partial Public Class qtxiaoshou
             cn.Close()
             cn.Dispose()
 
+            Label17.Text = ""
+            Label29.Text = ""
+            danjia.Text = ""
             dayin(fangshi)
         End If
     End Sub
@@ -634,6 +639,7 @@ Partial Public Class qtxiaoshou
                 Loop
                 myadta.Close()
                 Label24.Text = huiyj
+                Label24.Visible = True
                 Label17.Text = huiyf
                 cn.Close()
                 cn.Dispose()

@@ -127,6 +127,7 @@ Partial Class qtxiaoshou
         '
         'DataGridView2
         '
+        Me.DataGridView2.AllowUserToAddRows = False
         Me.DataGridView2.AllowUserToDeleteRows = False
         Me.DataGridView2.ReadOnly = True
         Me.DataGridView2.BackgroundColor = System.Drawing.Color.White
@@ -480,6 +481,7 @@ Partial Class qtxiaoshou
         'MenuItem17
         '
         Me.MenuItem17.Index = 5
+        Me.MenuItem17.Shortcut = System.Windows.Forms.Shortcut.F6
         Me.MenuItem17.Text = "打印当班汇总F6"
         '
         'MenuItem3
@@ -502,7 +504,6 @@ Partial Class qtxiaoshou
         'MenuItem2
         '
         Me.MenuItem2.Index = 9
-        Me.MenuItem2.Shortcut = System.Windows.Forms.Shortcut.F8
         Me.MenuItem2.Text = "."
         '
         'MainMenu1

@@ -104,6 +104,7 @@ Partial Public Class qtxiaoshou
                     Dim wzlsh As String  '物资零售货号从库存中取出
                     Dim wmc As String
                     Dim tiaom As String
+                    Dim zjmc16 As String
                     ' If several kucun rows share the barcode, the last row's values win. If no
                     ' row matches, dj, kudan and kushu keep the values from the previous scan,
                     ' because they are form fields.
@@ -118,6 +119,7 @@ Partial Public Class qtxiaoshou
                         tiaom = bi(7)
                         yanse = bi(8)
                         wzlsh = bi(9)
+                        zjmc16 = bi(10)
 
                     End While
                     bi.Close()
@@ -209,7 +211,6 @@ Partial Public Class qtxiaoshou
                         Dim jinjia As Decimal
                         jinjia = kudan * CType(shuliang.Text, Decimal)
 
-                        Dim zjmc16 As String
                         ' The time is placed in the SQL as a Jet date literal between # signs.
                         ' Only the remaining 23 columns take parameters.
                         comm.CommandText = "insert into xiaoshou(shijian,xiangmu,haoma,shuliang,danjia,yingshou,[money],chengben,zhiban,zhuangtai,guige,cangku,leibie,danwei,youhui,qiantai,jinjia,maoli,yingyeyuan,yanse,kehu,fangshi,huohao,pinpai)values(#" & Convert.ToDateTime(Now.ToString) & "#,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
@@ -218,8 +219,8 @@ Partial Public Class qtxiaoshou
                         ' exactly the order of the column list above, 23 values for 23
                         ' placeholders. Numbers are turned into strings on the way in.
                         For Each zhi As String In New String() {wmc, sptiaoma, shuliang.Text, shr, zhixiao, yj, jinjia, danheshouyinyuan, zhuangtai, tiaomw, fangshi, geshu, chuguiliu, mao, qtai, kudan, maoli, c, byyc, fangshi, fangshi, wzlsh, zjmc16}
-                            ' Variables never assigned, such as zjmc16, are Nothing and are sent
-                            ' as empty strings.
+                            ' A variable left unassigned, such as c, is Nothing and is sent as an
+                            ' empty string.
                             comm.Parameters.AddWithValue("?", If(zhi, ""))
                         Next
 

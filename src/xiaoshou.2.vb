@@ -150,6 +150,7 @@ Partial Public Class xiaoshou
                         mstr14 = CStr(dr.Item(7))
                         mstr16 = CStr(dr.Item(8))
                         mstr17 = CStr(dr.Item(9))
+                        mstr15 = CStr(dr.Item(10))
                     Loop
                     dr.Close()
 

@@ -452,12 +452,12 @@ Partial Public Class xiaoshou
                 Dim ymingca As String = "银行卡"
                 Dim mockka As String = "现金卡"
                 Dim mockua As String = "挂账"
+                Dim xyingyang As String = "现金+银行卡"
                 Dim yiwkk As String = "已打印"
                 Dim wdwd As String = "未打印"
-                ' The OLE DB provider binds parameter markers by position, not by name, so the
-                ' order of the Add calls above decides which values these two markers receive.
-                com.CommandText = "update xiaoshou set kehu=@kkh where zhuangtai=@zh"
-                com.ExecuteNonQuery()
+                Dim kehucom As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & wdwd & "'", conn)
+                kehucom.Parameters.AddWithValue("@kehu", guakehu)
+                kehucom.ExecuteNonQuery()
                 If ss = 1 Then
                     com.CommandText = "update xiaoshou set fangshi='" & xma & "' where zhuangtai='" & wdwd & "'"
                     com.ExecuteNonQuery()
@@ -469,6 +469,9 @@ Partial Public Class xiaoshou
                     com.ExecuteNonQuery()
                 ElseIf ss = 4 Then
                     com.CommandText = "update xiaoshou set fangshi='" & mockua & "' where zhuangtai='" & wdwd & "'"
+                    com.ExecuteNonQuery()
+                ElseIf ss = 5 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & xyingyang & "' where zhuangtai='" & wdwd & "'"
                     com.ExecuteNonQuery()
                 End If
 
@@ -483,10 +486,10 @@ Partial Public Class xiaoshou
                 Dim yiwkk As String = "已打印"
                 Dim wdwd As String = "未打印"
                 Dim xyingyang As String = "现金+银行卡"
-                ' Same positional binding here: the three markers take the first three parameters
-                ' added to com, whatever their names.
-                com.CommandText = "update xiaoshou set kehu=@kkh where zhuangtai=@zh and zhiban=@zhiban"
-                com.ExecuteNonQuery()
+                Dim kehucom As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & wdwd & "' and zhiban=?", conn)
+                kehucom.Parameters.AddWithValue("@kehu", guakehu)
+                kehucom.Parameters.AddWithValue("@zhiban", strzhiban)
+                kehucom.ExecuteNonQuery()
                 If ss = 1 Then
                     com.CommandText = "update xiaoshou set fangshi='" & xma & "' where zhuangtai='" & wdwd & "'"
                     com.ExecuteNonQuery()

@@ -500,6 +500,7 @@ Partial Public Class xiaoshou
         '
         'DataGridView2
         '
+        Me.DataGridView2.AllowUserToAddRows = False
         Me.DataGridView2.AllowUserToDeleteRows = False
         Me.DataGridView2.ReadOnly = True
         Me.DataGridView2.BackgroundColor = System.Drawing.Color.White

@@ -182,6 +182,12 @@ Public MustInherit Class Changjing
         c.GetType().GetMethod(fangfa, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
     End Sub
 
+    ''' <summary>Presses a key on the window, which hands it to its menu's shortcuts.</summary>
+    Protected Shared Sub Anjian(ByVal f As Form, ByVal jian As Keys)
+        f.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Message.Create(f.Handle, &H100, New IntPtr(jian), IntPtr.Zero), jian})
+        Dengdai(100)
+    End Sub
+
     Protected Shared Sub Huiche(ByVal c As Control)
         Shijian(c, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
     End Sub

@@ -32,7 +32,7 @@ Public Class QtxiaoshouTests
         Kj(f, "bianhao").Text = "690"
         Dim grid As DataGridView = Kj(f, "DataGridView2")
         Assert.Equal("款号,颜色,尺码,单价", String.Join(",", grid.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText)))
-        Assert.Equal({"6901", "6902"}, grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(0).Value))
+        Assert.Equal({"6901", "6902"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value))
     End Sub
 
     <Fact>
@@ -43,7 +43,7 @@ Public Class QtxiaoshouTests
         Assert.Equal("200", Kj(f, "Label7").Text)
         Assert.Equal("", Kj(f, "bianhao").Text)
         Assert.Equal("8,400,800", String.Join(",", Sql("zhyof", "select shuliang,money,shoujiamoney from kucun where tiaoma='6901'").Rows(0).ItemArray))
-        Assert.Equal("衬衫,6901,1,100,100,50,001,未打印,上衣,01", String.Join(",", Sql("zhyof", "select xiangmu,haoma,shuliang,danjia,yingshou,chengben,zhiban,zhuangtai,leibie,cangku from xiaoshou").Rows(1).ItemArray))
+        Assert.Equal("衬衫,6901,1,100,100,50,001,未打印,上衣,01,品牌甲", String.Join(",", Sql("zhyof", "select xiangmu,haoma,shuliang,danjia,yingshou,chengben,zhiban,zhuangtai,leibie,cangku,pinpai from xiaoshou").Rows(1).ItemArray))
         Assert.Equal("8,1,100", String.Join(",", Sql("zhyof", "select yushuliang,xiaoshoushu,xiaoshoujin from huizong").Rows(1).ItemArray))
         Assert.Empty(Duihua)
     End Sub
@@ -83,7 +83,7 @@ Public Class QtxiaoshouTests
         Assert.Equal("-100", Kj(f, "Label7").Text)
         Assert.Equal("1", Kj(f, "shuliang").Text)
         Huida("3")
-        f.Menu.MenuItems(4).PerformClick()
+        Anjian(f, Keys.F8)
         Maichu(f, "6902")
         Assert.Equal({"衬衫,-1,-100", "裤子,3,240"}, Piaohang())
     End Sub
@@ -100,6 +100,26 @@ Public Class QtxiaoshouTests
         Huiche(Kj(f, "TextBox1"))
         Assert.Equal("银卡", Kj(f, "Label17").Text)
         Assert.Empty(Duihua)
+    End Sub
+
+    <Fact>
+    Public Sub TheNextCustomerSeesTheCardPointsToo()
+        Huiyuan("K1", 900, "普通卡")
+        Huiyuan("K2", 1200, "银卡")
+        Kj(f, "TextBox1").Text = "K1"
+        Maichu(f, "6901")
+        Huida("1")
+        Dian(f, "Button1")
+        Dayin()
+        Sql("zhyof", "update ziliao set dayin='不打印'")
+        Kj(f, "TextBox1").Text = "K2"
+        Huiche(Kj(f, "TextBox1"))
+        Assert.True(Kj(f, "Label24").Visible)
+        Maichu(f, "6901")
+        Huida("1")
+        Dian(f, "Button1")
+        Assert.True(Kj(f, "Label23").Visible)
+        Assert.Equal("总积分：" & FormatNumber(1290, 2), Kj(f, "Label23").Text)
     End Sub
 
     <Fact>
@@ -158,7 +178,7 @@ Public Class QtxiaoshouTests
         Sheding("fangshi", "否")
         Maichu(f, "6902")
         Dian(f, "Button1")
-        Assert.Equal({"已打印,挂账", "已打印,银行卡", "已打印,现金"}, Sql("zhyof", "select zhuangtai,fangshi from xiaoshou").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "," & r(1)))
+        Assert.Equal({"已打印,挂账,客户甲", "已打印,银行卡,", "已打印,现金,"}, Sql("zhyof", "select zhuangtai,fangshi,kehu from xiaoshou").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "," & r(1) & "," & r(2)))
         Assert.Equal(3D, Zhi("zhyof", "select hao from danju"))
     End Sub
 
@@ -167,13 +187,19 @@ Public Class QtxiaoshouTests
         Sql("zhyof", "update ziliao set dayin='发票'")
         Maichu(f, "6901")
         Maichu(f, "6902")
-        Huida("1")
+        Kj(f, "TextBox1").Text = "K1"
+        Kj(f, "ComboBox1").Text = "客户甲"
+        Huida("4")
         Dian(f, "Button1")
-        Dim piao As String = Dayin()
+        Assert.Equal("", Kj(f, "TextBox1").Text)
+        Maichu(f, "6902")
+        Huida("5")
+        Dian(f, "Button1")
+        Dim piao As String = Dayin(2)
         Assert.Contains("大写:壹佰捌拾元整", piao)
         Assert.Matches("6902\s+裤子\s+L\s+件\s+1\s+80", piao)
         Assert.Contains("合计:180", piao)
-        Assert.Equal({"已打印,现金"}, Sql("zhyof", "select distinct zhuangtai,fangshi from xiaoshou").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "," & r(1)))
+        Assert.Equal({"已打印,挂账,客户甲", "已打印,现金+银行卡,"}, Sql("zhyof", "select distinct zhuangtai,fangshi,kehu from xiaoshou").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "," & r(1) & "," & r(2)))
     End Sub
 
     <Fact>
@@ -190,10 +216,15 @@ Public Class QtxiaoshouTests
 
     <Fact>
     Public Sub QuickCheckoutSettlesByCash()
+        Huiyuan("K1", 3500, "金卡")
+        Kj(f, "TextBox1").Text = "K1"
+        Huiche(Kj(f, "TextBox1"))
         Maichu(f, "6901")
         f.Menu.MenuItems(9).PerformClick()
-        Assert.Contains("总计：100", Dayin())
+        Assert.Contains("总计：85", Dayin())
         Assert.Equal("已打印,现金", String.Join(",", Sql("zhyof", "select zhuangtai,fangshi from xiaoshou").Rows(0).ItemArray))
+        Maichu(f, "6901")
+        Assert.Equal({"衬衫,1,100"}, Piaohang())
     End Sub
 
     <Fact>
@@ -202,7 +233,7 @@ Public Class QtxiaoshouTests
             r(0) = CDate(r(0)).ToString("yyyy-MM-dd HH:mm:ss")
             Sql("zhyof", "insert into xiaoshou(shijian,fangshi,money,zhiban,youhui) values (?,?,?,?,5)", r)
         Next
-        f.Menu.MenuItems(5).PerformClick()
+        Anjian(f, Keys.F6)
         Dim piao As String = Dayin()
         Assert.Contains("现金：" & FormatNumber(160, 2), piao)
         Assert.Contains("银行卡：80", piao)
@@ -219,7 +250,7 @@ Public Class QtxiaoshouTests
 
     <Fact>
     Public Sub CashCardWindowShowsTheBalance()
-        Sql("elbefen", "insert into huiyuanka values ('C1','','',0,0,350.5)")
+        Sql("zhyof", "insert into huiyuanka values ('C1','','',0,0,350.5)")
         Dim yue As String = ""
         Huida(New Action(Of Form)(Sub(w)
                                       Kj(w, "TextBox1").Text = "C1"

@@ -34,7 +34,7 @@ Public Class XiaoshouTests
         Kj(f, "bianhao").Text = "6902"
         Dim grid As DataGridView = Kj(f, "DataGridView2")
         Assert.Equal("条码,颜色,尺码", String.Join(",", grid.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText)))
-        Assert.Equal("6902", grid.Rows(0).Cells(0).Value)
+        Assert.Equal({"6902"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value))
     End Sub
 
     <Fact>
@@ -63,7 +63,7 @@ Public Class XiaoshouTests
         Huida("66")
         f.Menu.MenuItems(3).PerformClick()
         Chazhao(f, "衬衫")
-        Assert.Equal({"衬衫,1,66"}, Xiaoshouhang("xiangmu,shuliang,yingshou"))
+        Assert.Equal({"衬衫,1,66,品牌甲"}, Xiaoshouhang("xiangmu,shuliang,yingshou,pinpai"))
         Assert.Equal(9D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6901'"))
     End Sub
 
@@ -108,16 +108,13 @@ Public Class XiaoshouTests
         Huida("0")
         Dian(f, "Button1")
         Assert.Equal({"未打印"}, Xiaoshouhang("zhuangtai"))
-        Sql("zhyof", "update ziliao set dayin='小票打印机'")
         Kj(f, "ComboBox1").Text = "客户乙"
         Huida("4")
         Dian(f, "Button1")
-        Dayin()
         Sheding("fangshi", "否")
-        Sql("zhyof", "update ziliao set dayin='不打印'")
         Maichu(f, "6901")
         Dian(f, "Button1")
-        Assert.Equal({"已打印,挂账,客户乙", "已打印,现金,01"}, Xiaoshouhang("zhuangtai,fangshi,kehu"))
+        Assert.Equal({"已打印,挂账,客户乙", "已打印,现金,"}, Xiaoshouhang("zhuangtai,fangshi,kehu"))
         Assert.Equal("0", Kj(f, "Label7").Text)
     End Sub
 
@@ -126,12 +123,16 @@ Public Class XiaoshouTests
         Sql("zhyof", "update ziliao set dayin='发票'")
         Maichu(f, "6901")
         Maichu(f, "6901")
-        Huida("1")
+        Kj(f, "ComboBox1").Text = "客户乙"
+        Huida("4")
         Dian(f, "Button1")
-        Dim piao As String = Dayin()
+        Maichu(f, "6902")
+        Huida("5")
+        Dian(f, "Button1")
+        Dim piao As String = Dayin(2)
         Assert.Contains("大写:贰佰元整", piao)
         Assert.Contains("合计:200", piao)
-        Assert.Equal({"已打印,现金", "已打印,现金"}, Xiaoshouhang("zhuangtai,fangshi"))
+        Assert.Equal({"已打印,挂账,客户乙", "已打印,挂账,客户乙", "已打印,现金+银行卡,"}, Xiaoshouhang("zhuangtai,fangshi,kehu"))
     End Sub
 
     <Fact>
