@@ -258,7 +258,7 @@ Public Class dkucun
                 zong = zong + dr3(0) * dr3(1)
             End While
             dr3.Close()
-            objDataAdapter2.SelectCommand.CommandText = "select distinct COUNT(bianhao) from kucun where cangku=?"
+            objDataAdapter2.SelectCommand.CommandText = "select count(*) from (select distinct bianhao from kucun where cangku=?)"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
             i = dr(0)
@@ -340,7 +340,11 @@ Public Class dkucun
             dr2.Read()
             rr = dr2(0)
             dr2.Close()
-            Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+            If Trim(username) = "001" Then
+                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+            Else
+                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+            End If
             objConn.Close()
             objConn.Dispose()
         Catch ex As Exception
@@ -384,7 +388,7 @@ Public Class dkucun
         objconn.Open()
         objcommand = New OleDbCommand
         objcommand.Connection = objconn
-        objcommand.Parameters.Add("@cang", SqlDbType.NChar).Value = ""
+        objcommand.Parameters.Add("@cang", SqlDbType.NChar).Value = Me.TextBox3.Text
         e.Graphics.DrawString("库存报表 ", printfont, System.Drawing.Brushes.Black, xpos + 300, 40)
         e.Graphics.DrawString("页号  " & pagenum, printfont, System.Drawing.Brushes.Black, xpos + 600, 40)
 
@@ -751,9 +755,9 @@ Public Class dkucun
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr, kucun As Decimal
             If Me.TextBox7.Text = "" Then
-                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where yanse=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where yanse=? and cangku=?"
             Else
-                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where yanse=? and bianhao=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where yanse=? and bianhao=? and cangku=?"
             End If
 
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
@@ -761,9 +765,9 @@ Public Class dkucun
             zz = dr(0)
             dr.Close()
             If Me.TextBox7.Text = "" Then
-                objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where yanse=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where yanse=? and cangku=?"
             Else
-                objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where yanse=? and bianhao=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where yanse=? and bianhao=? and cangku=?"
             End If
 
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
@@ -772,9 +776,9 @@ Public Class dkucun
             dr1.Close()
 
             If Me.TextBox7.Text = "" Then
-                objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where yanse=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where yanse=? and cangku=?"
             Else
-                objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where yanse=? and bianhao=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where yanse=? and bianhao=? and cangku=?"
             End If
 
             Dim dr2 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
@@ -782,7 +786,11 @@ Public Class dkucun
             kucun = dr2(0)
             dr2.Close()
             Me.Label6.Text = FormatNumber(kucun, 1)
-            Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+            If Trim(dl.name()) = "001" Then
+                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+            Else
+                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+            End If
             Me.Label6.Text = FormatNumber(kucun, 1)
 
             objConn.Close()
@@ -823,9 +831,9 @@ Public Class dkucun
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr, kucun As Decimal
             If Me.TextBox7.Text = "" Then
-                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where guige=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where guige=? and cangku=?"
             Else
-                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where guige=? and bianhao=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where guige=? and bianhao=? and cangku=?"
             End If
 
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
@@ -833,9 +841,9 @@ Public Class dkucun
             zz = dr(0)
             dr.Close()
             If Me.TextBox7.Text = "" Then
-                objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where guige=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where guige=? and cangku=?"
             Else
-                objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where guige=? and bianhao=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where guige=? and bianhao=? and cangku=?"
             End If
 
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
@@ -844,9 +852,9 @@ Public Class dkucun
             dr1.Close()
 
             If Me.TextBox7.Text = "" Then
-                objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where guige=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where guige=? and cangku=?"
             Else
-                objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where guige=? and bianhao=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where guige=? and bianhao=? and cangku=?"
             End If
 
 
@@ -855,7 +863,11 @@ Public Class dkucun
             kucun = dr2(0)
             dr2.Close()
             Me.Label6.Text = FormatNumber(kucun, 1)
-            Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+            If Trim(dl.name()) = "001" Then
+                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+            Else
+                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+            End If
             Me.Label6.Text = FormatNumber(kucun, 1)
 
             objConn.Close()
@@ -909,7 +921,11 @@ Public Class dkucun
             dr2.Close()
             ' Two decimals plus the unit: 12 shows as "12.00件".
             Me.Label6.Text = FormatNumber(h, 2) & "件"
-            Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+            If Trim(username) = "001" Then
+                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+            Else
+                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+            End If
             objConn.Close()
             objConn.Dispose()
         Catch ex As Exception
@@ -924,13 +940,13 @@ Public Class dkucun
     End Sub
 
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
-        Me.ComboBox2.Text = Trim(Me.ComboBox2.SelectedText)
+        Me.ComboBox2.Text = Trim(Me.ComboBox2.Text)
         Me.TextBox7.Focus()
     End Sub
 
 
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
-        Me.ComboBox3.Text = Trim(Me.ComboBox3.SelectedText)
+        Me.ComboBox3.Text = Trim(Me.ComboBox3.Text)
         Me.TextBox7.Focus()
     End Sub
 

@@ -29,6 +29,13 @@ Public Class DkucunTests
         Assert.Equal(" 售价金额：" & FormatNumber(1720, 2), Kj(f, "Label2").Text)
         Dian(f, "Button5")
         Assert.DoesNotContain("成本价", Lie(Kj(f, "DataGrid1")))
+        Kj(f, "TextBox2").Text = "衬衫"
+        Kj(f, "ComboBox2").Text = "红"
+        Kj(f, "ComboBox3").Text = "L"
+        For Each anniu As String In {"Button8", "Button9", "Button2", "Button6"}
+            Dian(f, anniu)
+            Assert.StartsWith(" 售价金额：", Kj(f, "Label2").Text)
+        Next
     End Sub
 
     <Fact>
@@ -54,10 +61,14 @@ Public Class DkucunTests
         Dian(f, "Button8")
         Assert.Equal({"B6901,衬衫,10,500,1000", "B6902,裤子,4,200,320", "B7,外套,2,120,400"}, Hang(Kj(f, "DataGrid1")))
         Assert.Equal("品种：" & FormatNumber(2, 2), Kj(f, "Label4").Text)
+        Sql("zhyof", "insert into kucun values ('B6901','6903','衬衫','件','M','红','上衣','品牌甲','供货商甲','01',1,50,50,100,100,90)")
+        Dian(f, "Button5")
+        Assert.Equal("款式数量" & FormatNumber(2, 1), Kj(f, "Label4").Text)
     End Sub
 
     <Fact>
     Public Sub QueriesByEachFilter()
+        Sql("zhyof", "insert into kucun values ('B8','8','夹克','件','L','红','外套','品牌乙','供货商乙','02',2,60,120,200,400,150)")
         Dim f As dkucun = Dakai(Of dkucun)()
         Dim grid As Object = Kj(f, "DataGrid1")
         For Each chaxun As String() In {({"ComboBox1", "裤装", "Button10", "裤子"}), ({"ComboBox4", "品牌甲", "Button12", "衬衫,裤子"}), ({"TextBox2", "衬衫", "Button9", "衬衫"}), ({"ComboBox5", "供货商甲", "Button3", "衬衫,裤子"})}
