@@ -129,7 +129,7 @@ Public Class caigoubaobiao
             ' OLE DB binds parameters by position, not by name, so this first parameter fills the
             ' only "?" in the query. The text of a parameter name has no effect on which
             ' placeholder it fills.
-            ca.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = hao
+            ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = hao
             ca.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
             ca.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jiezhi
             ca.Fill(datagd, "caigou")
@@ -241,7 +241,7 @@ Public Class caigoubaobiao
             ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and leibie=?"
             ' The text typed into the box is used, so a value not in the list is still queried and
             ' may match nothing.
-            ca.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = ComboBox1.Text
+            ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox1.Text
             ca.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
             ca.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jiezhi
             ca.Fill(datagd, "caigou")
@@ -302,10 +302,10 @@ Public Class caigoubaobiao
         pxiaoshi = DateTimePicker2.Value.ToString
         Dim cday1 As Date = New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
         Dim cday2 As Date = New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
-        cmd.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
-        cmd.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = cday1
-        cmd.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = cday2
-        cmd.Parameters.Add("@cang", SqlDbType.NVarChar).Value = TextBox6.Text
+        cmd.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
+        cmd.Parameters.Add("@day", OleDbType.Date).Value = cday1
+        cmd.Parameters.Add("@jd", OleDbType.Date).Value = cday2
+        cmd.Parameters.Add("@cang", OleDbType.VarWChar).Value = TextBox6.Text
         e.Graphics.DrawString(pmon, yourFont, Brushes.Black, marginLeft + 50, 20)
         e.Graphics.DrawString("采购报表 ", yourFont, Brushes.Black, marginLeft + 300, 20)
         e.Graphics.DrawString("时间：" & pxiaoshi, yourFont, Brushes.Black, marginLeft + 480, 20)
@@ -487,7 +487,7 @@ Public Class caigoubaobiao
             cday2 = jiezhi
 
             ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 尺码,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and guige=?"
-            ca.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = ComboBox2.Text
+            ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox2.Text
             ca.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
             ca.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jiezhi
             ca.Fill(datagd, "caigou")
@@ -547,7 +547,7 @@ Public Class caigoubaobiao
             cday1 = day
             cday2 = jiezhi
             ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and yanse=?"
-            ca.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = ComboBox3.Text
+            ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox3.Text
             ca.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
             ca.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jiezhi
             ca.Fill(datagd, "caigou")

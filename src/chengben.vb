@@ -167,9 +167,9 @@ Public Class chengben
                                DateTimePicker1.Value.Day, 0, 0, 1)
             Dim dayend As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, _
                                 DateTimePicker2.Value.Day, 23, 59, 59)
-            sqlda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = dayone
-            sqlda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = dayend
-            sqlda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            sqlda.SelectCommand.Parameters.Add("@day", OleDb.OleDbType.Date).Value = dayone
+            sqlda.SelectCommand.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = dayend
+            sqlda.SelectCommand.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
 
             Dim gh As String
             ' The % on both sides makes this a contains match: "A12" becomes '%A12%'. An empty box
@@ -306,7 +306,7 @@ Public Class chengben
                                DateTimePicker1.Value.Day, 0, 0, 1)
             Dim dayend As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, _
                                 DateTimePicker2.Value.Day, 23, 59, 59)
-            sqlda.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = cangku.Text
+            sqlda.SelectCommand.Parameters.Add("@ck", OleDb.OleDbType.VarWChar).Value = cangku.Text
 
 
             Dim do1, do2 As String
@@ -560,9 +560,9 @@ Public Class chengben
             ' OleDb binds parameters by position, not by name. @day and @jd must stay the first
             ' two added, because they fill the two placeholders in the order they appear in the
             ' SQL. @zhuang is a third value with no placeholder of its own.
-            sqlda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = pp1
-            sqlda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = pp2
-            sqlda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            sqlda.SelectCommand.Parameters.Add("@day", OleDb.OleDbType.Date).Value = pp1
+            sqlda.SelectCommand.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = pp2
+            sqlda.SelectCommand.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
 
             ' The start uses > here rather than >=, so a sale stamped exactly at the 00:00:01
             ' start is left out, unlike in the button queries.
@@ -659,9 +659,9 @@ Public Class chengben
         Dim dayend As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, _
                              DateTimePicker2.Value.Day, 23, 59, 59)
 
-        cmm.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
-        cmm.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = dayone
-        cmm.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = dayend
+        cmm.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
+        cmm.Parameters.Add("@day", OleDb.OleDbType.Date).Value = dayone
+        cmm.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = dayend
 
 
         e.Graphics.DrawString("销售报表 时间：" + pxiaoshi, printFont, Brushes.Black, xleft + 300, 20)
@@ -1134,11 +1134,11 @@ Public Class chengben
             d2 = New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, _
                                  DateTimePicker2.Value.Day, 23, 59, 59)
 
-            sqlda.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = cangku.Text
-            sqlda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = d1
-            sqlda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = d2
-            sqlda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
-            sqlda.SelectCommand.Parameters.Add("@shuiwu", SqlDbType.Int).Value = 1
+            sqlda.SelectCommand.Parameters.Add("@ck", OleDb.OleDbType.VarWChar).Value = cangku.Text
+            sqlda.SelectCommand.Parameters.Add("@day", OleDb.OleDbType.Date).Value = d1
+            sqlda.SelectCommand.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = d2
+            sqlda.SelectCommand.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
+            sqlda.SelectCommand.Parameters.Add("@shuiwu", OleDb.OleDbType.Integer).Value = 1
 
             malin = d1.ToString
 
@@ -1241,11 +1241,11 @@ Public Class chengben
                                  DateTimePicker1.Value.Day, 0, 0, 1)
             Dim dayend As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, _
                                 DateTimePicker2.Value.Day, 23, 59, 59)
-            sqlda.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = cangku.Text
-            sqlda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = dayone
-            sqlda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = dayend
-            sqlda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
-            sqlda.SelectCommand.Parameters.Add("@shuiwu", SqlDbType.Int).Value = 1
+            sqlda.SelectCommand.Parameters.Add("@ck", OleDb.OleDbType.VarWChar).Value = cangku.Text
+            sqlda.SelectCommand.Parameters.Add("@day", OleDb.OleDbType.Date).Value = dayone
+            sqlda.SelectCommand.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = dayend
+            sqlda.SelectCommand.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
+            sqlda.SelectCommand.Parameters.Add("@shuiwu", OleDb.OleDbType.Integer).Value = 1
 
 
             ' AVG(danjia) is a plain mean of the row prices, not weighted by quantity. Prices of
@@ -1367,11 +1367,11 @@ Public Class chengben
                                DateTimePicker1.Value.Day, 0, 0, 1)
             Dim dayend As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, _
                                 DateTimePicker2.Value.Day, 23, 59, 59)
-            sqlda.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = cangku.Text
-            sqlda.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = ComboBox2.Text
-            sqlda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = dayone
-            sqlda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = dayend
-            sqlda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            sqlda.SelectCommand.Parameters.Add("@ck", OleDb.OleDbType.VarWChar).Value = cangku.Text
+            sqlda.SelectCommand.Parameters.Add("@gh", OleDb.OleDbType.VarWChar).Value = ComboBox2.Text
+            sqlda.SelectCommand.Parameters.Add("@day", OleDb.OleDbType.Date).Value = dayone
+            sqlda.SelectCommand.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = dayend
+            sqlda.SelectCommand.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
 
             If Trim(onm) <> "001" Then
 
@@ -1511,11 +1511,11 @@ Public Class chengben
                                 DateTimePicker1.Value.Day, 0, 0, 1)
             Dim dayend As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, _
                                 DateTimePicker2.Value.Day, 23, 59, 59)
-            sqlda.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = cangku.Text
-            sqlda.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = ComboBox2.Text
-            sqlda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = dayone
-            sqlda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = dayend
-            sqlda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            sqlda.SelectCommand.Parameters.Add("@ck", OleDb.OleDbType.VarWChar).Value = cangku.Text
+            sqlda.SelectCommand.Parameters.Add("@gh", OleDb.OleDbType.VarWChar).Value = ComboBox2.Text
+            sqlda.SelectCommand.Parameters.Add("@day", OleDb.OleDbType.Date).Value = dayone
+            sqlda.SelectCommand.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = dayend
+            sqlda.SelectCommand.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
 
 
             If Trim(onm) <> "001" Then
@@ -1787,9 +1787,9 @@ Public Class chengben
                                DateTimePicker1.Value.Day, 0, 0, 1)
             Dim dayend As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, _
                                 DateTimePicker2.Value.Day, 23, 59, 59)
-            sqlda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = dayone
-            sqlda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = dayend
-            sqlda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            sqlda.SelectCommand.Parameters.Add("@day", OleDb.OleDbType.Date).Value = dayone
+            sqlda.SelectCommand.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = dayend
+            sqlda.SelectCommand.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
             If Trim(onm) <> "001" Then
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
                         dayone & "# and shijian<=#" & dayend & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"

@@ -120,7 +120,7 @@ Public Class dcaigoubaobiao
             da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
             ' The third placeholder must stay last, because the sum queries below reuse all three
             ' parameters in this order.
-            da.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = bianhao
+            da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = bianhao
             da.Fill(ds, "caigou")
             Me.DataGrid1.DataSource = ds
             Me.DataGrid1.SetDataBinding(ds, "caigou")
@@ -226,7 +226,7 @@ Public Class dcaigoubaobiao
             da.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=? and shijian<=? and leibie=?"
             da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
             da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
-            da.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = ComboBox1.Text
+            da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox1.Text
             da.Fill(ds, "caigou")
             Me.DataGrid1.DataSource = ds
             Me.DataGrid1.SetDataBinding(ds, "caigou")
@@ -294,10 +294,10 @@ Public Class dcaigoubaobiao
         Dim day, jz As DateTime
         day = New Date(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
         jz = New Date(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
-        cmd.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
-        cmd.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = day
-        cmd.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = jz
-        cmd.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Me.TextBox6.Text
+        cmd.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
+        cmd.Parameters.Add("@day", OleDbType.Date).Value = day
+        cmd.Parameters.Add("@jd", OleDbType.Date).Value = jz
+        cmd.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox6.Text
         e.Graphics.DrawString(pmon, myFont1, System.Drawing.Brushes.Black, myLeft + 50, 20)
         e.Graphics.DrawString("采购报表 ", myFont1, System.Drawing.Brushes.Black, myLeft + 300, 20)
         e.Graphics.DrawString("时间：" + pxiaoshi, myFont1, System.Drawing.Brushes.Black, myLeft + 480, 20)
@@ -489,7 +489,7 @@ Public Class dcaigoubaobiao
             da.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 尺码,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=? and shijian<=? and guige=?"
             da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
             da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
-            da.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = ComboBox2.Text
+            da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox2.Text
             da.Fill(ds, "caigou")
             Me.DataGrid1.DataSource = ds
             Me.DataGrid1.SetDataBinding(ds, "caigou")
@@ -543,7 +543,7 @@ Public Class dcaigoubaobiao
             da.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=? and shijian<=? and yanse=?"
             da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
             da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
-            da.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = ComboBox3.Text
+            da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox3.Text
             da.Fill(ds, "caigou")
             Me.DataGrid1.DataSource = ds
             Me.DataGrid1.SetDataBinding(ds, "caigou")

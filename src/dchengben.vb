@@ -158,9 +158,9 @@ Public Class dchengben
             ' it.
             ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
-            cmda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = ny
-            cmda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = nr
-            cmda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            cmda.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = ny
+            cmda.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = nr
+            cmda.SelectCommand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
             ' Through the Jet OLE DB provider LIKE uses % as its wildcard. So "A12" becomes
             ' '%A12%' and matches any huohao containing A12, while an empty box gives '%%' and
             ' matches every non-Null huohao. Trim runs before the quotes are doubled.
@@ -259,7 +259,7 @@ Public Class dchengben
             name = b.name
             nys = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nrs = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
-            cmda.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = Me.cangku.Text
+            cmda.SelectCommand.Parameters.Add("@ck", OleDbType.VarWChar).Value = Me.cangku.Text
 
             ys = nys.ToString
             ss = nrs.ToString
@@ -447,9 +447,9 @@ Public Class dchengben
             Dim ny, nr As Date
             ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
-            cmda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = ny
-            cmda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = nr
-            cmda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            cmda.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = ny
+            cmda.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = nr
+            cmda.SelectCommand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
 
             ' This text uses parameters, and the Jet OLE DB provider binds them by position, not
             ' by name. So @day and @jd must stay the first two added, in the order they appear
@@ -542,9 +542,9 @@ Public Class dchengben
         ns = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
         nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
 
-        cmmand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
-        cmmand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = ns
-        cmmand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = nr
+        cmmand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
+        cmmand.Parameters.Add("@day", OleDbType.Date).Value = ns
+        cmmand.Parameters.Add("@jd", OleDbType.Date).Value = nr
 
         e.Graphics.DrawString("销售报表 时间：" & pxiaoshi, font, Brushes.Black, lefta + 300, 20)
         e.Graphics.DrawString("总金额： " & pmon, font, Brushes.Black, lefta + 50, 20)
@@ -904,11 +904,11 @@ Public Class dchengben
         ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
         nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
 
-        cmd1.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = Me.cangku.Text
-        cmd1.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = ny
-        cmd1.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = nr
-        cmd1.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
-        cmd1.SelectCommand.Parameters.Add("@shuiwu", SqlDbType.Int).Value = 1
+        cmd1.SelectCommand.Parameters.Add("@ck", OleDbType.VarWChar).Value = Me.cangku.Text
+        cmd1.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = ny
+        cmd1.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = nr
+        cmd1.SelectCommand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
+        cmd1.SelectCommand.Parameters.Add("@shuiwu", OleDbType.Integer).Value = 1
         eoa = ny.ToString
         zhu = nr.ToString
 
@@ -997,11 +997,11 @@ Public Class dchengben
             Dim ny, nr As Date
             ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
-            cmd1.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = Me.cangku.Text
-            cmd1.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = ny
-            cmd1.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = nr
-            cmd1.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
-            cmd1.SelectCommand.Parameters.Add("@shuiwu", SqlDbType.Int).Value = 1
+            cmd1.SelectCommand.Parameters.Add("@ck", OleDbType.VarWChar).Value = Me.cangku.Text
+            cmd1.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = ny
+            cmd1.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = nr
+            cmd1.SelectCommand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
+            cmd1.SelectCommand.Parameters.Add("@shuiwu", OleDbType.Integer).Value = 1
 
             ' One row per xiangmu and danwei pair. AVG(danjia) is the plain mean of row prices,
             ' not weighted by quantity. A row at 100 with 1 piece and a row at 80 with 3 pieces
@@ -1092,11 +1092,11 @@ Public Class dchengben
             Dim ny, nr As Date
             ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
-            cmda.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = Me.cangku.Text
-            cmda.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = Me.ComboBox2.Text
-            cmda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = ny
-            cmda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = nr
-            cmda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            cmda.SelectCommand.Parameters.Add("@ck", OleDbType.VarWChar).Value = Me.cangku.Text
+            cmda.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = Me.ComboBox2.Text
+            cmda.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = ny
+            cmda.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = nr
+            cmda.SelectCommand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
             If Trim(name) <> "001" Then
                 ' TextBox8 is tested without Trim, so a box holding only spaces takes the
                 ' exact-haoma branch.
@@ -1205,11 +1205,11 @@ Public Class dchengben
             Dim ny, nr As Date
             ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
-            cmda.SelectCommand.Parameters.Add("@ck", SqlDbType.NVarChar).Value = Me.cangku.Text
-            cmda.SelectCommand.Parameters.Add("@gh", SqlDbType.NVarChar).Value = Me.ComboBox2.Text
-            cmda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = ny
-            cmda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = nr
-            cmda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            cmda.SelectCommand.Parameters.Add("@ck", OleDbType.VarWChar).Value = Me.cangku.Text
+            cmda.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = Me.ComboBox2.Text
+            cmda.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = ny
+            cmda.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = nr
+            cmda.SelectCommand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
             If Trim(name) <> "001" Then
                 If TextBox8.Text = "" Then
                     cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
@@ -1422,9 +1422,9 @@ Public Class dchengben
             Dim ny, nr As Date
             ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
-            cmda.SelectCommand.Parameters.Add("@day", SqlDbType.SmallDateTime).Value = ny
-            cmda.SelectCommand.Parameters.Add("@jd", SqlDbType.SmallDateTime).Value = nr
-            cmda.SelectCommand.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
+            cmda.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = ny
+            cmda.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = nr
+            cmda.SelectCommand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
             If Trim(name) <> "001" Then
                 cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
 

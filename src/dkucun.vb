@@ -94,7 +94,7 @@ Public Class dkucun
                 objDataAdapter.SelectCommand = New OleDbCommand
                 objDataAdapter.SelectCommand.Connection = objConn
                 ' Load always reads cangku "01", the same value TextBox3 holds read-only.
-                objDataAdapter.SelectCommand.Parameters.Add("@cang", SqlDbType.NVarChar).Value = "01"
+                objDataAdapter.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = "01"
 
                 username = dl.name()
                 ' Only the "001" name gets the cost price and cost amount columns. Other users get
@@ -237,7 +237,7 @@ Public Class dkucun
             objDataAdapter2.SelectCommand.Connection = objConn
             ' This single value serves every query in this handler, each of which has exactly one
             ' ? for cangku.
-            objDataAdapter2.SelectCommand.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Me.TextBox3.Text
+            objDataAdapter2.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox3.Text
             Dim objDs As DataSet
             Dim username As String
             username = dl.name()
@@ -388,7 +388,7 @@ Public Class dkucun
         objconn.Open()
         objcommand = New OleDbCommand
         objcommand.Connection = objconn
-        objcommand.Parameters.Add("@cang", SqlDbType.NChar).Value = Me.TextBox3.Text
+        objcommand.Parameters.Add("@cang", OleDbType.WChar).Value = Me.TextBox3.Text
         e.Graphics.DrawString("库存报表 ", printfont, System.Drawing.Brushes.Black, xpos + 300, 40)
         e.Graphics.DrawString("页号  " & pagenum, printfont, System.Drawing.Brushes.Black, xpos + 600, 40)
 
@@ -453,7 +453,7 @@ Public Class dkucun
             objDataAdapter2 = New OleDbDataAdapter
             objDataAdapter2.SelectCommand = New OleDbCommand
             objDataAdapter2.SelectCommand.Connection = objConn
-            objDataAdapter2.SelectCommand.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Me.TextBox3.Text
+            objDataAdapter2.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox3.Text
             ' OLE DB ignores parameter names and fills each ? by position. The category value is
             ' inserted ahead of the cangku value to match "leibie=? and cangku=?". Moving either
             ' one, or adding a value between them, shifts every value into the wrong placeholder.
@@ -470,7 +470,7 @@ Public Class dkucun
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr As Decimal
-            objDataAdapter2.SelectCommand.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Me.TextBox3.Text
+            objDataAdapter2.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox3.Text
             objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where leibie=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
@@ -1013,7 +1013,7 @@ Public Class dkucun
             objDataAdapter2 = New OleDbDataAdapter
             objDataAdapter2.SelectCommand = New OleDbCommand
             objDataAdapter2.SelectCommand.Connection = objConn
-            objDataAdapter2.SelectCommand.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Me.TextBox3.Text
+            objDataAdapter2.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox3.Text
             ' Inserted at index 0 for the same positional reason, so the values run pinpai then
             ' cangku, as in "pinpai=? and cangku=?".
             objDataAdapter2.SelectCommand.Parameters.Insert(0, New OleDbParameter("@pinpai", ComboBox4.Text))
@@ -1029,7 +1029,7 @@ Public Class dkucun
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr As Decimal
-            objDataAdapter2.SelectCommand.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Me.TextBox3.Text
+            objDataAdapter2.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox3.Text
             objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where pinpai=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()

@@ -6,11 +6,11 @@ Public Class oldmoney
     ''' Returns the card's stored balance; on any error it shows the exception and returns 0.
     ''' </summary>
     Function oldmy(ByVal kh) As Decimal
+        Dim mycn As OleDb.OleDbConnection
         Try '获取系统余额
             Dim mycom As Integer '数字
             Dim mybuad As Integer '波特率
             Dim mycia As zhucebiao = New zhucebiao
-            Dim mycn As OleDb.OleDbConnection
             Dim mycm, mycm1 As OleDb.OleDbCommand
             Dim myread As OleDb.OleDbDataReader
             Dim mymoney As Decimal
@@ -30,6 +30,8 @@ Public Class oldmoney
             Return mymoney
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+        Finally
+            If mycn IsNot Nothing Then mycn.Close()
         End Try
     End Function
 

@@ -108,9 +108,9 @@ Partial Public Class qtxiaoshou
         Dim mycomd As New OleDbCommand
 
         mycomd.Connection = sqlconston
-        mycomd.Parameters.Add("@zh", SqlDbType.NVarChar).Value = "未打印"
-        mycomd.Parameters.Add("@qiant", SqlDbType.VarChar).Value = qtai
-        mycomd.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Label1.Text
+        mycomd.Parameters.Add("@zh", OleDbType.VarWChar).Value = "未打印"
+        mycomd.Parameters.Add("@qiant", OleDbType.VarChar).Value = qtai
+        mycomd.Parameters.Add("@cang", OleDbType.VarWChar).Value = Label1.Text
         ' The selection filters on status only, so every pending line in the table is printed.
         mycomd.CommandText = "select xiangmu,haoma,guige,danwei,shuliang,danjia,yingshou from xiaoshou where zhuangtai='" & zh & "'"
         Dim sdr As OleDbDataReader
@@ -260,6 +260,7 @@ Partial Public Class qtxiaoshou
 
         Dim mzhucebiao As New zhucebiao
         qtai = mzhucebiao.tai()
+        Dim sqlconston As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         Try
             ' Saves the total before cyingshou is reset to 0 further down.
             xianjinrj = cyingshou
@@ -271,7 +272,6 @@ Partial Public Class qtxiaoshou
             zhiban = mzhucebiao.name
             pzhidan = zhiban
             qtai = mzhucebiao.tai()
-            Dim sqlconston As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             '打开数据库
             sqlconston.Open()
 
@@ -281,13 +281,13 @@ Partial Public Class qtxiaoshou
             '执行查询
             Dim myzhiban As String
             myzhiban = mzhucebiao.name
-            mycomd.Parameters.Add("@zhiban", SqlDbType.NChar).Value = myzhiban
-            mycomd.Parameters.Add("@zh", SqlDbType.NVarChar).Value = "未打印"
-            mycomd.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Label1.Text
-            mycomd.Parameters.Add("@yij", SqlDbType.NVarChar).Value = "已打印"
-            mycomd.Parameters.Add("@cbshi", SqlDbType.SmallDateTime).Value = Now
-            mycomd.Parameters.Add("@shuiwu", SqlDbType.Int).Value = 1
-            mycomd.Parameters.Add("@qiant", SqlDbType.VarChar).Value = qtai
+            mycomd.Parameters.Add("@zhiban", OleDbType.WChar).Value = myzhiban
+            mycomd.Parameters.Add("@zh", OleDbType.VarWChar).Value = "未打印"
+            mycomd.Parameters.Add("@cang", OleDbType.VarWChar).Value = Label1.Text
+            mycomd.Parameters.Add("@yij", OleDbType.VarWChar).Value = "已打印"
+            mycomd.Parameters.Add("@cbshi", OleDbType.Date).Value = Now
+            mycomd.Parameters.Add("@shuiwu", OleDbType.Integer).Value = 1
+            mycomd.Parameters.Add("@qiant", OleDbType.VarChar).Value = qtai
 
             mycomd.CommandText = "select danwei,dizhi,dianhua,dayin from ziliao"
             Dim sdr As OleDbDataReader
@@ -306,32 +306,32 @@ Partial Public Class qtxiaoshou
             Loop
             sdr.Close()
             '+++++++++++++++++++++++++++++++++++++++++++++++++
-            mycomd.Parameters.Add("@shuliang", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@cbm", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@kubian", SqlDbType.VarChar).Value = ""
-            mycomd.Parameters.Add("@cbxm", SqlDbType.NVarChar).Value = ""
+            mycomd.Parameters.Add("@shuliang", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@cbm", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@kubian", OleDbType.VarChar).Value = ""
+            mycomd.Parameters.Add("@cbxm", OleDbType.VarWChar).Value = ""
 
-            mycomd.Parameters.Add("@kum", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@cbjia", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@chenbenshu", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@kujinj", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@leibie", SqlDbType.NVarChar).Value = ""
-            mycomd.Parameters.Add("@huohao", SqlDbType.VarChar).Value = ""
-            mycomd.Parameters.Add("@yanse", SqlDbType.NVarChar).Value = ""
-            mycomd.Parameters.Add("@xmdw", SqlDbType.NChar).Value = ""
-            mycomd.Parameters.Add("@xsdj", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@cshu", SqlDbType.SmallMoney).Value = 0
-            mycomd.Parameters.Add("@cmon", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@xshu", SqlDbType.SmallMoney).Value = 0
-            mycomd.Parameters.Add("@xmon", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@gui", SqlDbType.VarChar).Value = ""
+            mycomd.Parameters.Add("@kum", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@cbjia", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@chenbenshu", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@kujinj", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@leibie", OleDbType.VarWChar).Value = ""
+            mycomd.Parameters.Add("@huohao", OleDbType.VarChar).Value = ""
+            mycomd.Parameters.Add("@yanse", OleDbType.VarWChar).Value = ""
+            mycomd.Parameters.Add("@xmdw", OleDbType.WChar).Value = ""
+            mycomd.Parameters.Add("@xsdj", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@cshu", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@cmon", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@xshu", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@xmon", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@gui", OleDbType.VarChar).Value = ""
 
 
-            mycomd.Parameters.Add("@kkh", SqlDbType.NVarChar).Value = guakehu
-            mycomd.Parameters.Add("@xian", SqlDbType.NChar).Value = "现金"
-            mycomd.Parameters.Add("@yin", SqlDbType.NChar).Value = "银行卡"
-            mycomd.Parameters.Add("@chu", SqlDbType.NChar).Value = "现金卡"
-            mycomd.Parameters.Add("@gua", SqlDbType.NChar).Value = "挂账"
+            mycomd.Parameters.Add("@kkh", OleDbType.VarWChar).Value = guakehu
+            mycomd.Parameters.Add("@xian", OleDbType.WChar).Value = "现金"
+            mycomd.Parameters.Add("@yin", OleDbType.WChar).Value = "银行卡"
+            mycomd.Parameters.Add("@chu", OleDbType.WChar).Value = "现金卡"
+            mycomd.Parameters.Add("@gua", OleDbType.WChar).Value = "挂账"
 
             Dim hky, hyn As Integer
             '年月代码
@@ -343,12 +343,12 @@ Partial Public Class qtxiaoshou
                 hky = Now.Month - 1
             End If
             '结算载入======
-            mycomd.Parameters.Add("@yumy", SqlDbType.Money).Value = 0
-            mycomd.Parameters.Add("@yusl", SqlDbType.SmallMoney).Value = 0
-            mycomd.Parameters.Add("@hky", SqlDbType.Int).Value = hky
-            mycomd.Parameters.Add("@hyn", SqlDbType.Int).Value = hyn
-            mycomd.Parameters.Add("@hkh", SqlDbType.Int).Value = Now.Month
-            mycomd.Parameters.Add("@hyear", SqlDbType.Int).Value = Now.Year
+            mycomd.Parameters.Add("@yumy", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@yusl", OleDbType.Currency).Value = 0
+            mycomd.Parameters.Add("@hky", OleDbType.Integer).Value = hky
+            mycomd.Parameters.Add("@hyn", OleDbType.Integer).Value = hyn
+            mycomd.Parameters.Add("@hkh", OleDbType.Integer).Value = Now.Month
+            mycomd.Parameters.Add("@hyear", OleDbType.Integer).Value = Now.Year
             Dim hao As Integer
             mycomd.CommandText = "select hao from danju"
             Dim sdr1 As OleDbDataReader
@@ -383,7 +383,7 @@ Partial Public Class qtxiaoshou
             ' example, hao 41 on the 5th of March gives "NO." & year & "0305042". The counter
             ' never restarts by day, so its digits simply grow.
             danjuh = "NO." & Now.Year & mpan & rpan & "0" & hao + 1
-            mycomd.Parameters.Add("@newd", SqlDbType.BigInt).Value = hao + 1
+            mycomd.Parameters.Add("@newd", OleDbType.BigInt).Value = hao + 1
             Dim phao As Integer
             phao = hao + 1
             ' The new counter is saved before anything prints, so a failure further on still uses
@@ -408,9 +408,9 @@ Partial Public Class qtxiaoshou
             Dim lsshi As Decimal
 
             Dim dsls As New DataSet
-            mycomd.Parameters.Add("@zt", SqlDbType.NVarChar).Value = "未打印"
+            mycomd.Parameters.Add("@zt", OleDbType.VarWChar).Value = "未打印"
             qtai = mzhucebiao.tai()
-            mycomd.Parameters.Add("@yijj", SqlDbType.NVarChar).Value = "已打印"
+            mycomd.Parameters.Add("@yijj", OleDbType.VarWChar).Value = "已打印"
             '更新大写结算RECEIPT
             If CDec(Label7.Text) < 0 Then
                 lsshi = 0 - CDec(Label7.Text)
@@ -589,6 +589,7 @@ Partial Public Class qtxiaoshou
         Catch ex As Exception
             ' Any failure is only shown. Counter and status updates already run are not undone.
             MessageBox.Show(ex.ToString())
+            sqlconston.Close()
         End Try
     End Sub
 

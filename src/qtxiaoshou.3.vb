@@ -21,9 +21,10 @@ Partial Public Class qtxiaoshou
         title = "输入提示框！"    ' 设置标题。 
         defaults = ""    ' 设置缺省值。
         ' 显示信息、标题和缺省值。
-        x = InputBox(prompt, title, defaults, 300, 100)
-        ' x is an Integer, so the InputBox text is converted here. Cancel or an empty entry gives
-        ' "", which cannot convert and throws.
+        nmyinfo = InputBox(prompt, title, defaults, 300, 100)
+        ' Cancel, an empty entry or text that is not a number leaves the quantity as it is.
+        If Not IsNumeric(nmyinfo) Then Exit Sub
+        x = nmyinfo
         shuliang.Text = x
         bianhao.Focus()
     End Sub
@@ -35,12 +36,11 @@ Partial Public Class qtxiaoshou
     ''' </summary>
     Private Sub MenuItem17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem17.Click
 
-
+        Dim cn As OleDbConnection
         Try
             Dim nmy3 As New zhucebiao
             Dim mrr As String = nmy3.str + "initial catalog = obdaria"
 
-            Dim cn As OleDbConnection
             cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
 
             cn.Open()
@@ -62,10 +62,10 @@ Partial Public Class qtxiaoshou
             mydater.Close()
 
             Dim nmy As String
-            sqlcmd.Parameters.Add("@kh", SqlDbType.Int).Value = Now.Day
-            sqlcmd.Parameters.Add("@noww", SqlDbType.SmallDateTime).Value = Now
-            sqlcmd.Parameters.Add("@yey", SqlDbType.Int).Value = Now.Year
-            sqlcmd.Parameters.Add("@mon", SqlDbType.Int).Value = Now.Month
+            sqlcmd.Parameters.Add("@kh", OleDbType.Integer).Value = Now.Day
+            sqlcmd.Parameters.Add("@noww", OleDbType.Date).Value = Now
+            sqlcmd.Parameters.Add("@yey", OleDbType.Integer).Value = Now.Year
+            sqlcmd.Parameters.Add("@mon", OleDbType.Integer).Value = Now.Month
 
             nmy = nmy3.name
 
@@ -75,13 +75,13 @@ Partial Public Class qtxiaoshou
             Dim tmon As String = Now.Month.ToString
 
 
-            sqlcmd.Parameters.Add("@zhi", SqlDbType.NChar).Value = nmy
-            sqlcmd.Parameters.Add("@zhuang", SqlDbType.NVarChar).Value = "已结帐"
-            sqlcmd.Parameters.Add("@shuiwu", SqlDbType.Int).Value = 1
-            sqlcmd.Parameters.Add("@xj", SqlDbType.NVarChar).Value = "现金"
+            sqlcmd.Parameters.Add("@zhi", OleDbType.WChar).Value = nmy
+            sqlcmd.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
+            sqlcmd.Parameters.Add("@shuiwu", OleDbType.Integer).Value = 1
+            sqlcmd.Parameters.Add("@xj", OleDbType.VarWChar).Value = "现金"
             Dim gs1 As String = "银行卡"
-            sqlcmd.Parameters.Add("@czk", SqlDbType.NVarChar).Value = "现金卡"
-            sqlcmd.Parameters.Add("@gz", SqlDbType.NVarChar).Value = "挂账"
+            sqlcmd.Parameters.Add("@czk", OleDbType.VarWChar).Value = "现金卡"
+            sqlcmd.Parameters.Add("@gz", OleDbType.VarWChar).Value = "挂账"
             Dim gs11 As String = "现金卡"
             Dim gs2 As String = "现金"
             Dim gs3 As String = "挂账"
@@ -153,7 +153,7 @@ Partial Public Class qtxiaoshou
             chuzhi = FormatNumber((dxianjc), 2)
 
 
-            sqlcmd.Parameters.Add("@shui", SqlDbType.Int).Value = 1
+            sqlcmd.Parameters.Add("@shui", OleDbType.Integer).Value = 1
             sqlcmd.CommandText = "select sum(money) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs3 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
             Dim mydater113 As OleDbDataReader
@@ -206,6 +206,7 @@ Partial Public Class qtxiaoshou
         Catch ex As Exception
             ' Any failure before this point skips the print entirely.
             MessageBox.Show(ex.ToString)
+            If cn IsNot Nothing Then cn.Close()
         End Try
 
 
@@ -224,12 +225,11 @@ Partial Public Class qtxiaoshou
         Dim iszhuce As Boolean
 
         ' Installs the serial-port control only when its marker file is missing from system32 and
-        ' present next to the program. File.Copy does not overwrite, so it throws if the OCX or
-        ' DEP already exists there.
+        ' present next to the program. An OCX or DEP already there is overwritten.
         If (System.IO.File.Exists(MSCOMM32DESC) = False) And (System.IO.File.Exists(MSCOMM32SRGstr) = True) Then
             File.Copy(MSCOMM32SRGstr, MSCOMM32DESC)
-            File.Copy(MSCOMM32str, MSCOMM32OCXdesstr)
-            File.Copy(MSCOMM32DEPstr, MSCOMM32DEPdesStr)
+            File.Copy(MSCOMM32str, MSCOMM32OCXdesstr, True)
+            File.Copy(MSCOMM32DEPstr, MSCOMM32DEPdesStr, True)
             System.Diagnostics.Process.Start("regsvr32", "/s mscomm32.ocx")
         End If
 
@@ -262,9 +262,16 @@ Partial Public Class qtxiaoshou
             ' The payment prompt appears only when zhucebiao.fangshi is "是". Otherwise the sale
             ' settles as cash (1).
             If Trim(dingz) = "是" Then
-                fangshi = InputBox(prompt, title, defaults, 300, 100)
+                nmyinfo = InputBox(prompt, title, defaults, 300, 100)
+                ' Cancel or text that is not a number counts as 0 退出.
+                If Not IsNumeric(nmyinfo) Then nmyinfo = "0"
+                fangshi = nmyinfo
             Else
                 fangshi = 1
+            End If
+            If fangshi = 0 Then
+                bianhao.Focus()
+                Exit Sub
             End If
 
             ' Code 4 (挂账) records the customer chosen in ComboBox1.
@@ -469,7 +476,9 @@ Partial Public Class qtxiaoshou
         title = "输入提示框！"    ' 设置标题。 
         defaults = ""    ' 设置缺省值。
         ' 显示信息、标题和缺省值。
-        x = InputBox(prompt, title, defaults, 300, 100)
+        nmyinfo = InputBox(prompt, title, defaults, 300, 100)
+        If Not IsNumeric(nmyinfo) Then Exit Sub
+        x = nmyinfo
         Label29.Text = x
         bianhao.Focus()
     End Sub
@@ -647,6 +656,7 @@ Partial Public Class qtxiaoshou
             Catch ex As Exception
                 ' Also reached when a field is NULL and cannot convert to String.
                 MessageBox.Show("卡数据错误")
+                If cn IsNot Nothing Then cn.Close()
                 TextBox1.Focus()
             End Try
         End If

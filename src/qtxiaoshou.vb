@@ -52,7 +52,7 @@ Partial Public Class qtxiaoshou
                 bianhao.Text = sptiaoma
                 Dim sk As New zhucebiao
                 qtai = sk.tai
-                Dim classty As Integer
+                Dim classty As Decimal
                 Dim geshu As String
                 Dim a As Integer
                 Dim c As String
@@ -68,6 +68,13 @@ Partial Public Class qtxiaoshou
                 ty.Read()
                 a = ty(0)
                 ty.Close()
+                If a = 0 Then
+                    MessageBox.Show("当前条码没有库存，请选择正确条码")
+                    conn.Close()
+                    sptiaoma = ""
+                    bianhao.Text = ""
+                    Exit Sub
+                End If
                 comm.Parameters.Clear()
                 Dim dahuan As OleDbDataAdapter
                 dahuan = New OleDbDataAdapter
@@ -105,9 +112,7 @@ Partial Public Class qtxiaoshou
                     Dim wmc As String
                     Dim tiaom As String
                     Dim zjmc16 As String
-                    ' If several kucun rows share the barcode, the last row's values win. If no
-                    ' row matches, dj, kudan and kushu keep the values from the previous scan,
-                    ' because they are form fields.
+                    ' If several kucun rows share the barcode, the last row's values win.
                     While bi.Read()
                         dj = bi(0)
                         kushu = bi(1)
@@ -129,7 +134,7 @@ Partial Public Class qtxiaoshou
                     Label4.Text = wzlsh
                     If danjia.Text = "" Then
                         danjia.Text = Math.Round(dj, 1)
-                        classty = Convert.ToInt32(dj)
+                        classty = Math.Round(dj, 1)
                     Else
                         classty = CStr(Math.Round(CType(danjia.Text, Decimal), 1))
                     End If
@@ -137,31 +142,27 @@ Partial Public Class qtxiaoshou
                     Dim jibie As String
                     jibie = sk.jibie
                     ' Card discounts apply only when sk.jibie is "是". The levels are 80, 85, 90
-                    ' and 95 percent of dj. For example, dj 199 on 金卡 gives 169.2 shown and 169 in
-                    ' classty.
+                    ' and 95 percent of dj. For example, dj 199 on 金卡 gives 169.2.
                     If Trim(jibie) = "是" Then
                         If (Trim(Label17.Text) = "白金卡") Then
                             danjia.Text = Math.Round(dj * 80 / 100, 1)
-                            classty = Convert.ToInt32(Math.Round(dj * 80 / 100, 1))
+                            classty = Math.Round(dj * 80 / 100, 1)
                         ElseIf (Trim(Label17.Text) = "金卡") Then
                             danjia.Text = Math.Round(dj * 85 / 100, 1)
-                            classty = Convert.ToInt32(Math.Round(dj * 85 / 100, 1))
+                            classty = Math.Round(dj * 85 / 100, 1)
                         ElseIf (Trim(Label17.Text) = "银卡") Then
                             danjia.Text = Math.Round(dj * 90 / 100, 1)
-                            classty = Convert.ToInt32(Math.Round(dj * 90 / 100, 1))
+                            classty = Math.Round(dj * 90 / 100, 1)
                         ElseIf (Trim(Label17.Text) = "普通卡") Then
                             danjia.Text = Math.Round(dj * 95 / 100, 1)
-                            classty = Convert.ToInt32(Math.Round(dj * 95 / 100, 1))
+                            classty = Math.Round(dj * 95 / 100, 1)
                         End If
                     End If
                     ' Label29 holds a whole-number percentage, which overrides the price above. For
                     ' example, 75 on dj 200 gives 150.
                     If (Trim(Label29.Text) <> "") Then
                         danjia.Text = Math.Round(dj * CType(Label29.Text, Integer) / 100, 2)
-                        ' classty is an Integer, so Convert.ToInt32 rounds to whole units, with
-                        ' halves going to the even number. For example, 79.5 becomes 80 and 78.5
-                        ' becomes 78. Every amount below is built from this whole-unit price.
-                        classty = Convert.ToInt32(Math.Round(dj * CType(Label29.Text, Integer) / 100, 2))
+                        classty = Math.Round(dj * CType(Label29.Text, Integer) / 100, 2)
                     End If
 
                     Dim zhixiao As String
@@ -249,9 +250,9 @@ Partial Public Class qtxiaoshou
                         ' quantities are rounded.
                         fafa = khhd - CType(shuliang.Text, Decimal)
                         Dim dfgjk As Decimal
-                        ' The remaining stock is valued at the charged price classty. For example,
-                        ' 10 in stock with 1 sold at 80 gives 720.
-                        dfgjk = (khhd - CType(shuliang.Text, Decimal)) * classty
+                        ' The remaining stock is valued at the list price shje. For example, 10 in
+                        ' stock at 100 with 1 sold gives 900.
+                        dfgjk = (khhd - CType(shuliang.Text, Decimal)) * shje
                         Dim jinjiakucun As Decimal
                         ' The remaining stock is also valued at cost shdj. For example, 9 left at
                         ' 50 gives 450.
@@ -279,9 +280,9 @@ Partial Public Class qtxiaoshou
                         comm.ExecuteNonQuery()
 
                         Dim ds As New DataSet
-                        dahuan.SelectCommand.Parameters.Add("@zt", SqlDbType.NChar).Value = ("未打印")
-                        dahuan.SelectCommand.Parameters.Add("@qiantai", SqlDbType.VarChar).Value = (qtai)
-                        dahuan.SelectCommand.Parameters.Add("@cang", SqlDbType.NChar).Value = (Trim(Label1.Text))
+                        dahuan.SelectCommand.Parameters.Add("@zt", OleDbType.WChar).Value = ("未打印")
+                        dahuan.SelectCommand.Parameters.Add("@qiantai", OleDbType.VarChar).Value = (qtai)
+                        dahuan.SelectCommand.Parameters.Add("@cang", OleDbType.WChar).Value = (Trim(Label1.Text))
                         ' The grid lists every row still marked 未打印. These are the lines that the
                         ' next receipt will print.
                         dahuan.SelectCommand.CommandText = "select haoma as 条码,xiangmu as 项目,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 单价,yingshou as 金额,huohao as 货号 from xiaoshou where zhuangtai='" & zhuangtai & "'"
@@ -301,6 +302,8 @@ Partial Public Class qtxiaoshou
                         bianhao.Text = ""
                         bianhao.Focus()
                     Catch ex As Exception
+                        MessageBox.Show(ex.ToString)
+                        sptiaoma = ""
                         bianhao.Text = ""
                         bianhao.Focus()
                         Exit Sub
@@ -375,8 +378,8 @@ Partial Public Class qtxiaoshou
         comm2.Connection = conn
         Dim zhuangtai As String
         zhuangtai = "未打印"
-        comm2.Parameters.Add("@qiant", SqlDbType.VarChar).Value = (qtai)
-        comm2.Parameters.Add("@cang", SqlDbType.NVarChar).Value = (Label1.Text)
+        comm2.Parameters.Add("@qiant", OleDbType.VarChar).Value = (qtai)
+        comm2.Parameters.Add("@cang", OleDbType.VarWChar).Value = (Label1.Text)
         ' Reads the same 未打印 rows shown in the grid, so the printed lines match the on-screen
         ' list.
         comm2.CommandText = "select xiangmu,shuliang,yingshou from xiaoshou where zhuangtai='" & zhuangtai & "'"
@@ -433,9 +436,9 @@ Partial Public Class qtxiaoshou
         comm3 = New OleDbCommand
         comm3.Connection = conn
 
-        comm3.Parameters.Add("@ztc", SqlDbType.NVarChar).Value = ("未打印")
-        comm3.Parameters.Add("@cangc", SqlDbType.NVarChar).Value = (Label1.Text)
-        comm3.Parameters.Add("@qiantc", SqlDbType.VarChar).Value = (qtai)
+        comm3.Parameters.Add("@ztc", OleDbType.VarWChar).Value = ("未打印")
+        comm3.Parameters.Add("@cangc", OleDbType.VarWChar).Value = (Label1.Text)
+        comm3.Parameters.Add("@qiantc", OleDbType.VarChar).Value = (qtai)
 
 
         ' Clearing the grid and the totals below resets the screen for the next customer once the

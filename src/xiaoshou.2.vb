@@ -98,6 +98,13 @@ Partial Public Class xiaoshou
                 tmp_rd.Read()
                 qq = CInt(tmp_rd.Item(0))
                 tmp_rd.Close()
+                If qq = 0 Then
+                    MessageBox.Show("当前条码没有库存，请选择正确条码")
+                    tmp_cn.Close()
+                    sptiaoma = ""
+                    bianhao.Text = ""
+                    Exit Sub
+                End If
 
                 Dim my_da_8 As New OleDbDataAdapter
                 my_da_8.SelectCommand = New OleDbCommand
@@ -134,9 +141,7 @@ Partial Public Class xiaoshou
                 Try
 
                     dr = tmp_cmd.ExecuteReader
-                    ' With several rows for one barcode, the last row's values win. With no row,
-                    ' nothing is assigned, and dj, kushu, kumoney and kudan keep their values from
-                    ' the previous scan.
+                    ' With several rows for one barcode, the last row's values win.
                     Do While dr.Read
                         ' A DBNull value makes this conversion throw, which lands in the catch
                         ' that clears the lookup fields.
@@ -161,15 +166,15 @@ Partial Public Class xiaoshou
                     Label3.Text = mstr11
 
 
-                    Dim t As Integer
+                    Dim t As Decimal
 
                     ' A price typed by the operator is kept; otherwise the looked-up price fills
                     ' the box.
                     If danjia.Text = "" Then
                         danjia.Text = System.Math.Round(dj, 1)
-                        t = System.Convert.ToInt32(dj)
+                        t = Math.Round(dj, 1)
                     Else
-                        t = CInt(CStr(Math.Round(CDec(danjia.Text), 1)))
+                        t = Math.Round(CDec(danjia.Text), 1)
                     End If
 
                     Dim tquan As String
@@ -181,17 +186,17 @@ Partial Public Class xiaoshou
                     If Trim(tquan) = "是" Then
                         If Trim(Label17.Text) = "白金卡" Then
                             danjia.Text = Math.Round(dj * 80 / 100, 1)
-                            t = System.Convert.ToInt32(Math.Round(dj * 80 / 100, 1))
+                            t = Math.Round(dj * 80 / 100, 1)
 
                         ElseIf Trim(Label17.Text) = "金卡" Then
                             danjia.Text = Math.Round(dj * 85 / 100, 1)
-                            t = System.Convert.ToInt32(Math.Round(dj * 85 / 100, 1))
+                            t = Math.Round(dj * 85 / 100, 1)
                         ElseIf Trim(Label17.Text) = "银卡" Then
                             danjia.Text = Math.Round(dj * 90 / 100, 1)
-                            t = System.Convert.ToInt32(Math.Round(dj * 90 / 100, 1))
+                            t = Math.Round(dj * 90 / 100, 1)
                         ElseIf Trim(Label17.Text) = "普通卡" Then
                             danjia.Text = Math.Round(dj * 95 / 100, 1)
-                            t = System.Convert.ToInt32(Math.Round(dj * 95 / 100, 1))
+                            t = Math.Round(dj * 95 / 100, 1)
                         End If
                     End If
                     ' Label29 holds a manual discount percentage. For example, dj 150 with 88
@@ -199,7 +204,7 @@ Partial Public Class xiaoshou
                     ' scan in the catch below.
                     If Trim(Label29.Text) <> "" Then
                         danjia.Text = Math.Round(dj * CInt(Label29.Text) / 100, 2)
-                        t = System.Convert.ToInt32(Math.Round(dj * CInt(Label29.Text) / 100, 2))
+                        t = Math.Round(dj * CInt(Label29.Text) / 100, 2)
                     End If
 
                     Dim jj As String
@@ -296,11 +301,11 @@ Partial Public Class xiaoshou
 
 
                         ' Remaining stock and its values. For example, 10 in stock with 2 sold
-                        ' leaves 8, costing 8 × 80 = 640 at danjia and 8 × 132 = 1056 at the sale
-                        ' price.
+                        ' leaves 8, costing 8 × 80 = 640 at danjia and 8 × 150 = 1200 at the list
+                        ' price shoujia.
                         r = System.Convert.ToInt32(r_v_5 - CDec(shuliang.Text))
                         Dim m_sj_1, m_kot_8 As Decimal
-                        m_sj_1 = (r_v_5 - CDec(shuliang.Text)) * t
+                        m_sj_1 = (r_v_5 - CDec(shuliang.Text)) * shoujia_0
                         m_kot_8 = (r_v_5 - CDec(shuliang.Text)) * r_v_11
                         ' The sale insert, this stock update and the movement log below run one
                         ' after another with no transaction. If a later step throws, the earlier
@@ -346,9 +351,9 @@ Partial Public Class xiaoshou
                         Dim mstr11_2 As DataSet
                         mstr11_2 = New DataSet
 
-                        my_da_8.SelectCommand.Parameters.Add("@zt", SqlDbType.NChar).Value = "未打印"
-                        my_da_8.SelectCommand.Parameters.Add("@qiantai", SqlDbType.VarChar).Value = qtai
-                        my_da_8.SelectCommand.Parameters.Add("@cang", SqlDbType.NChar).Value = Trim(Label1.Text)
+                        my_da_8.SelectCommand.Parameters.Add("@zt", OleDbType.WChar).Value = "未打印"
+                        my_da_8.SelectCommand.Parameters.Add("@qiantai", OleDbType.VarChar).Value = qtai
+                        my_da_8.SelectCommand.Parameters.Add("@cang", OleDbType.WChar).Value = Trim(Label1.Text)
 
                         ' Every row still marked 未打印 is shown, so the grid is the whole open
                         ' ticket, not just this scan.
@@ -373,6 +378,8 @@ Partial Public Class xiaoshou
                         bianhao.Focus()
 
                     Catch ex As Exception
+                        MessageBox.Show(ex.ToString)
+                        sptiaoma = ""
                         bianhao.Text = ""
                         bianhao.Focus()
                         Exit Sub
@@ -456,8 +463,8 @@ Partial Public Class xiaoshou
 
         ztmp = "未打印"
 
-        tmp_cmd.Parameters.Add("@qiant", SqlDbType.VarChar).Value = qtai
-        tmp_cmd.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Label1.Text
+        tmp_cmd.Parameters.Add("@qiant", OleDbType.VarChar).Value = qtai
+        tmp_cmd.Parameters.Add("@cang", OleDbType.VarWChar).Value = Label1.Text
         tmp_cmd.CommandText = "select xiangmu,shuliang,yingshou from xiaoshou where zhuangtai='" & ztmp & "'"
 
         Dim dr As OleDbDataReader
@@ -526,9 +533,9 @@ Partial Public Class xiaoshou
         Dim da As OleDbCommand
         da = New OleDbCommand
         da.Connection = objCn
-        da.Parameters.Add("@ztc", SqlDbType.NVarChar).Value = "未打印"
-        da.Parameters.Add("@cangc", SqlDbType.NVarChar).Value = Label1.Text
-        da.Parameters.Add("@qiantc", SqlDbType.VarChar).Value = qtai
+        da.Parameters.Add("@ztc", OleDbType.VarWChar).Value = "未打印"
+        da.Parameters.Add("@cangc", OleDbType.VarWChar).Value = Label1.Text
+        da.Parameters.Add("@qiantc", OleDbType.VarChar).Value = qtai
         mstr = Nothing
         DataGridView1.DataSource = mstr
         shuliang.Text = "1"

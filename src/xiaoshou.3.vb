@@ -80,9 +80,9 @@ Partial Public Class xiaoshou
         Dim com As OleDbCommand = New OleDbCommand
         com.Connection = conn
 
-        com.Parameters.Add("@zh", SqlDbType.NVarChar).Value = "未打印"
-        com.Parameters.Add("@qiant", SqlDbType.VarChar).Value = qtai
-        com.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Label1.Text
+        com.Parameters.Add("@zh", OleDbType.VarWChar).Value = "未打印"
+        com.Parameters.Add("@qiant", OleDbType.VarChar).Value = qtai
+        com.Parameters.Add("@cang", OleDbType.VarWChar).Value = Label1.Text
         ' Reads every line still marked 未打印. There is no ORDER BY, so rows come in whatever order
         ' Jet returns them.
         com.CommandText = "select xiangmu,haoma,guige,danwei,shuliang,danjia,yingshou from xiaoshou where zhuangtai='" & zhuangtaishow & "'"
@@ -156,7 +156,8 @@ Partial Public Class xiaoshou
         bianhao.Focus()
         conn.Close()
         conn.Dispose()
-
+        fongshi.Dispose()
+        titlefongshi.Dispose()
 
     End Sub
 
@@ -223,6 +224,7 @@ Partial Public Class xiaoshou
         If ss = 0 Then Exit Sub
         Dim gethuizhu As zhucebiao = New zhucebiao
         qtai = gethuizhu.tai()
+        Dim conn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         Try
             xianjinrj = cyingshou
             ' Label19 must parse as a decimal. If it does not, CDec throws and the Catch shows the
@@ -232,7 +234,6 @@ Partial Public Class xiaoshou
             mingzi = gethuizhu.name
             pzhidan = mingzi
             qtai = gethuizhu.tai()
-            Dim conn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             conn.Open()
             Dim com As OleDbCommand = New OleDbCommand
             com.Connection = conn
@@ -241,14 +242,14 @@ Partial Public Class xiaoshou
             ds = New DataSet
             Dim strzhiban As String
             strzhiban = gethuizhu.name()
-            com.Parameters.Add("@zhiban", SqlDbType.NChar).Value = strzhiban
-            com.Parameters.Add("@zh", SqlDbType.NVarChar).Value = "未打印"
-            com.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Label1.Text
+            com.Parameters.Add("@zhiban", OleDbType.WChar).Value = strzhiban
+            com.Parameters.Add("@zh", OleDbType.VarWChar).Value = "未打印"
+            com.Parameters.Add("@cang", OleDbType.VarWChar).Value = Label1.Text
 
-            com.Parameters.Add("@yij", SqlDbType.NVarChar).Value = "已打印"
-            com.Parameters.Add("@cbshi", SqlDbType.SmallDateTime).Value = Now
-            com.Parameters.Add("@shuiwu", SqlDbType.Int).Value = 1
-            com.Parameters.Add("@qiant", SqlDbType.VarChar).Value = qtai
+            com.Parameters.Add("@yij", OleDbType.VarWChar).Value = "已打印"
+            com.Parameters.Add("@cbshi", OleDbType.Date).Value = Now
+            com.Parameters.Add("@shuiwu", OleDbType.Integer).Value = 1
+            com.Parameters.Add("@qiant", OleDbType.VarChar).Value = qtai
             com.CommandText = "select danwei,dizhi,dianhua,dayin from ziliao"
 
             Dim dr As OleDbDataReader = com.ExecuteReader
@@ -263,31 +264,31 @@ Partial Public Class xiaoshou
                 dczh = dr.Item(3)
             Loop
             dr.Close()
-            com.Parameters.Add("@shuliang", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@cbm", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@kubian", SqlDbType.VarChar).Value = ""
-            com.Parameters.Add("@cbxm", SqlDbType.NVarChar).Value = ""
-            com.Parameters.Add("@kum", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@cbjia", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@chenbenshu", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@kujinj", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@leibie", SqlDbType.NVarChar).Value = ""
-            com.Parameters.Add("@huohao", SqlDbType.VarChar).Value = ""
-            com.Parameters.Add("@yanse", SqlDbType.NVarChar).Value = ""
-            com.Parameters.Add("@xmdw", SqlDbType.NChar).Value = ""
-            com.Parameters.Add("@xsdj", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@cshu", SqlDbType.SmallMoney).Value = 0
-            com.Parameters.Add("@cmon", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@xshu", SqlDbType.SmallMoney).Value = 0
-            com.Parameters.Add("@xmon", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@gui", SqlDbType.VarChar).Value = ""
-            com.Parameters.Add("@kkh", SqlDbType.NVarChar).Value = guakehu
-            com.Parameters.Add("@xian", SqlDbType.NChar).Value = "现金"
-            com.Parameters.Add("@yin", SqlDbType.NChar).Value = "银行卡"
-            com.Parameters.Add("@chu", SqlDbType.NChar).Value = "现金卡"
-            com.Parameters.Add("@gua", SqlDbType.NChar).Value = "挂账"
+            com.Parameters.Add("@shuliang", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@cbm", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@kubian", OleDbType.VarChar).Value = ""
+            com.Parameters.Add("@cbxm", OleDbType.VarWChar).Value = ""
+            com.Parameters.Add("@kum", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@cbjia", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@chenbenshu", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@kujinj", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@leibie", OleDbType.VarWChar).Value = ""
+            com.Parameters.Add("@huohao", OleDbType.VarChar).Value = ""
+            com.Parameters.Add("@yanse", OleDbType.VarWChar).Value = ""
+            com.Parameters.Add("@xmdw", OleDbType.WChar).Value = ""
+            com.Parameters.Add("@xsdj", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@cshu", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@cmon", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@xshu", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@xmon", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@gui", OleDbType.VarChar).Value = ""
+            com.Parameters.Add("@kkh", OleDbType.VarWChar).Value = guakehu
+            com.Parameters.Add("@xian", OleDbType.WChar).Value = "现金"
+            com.Parameters.Add("@yin", OleDbType.WChar).Value = "银行卡"
+            com.Parameters.Add("@chu", OleDbType.WChar).Value = "现金卡"
+            com.Parameters.Add("@gua", OleDbType.WChar).Value = "挂账"
 
-            com.Parameters.Add("@xyy", SqlDbType.NChar).Value = "现金+银行卡"
+            com.Parameters.Add("@xyy", OleDbType.WChar).Value = "现金+银行卡"
             Dim yumonth As Integer
             Dim yuyear As Integer
             ' This is the previous month, wrapping January back to December of the year before;
@@ -299,12 +300,12 @@ Partial Public Class xiaoshou
                 yuyear = Now.Year
                 yumonth = Now.Month - 1
             End If
-            com.Parameters.Add("@yumy", SqlDbType.Money).Value = 0
-            com.Parameters.Add("@yusl", SqlDbType.SmallMoney).Value = 0
-            com.Parameters.Add("@hky", SqlDbType.Int).Value = yumonth
-            com.Parameters.Add("@hyn", SqlDbType.Int).Value = yuyear
-            com.Parameters.Add("@hkh", SqlDbType.Int).Value = Now.Month
-            com.Parameters.Add("@hyear", SqlDbType.Int).Value = Now.Year
+            com.Parameters.Add("@yumy", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@yusl", OleDbType.Currency).Value = 0
+            com.Parameters.Add("@hky", OleDbType.Integer).Value = yumonth
+            com.Parameters.Add("@hyn", OleDbType.Integer).Value = yuyear
+            com.Parameters.Add("@hkh", OleDbType.Integer).Value = Now.Month
+            com.Parameters.Add("@hyear", OleDbType.Integer).Value = Now.Year
             com.CommandText = "select hao from danju"
             Dim dd As OleDbDataReader = com.ExecuteReader
             Dim ddh As Integer
@@ -339,7 +340,7 @@ Partial Public Class xiaoshou
             ' counter plus one. For example, counter 41 on the 7th of March gives
             ' "NO.<year>0307042". The counter is not padded, so at 99 the suffix becomes "0100".
             danjuh = "NO." & Now.Year & zhangqian & zbxs & "0" & (ddh + 1)
-            com.Parameters.Add("@newd", SqlDbType.BigInt).Value = ddh + 1
+            com.Parameters.Add("@newd", OleDbType.BigInt).Value = ddh + 1
             nydz = ddh + 1
             ' The counter is stored before anything is printed, and the Catch below does not undo
             ' it, so a failed print still uses up this number.
@@ -365,9 +366,9 @@ Partial Public Class xiaoshou
             cshishou = 0
             leibie.Text = ""
             Dim dskk As New DataSet
-            com.Parameters.Add("@zt", SqlDbType.NVarChar).Value = "未打印"
+            com.Parameters.Add("@zt", OleDbType.VarWChar).Value = "未打印"
             qtai = gethuizhu.tai()
-            com.Parameters.Add("@yijj", SqlDbType.NVarChar).Value = "已打印"
+            com.Parameters.Add("@yijj", OleDbType.VarWChar).Value = "已打印"
             ' A negative total is negated and formatted to two decimals before conversion, so
             ' -12.5 becomes "12.50". A positive total is passed exactly as shown in Label7. A zero
             ' total, or input that ChineseNum reports as not valid, leaves pdaxie empty.
@@ -547,7 +548,7 @@ Partial Public Class xiaoshou
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
-
+            conn.Close()
         End Try
 
     End Sub

@@ -18,7 +18,10 @@ Partial Public Class xiaoshou
         guakehu = ""
         Dim mzhucebiao As New zhucebiao
         If Trim(mzhucebiao.fangshi) = "是" Then
-            fangshi = InputBox("请输入付款方式数字代码后按回车键   1 现金； 2 银行卡； 3 现金卡； 4 挂账；5 现金+银行卡; 0 退出", "输入提示框！", "1", 300, 100)
+            Dim shuru As String = InputBox("请输入付款方式数字代码后按回车键   1 现金； 2 银行卡； 3 现金卡； 4 挂账；5 现金+银行卡; 0 退出", "输入提示框！", "1", 300, 100)
+            ' Cancel or text that is not a number counts as 0 退出.
+            If Not IsNumeric(shuru) Then shuru = "0"
+            fangshi = shuru
         End If
         If fangshi = 4 Then
             guakehu = ComboBox1.Text
@@ -34,7 +37,7 @@ Partial Public Class xiaoshou
     Private Sub DataGridView2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellDoubleClick
         ' A header-row double-click reports a negative RowIndex.
         If e.RowIndex < 0 Then Exit Sub
-        Dim tiaom As String = DataGridView2.Rows(e.RowIndex).Cells(0).Value.ToString()
+        Dim tiaom As String = Convert.ToString(DataGridView2.Rows(e.RowIndex).Cells(0).Value)
         If tiaom = "" Then Exit Sub
         Dim scon As String = tiaom
         Dim mytsm As New zhucebiao
@@ -55,8 +58,8 @@ Partial Public Class xiaoshou
         Dim bsReader As OleDb.OleDbDataReader
 
         Try
-            Kucuncomm.Parameters.Add("@your", SqlDbType.NVarChar).Value = tiaom
-            Kucuncomm.Parameters.Add("@cangr", SqlDbType.NVarChar).Value = Label1.Text
+            Kucuncomm.Parameters.Add("@your", OleDb.OleDbType.VarWChar).Value = tiaom
+            Kucuncomm.Parameters.Add("@cangr", OleDb.OleDbType.VarWChar).Value = Label1.Text
             Kucuncomm.CommandText = "select count(bianhao) from kucun where tiaoma=?"
             ' Clear drops the two named parameters added above. OleDb binds "?" by position, so
             ' only the barcode value reaches this query.
@@ -71,11 +74,12 @@ Partial Public Class xiaoshou
             dtreader.Close()
             If total = 0 Then
                 MessageBox.Show("当前条码没有库存，请选择正确条码")
+                kucunconn.Close()
                 Exit Sub
             End If
 
             ''根据条码查找单价
-            Dim imp As Integer
+            Dim imp As Decimal
             Dim saddtime As String = Now.ToString
 
             Dim myda As New OleDb.OleDbDataAdapter
@@ -134,15 +138,14 @@ Partial Public Class xiaoshou
                 Label4.Text = conbh
 
                 ' Price precedence: a percentage in Label29 wins, then a typed danjia, then the
-                ' stock price. For example, dj 200 with Label29 "80" gives 160. CInt drops any
-                ' fraction, so imp is always a whole number.
+                ' stock price. For example, dj 200 with Label29 "80" gives 160.
                 If Trim(Label29.Text) <> "" Then
-                    imp = CInt(Math.Round((dj * CInt(Label29.Text)) / 100, 2))
+                    imp = Math.Round((dj * CInt(Label29.Text)) / 100, 2)
                 ElseIf danjia.Text = "" Then
                     danjia.Text = CStr(Math.Round(dj, 1))
-                    imp = CInt(dj)
+                    imp = Math.Round(dj, 1)
                 Else
-                    imp = CInt(CStr(Math.Round(CDec(danjia.Text), 1)))
+                    imp = Math.Round(CDec(danjia.Text), 1)
                 End If
                 ''如果采用的卡消费。那么首先获取到卡类型
                 Dim kahuh As String = mytsm.jibie()
@@ -152,31 +155,30 @@ Partial Public Class xiaoshou
 
                         danjia.Text = CStr(Math.Round(dj * 75 / 100, 1))
 
-                        imp = CInt(Math.Round(dj * 75 / 100, 1))
+                        imp = Math.Round(dj * 75 / 100, 1)
                     ElseIf Trim(Label17.Text) = "白金卡" Then
                         danjia.Text = CStr(Math.Round(dj * 80 / 100, 1))
 
-                        imp = CInt(Math.Round(dj * 80 / 100, 1))
+                        imp = Math.Round(dj * 80 / 100, 1)
 
                     ElseIf Trim(Label17.Text) = "金卡" Then
                         danjia.Text = CStr(Math.Round(dj * 85 / 100, 1))
 
-                        imp = CInt(Math.Round(dj * 85 / 100, 1))
+                        imp = Math.Round(dj * 85 / 100, 1)
 
                     ElseIf Trim(Label17.Text) = "银卡" Then
                         danjia.Text = CStr(Math.Round(dj * 90 / 100, 1))
 
-                        imp = CInt(Math.Round(dj * 90 / 100, 1))
+                        imp = Math.Round(dj * 90 / 100, 1)
 
                     ElseIf Trim(Label17.Text) = "普通卡" Then
                         danjia.Text = CStr(Math.Round(dj * 95 / 100, 1))
 
-                        imp = CInt(Math.Round(dj * 95 / 100, 1))
+                        imp = Math.Round(dj * 95 / 100, 1)
                     End If
 
                 End If
 
-                ' All totals use the whole-number imp, not the one-decimal figure shown in danjia.
                 zt = CStr(Math.Round(imp * CDec(shuliang.Text), 1))
                 jilushu = jilushu + 1
                 Dim htiaom As String = tiaom
@@ -265,9 +267,9 @@ Partial Public Class xiaoshou
                     Kucuncomm.ExecuteNonQuery()
                     Dim bsds As New DataSet
                     ''存放数据到列表中
-                    myda.SelectCommand.Parameters.Add("@zt", SqlDbType.NChar).Value = "未打印"
-                    myda.SelectCommand.Parameters.Add("@qiantai", SqlDbType.VarChar).Value = qtai
-                    myda.SelectCommand.Parameters.Add("@cang", SqlDbType.NChar).Value = Trim(Label1.Text)
+                    myda.SelectCommand.Parameters.Add("@zt", OleDb.OleDbType.WChar).Value = "未打印"
+                    myda.SelectCommand.Parameters.Add("@qiantai", OleDb.OleDbType.VarChar).Value = qtai
+                    myda.SelectCommand.Parameters.Add("@cang", OleDb.OleDbType.WChar).Value = Trim(Label1.Text)
                     ' The grid shows every row still marked 未打印, which is the ticket awaiting
                     ' print.
                     myda.SelectCommand.CommandText = "select haoma as 条码,xiangmu as 项目,guige as 尺码,yanse as 颜色,shuliang as 数量,yingshou as 金额,huohao as 货号 from xiaoshou where zhuangtai='" & strzt & "'"
@@ -294,6 +296,7 @@ Partial Public Class xiaoshou
 
                 Catch ex1 As Exception
                     MessageBox.Show(ex1.ToString)
+                    kucunconn.Close()
                     Exit Sub
 
 
@@ -319,6 +322,7 @@ Partial Public Class xiaoshou
                 kudan = 0
 
                 MessageBox.Show("此商品数据有错误！")
+                kucunconn.Close()
                 Exit Sub
             End Try
 
@@ -347,10 +351,11 @@ Partial Public Class xiaoshou
         strTitle = "输入提示框！"
         strDefault = ""
 
-        Dim retParam As Integer
-        ' The entry is stored as an Integer, so a decimal price is rounded to a whole number
-        ' before reaching danjia.
-        retParam = InputBox(strPrompt, strTitle, strDefault, 300, 100)
+        Dim retParam As Decimal
+        ' Cancel, an empty entry or text that is not a number leaves the price as it is.
+        strDefault = InputBox(strPrompt, strTitle, strDefault, 300, 100)
+        If Not IsNumeric(strDefault) Then Exit Sub
+        retParam = strDefault
         danjia.Text = CStr(retParam)
 
         bianhao.Focus()
@@ -369,10 +374,10 @@ Partial Public Class xiaoshou
 
         ''记录是否打印，如果已经打印就付值成“已经打印”
 
-        bscomm.Parameters.Add("@wei", SqlDbType.NVarChar).Value = "未打印"
-        bscomm.Parameters.Add("@qiant", SqlDbType.VarChar).Value = qtai
-        bscomm.Parameters.Add("@yijing", SqlDbType.NVarChar).Value = "已打印"
-        bscomm.CommandText = "update xiaoshou set zhuangtai=" & "已打印" & " where zhuangtai=" & "未打印"
+        bscomm.Parameters.Add("@wei", OleDb.OleDbType.VarWChar).Value = "未打印"
+        bscomm.Parameters.Add("@qiant", OleDb.OleDbType.VarChar).Value = qtai
+        bscomm.Parameters.Add("@yijing", OleDb.OleDbType.VarWChar).Value = "已打印"
+        bscomm.CommandText = "update xiaoshou set zhuangtai='" & "已打印" & "' where zhuangtai='" & "未打印" & "'"
         bscomm.ExecuteNonQuery()
         Dim myda As New OleDb.OleDbDataAdapter
         myda.SelectCommand = New OleDb.OleDbCommand
@@ -418,8 +423,8 @@ Partial Public Class xiaoshou
         comm.Connection = conn
         Dim rdr As OleDb.OleDbDataReader
         Dim str3 As String = "未打印"
-        comm.Parameters.Add("@qiant", SqlDbType.VarChar).Value = qtai
-        comm.Parameters.Add("@cang", SqlDbType.NVarChar).Value = Label1.Text
+        comm.Parameters.Add("@qiant", OleDb.OleDbType.VarChar).Value = qtai
+        comm.Parameters.Add("@cang", OleDb.OleDbType.VarWChar).Value = Label1.Text
 
         comm.CommandText = "select huohao,shuliang,yingshou,guige,yanse,youhui from xiaoshou where zhuangtai='" & str3 & "'"
         rdr = comm.ExecuteReader
@@ -499,9 +504,9 @@ Partial Public Class xiaoshou
         Dim dsb As New DataSet
         Dim comm1 As New OleDb.OleDbCommand
         comm1.Connection = conn
-        comm1.Parameters.Add("@ztc", SqlDbType.NVarChar).Value = "未打印"
-        comm1.Parameters.Add("@cangc", SqlDbType.NVarChar).Value = Label1.Text
-        comm1.Parameters.Add("@qiantc", SqlDbType.VarChar).Value = qtai
+        comm1.Parameters.Add("@ztc", OleDb.OleDbType.VarWChar).Value = "未打印"
+        comm1.Parameters.Add("@cangc", OleDb.OleDbType.VarWChar).Value = Label1.Text
+        comm1.Parameters.Add("@qiantc", OleDb.OleDbType.VarChar).Value = qtai
 
         comm1.CommandText = "delete from xiaoshou where zhuangtai='" & str3 & "'"
         comm1.ExecuteNonQuery()

@@ -49,6 +49,19 @@ Public Class QtxiaoshouTests
     End Sub
 
     <Fact>
+    Public Sub AScanThatFailsIsShownAndNotSoldAgain()
+        Kj(f, "bianhao").Text = "6901"
+        Sql("zhyof", "delete from kucun where tiaoma='6901'")
+        Shuangji(Kj(f, "DataGridView2"), 0)
+        Assert.Equal("|当前条码没有库存，请选择正确条码", Duihua.Single())
+        Sql("zhyof", "update kucun set shoujiamoney=NULL where tiaoma='6902'")
+        Maichu(f, "6902")
+        Assert.Contains("InvalidCastException", Duihua.Last())
+        Shijian(f, "OnActivated", EventArgs.Empty)
+        Assert.Equal(1L, Zhi("zhyof", "select count(*) from xiaoshou"))
+    End Sub
+
+    <Fact>
     Public Sub FindSellsTheChosenItemWhenTheWindowIsActiveAgain()
         Chazhao(f, "裤")
         Assert.Equal({"裤子,1,80"}, Piaohang())
@@ -69,13 +82,21 @@ Public Class QtxiaoshouTests
         Assert.Equal({"衬衫,1,90", "衬衫,1,85", "裤子,1,64"}, Piaohang())
         Assert.Equal("239", Kj(f, "Label7").Text)
         Assert.Equal("31", Kj(f, "Label19").Text)
+        Assert.Equal("320", CStr(Zhi("zhyof", "select shoujiamoney from kucun where tiaoma='6902'")))
         Sheding("jibie", "否")
         Maichu(f, "6901")
         Assert.Equal("衬衫,1,100", Piaohang().Last())
+        Sql("zhyof", "update kucun set shoujia=59.9 where tiaoma='6902'")
+        Maichu(f, "6902")
+        Assert.Equal("裤子,1,59.9", Piaohang().Last())
     End Sub
 
     <Fact>
     Public Sub ReturnAndQuantityKeys()
+        Huida("", "")
+        Anjian(f, Keys.F8)
+        f.Menu.MenuItems(2).PerformClick()
+        Assert.Equal({"1", ""}, {Kj(f, "shuliang").Text, Kj(f, "Label29").Text})
         f.Menu.MenuItems(1).PerformClick()
         Assert.Equal("-1", Kj(f, "shuliang").Text)
         Maichu(f, "6901")
@@ -165,10 +186,14 @@ Public Class QtxiaoshouTests
         Dian(f, "Button1")
         Assert.Equal("|没有未结账的销售单", Duihua.Last())
         Sql("zhyof", "update ziliao set dayin='不打印'")
+        Huiyuan("K1", 900, "普通卡")
+        Kj(f, "TextBox1").Text = "K1"
         Maichu(f, "6901")
-        Huida("0")
+        Huida("0", "")
+        Dian(f, "Button1")
         Dian(f, "Button1")
         Assert.Equal("未打印", Zhi("zhyof", "select zhuangtai from xiaoshou"))
+        Assert.Equal(0L, Zhi("zhyof", "select count(*) from xiaofei"))
         Huida("4")
         Kj(f, "ComboBox1").Text = "客户甲"
         Dian(f, "Button1")

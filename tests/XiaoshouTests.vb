@@ -26,7 +26,9 @@ Public Class XiaoshouTests
 
     <Fact>
     Public Sub LoadListsTheCustomers()
-        Assert.Equal("客户甲", String.Join(",", DirectCast(Kj(f, "ComboBox1"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0))))
+        Sql("zhyof", "insert into xiaoshou(kehu,zhuangtai) values ('客户乙','未打印')")
+        Assert.Equal("客户乙,客户甲", String.Join(",", DirectCast(Kj(f, "ComboBox1"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0))))
+        Assert.Equal(0L, Zhi("zhyof", "select count(*) from xiaoshou where zhuangtai<>'已打印'"))
     End Sub
 
     <Fact>
@@ -64,18 +66,35 @@ Public Class XiaoshouTests
         f.Menu.MenuItems(3).PerformClick()
         Chazhao(f, "衬衫")
         Assert.Equal({"衬衫,1,66,品牌甲"}, Xiaoshouhang("xiangmu,shuliang,yingshou,pinpai"))
-        Assert.Equal(9D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6901'"))
+        Assert.Equal("9,900", String.Join(",", Sql("zhyof", "select shuliang,shoujiamoney from kucun where tiaoma='6901'").Rows(0).ItemArray))
+        Sql("zhyof", "update kucun set shoujia=59.9 where tiaoma='6902'")
+        Chazhao(f, "裤")
+        Assert.Equal("裤子,1,59.9", Xiaoshouhang("xiangmu,shuliang,yingshou").Last())
+    End Sub
+
+    <Fact>
+    Public Sub AScanThatFailsIsShownAndNotSoldAgain()
+        sptiaoma = "6903"
+        Shijian(f, "OnActivated", EventArgs.Empty)
+        Assert.Equal("|当前条码没有库存，请选择正确条码", Duihua.Single())
+        Sql("zhyof", "update kucun set shoujiamoney=NULL where tiaoma='6902'")
+        Chazhao(f, "裤")
+        Assert.Contains("InvalidCastException", Duihua.Last())
+        Shijian(f, "OnActivated", EventArgs.Empty)
+        Assert.Equal(1, Xiaoshouhang("xiangmu").Count)
     End Sub
 
     <Fact>
     Public Sub PriceKeyAndReturnKey()
-        Huida("66")
+        Huida("", "66.5")
         f.Menu.MenuItems(3).PerformClick()
-        Assert.Equal("66", Kj(f, "danjia").Text)
+        Assert.Equal("", Kj(f, "danjia").Text)
+        f.Menu.MenuItems(3).PerformClick()
+        Assert.Equal("66.5", Kj(f, "danjia").Text)
         Maichu(f, "6901")
         f.Menu.MenuItems(1).PerformClick()
         Maichu(f, "6902")
-        Assert.Equal({"1,66,66", "-1,80,-80"}, Xiaoshouhang("shuliang,danjia,yingshou"))
+        Assert.Equal({"1,66.5,66.5", "-1,80,-80"}, Xiaoshouhang("shuliang,danjia,yingshou"))
         Assert.Equal(5D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6902'"))
     End Sub
 
@@ -105,7 +124,8 @@ Public Class XiaoshouTests
     Public Sub PaymentCodeAndCustomer()
         Sql("zhyof", "update ziliao set dayin='不打印'")
         Maichu(f, "6901")
-        Huida("0")
+        Huida("0", "")
+        Dian(f, "Button1")
         Dian(f, "Button1")
         Assert.Equal({"未打印"}, Xiaoshouhang("zhuangtai"))
         Kj(f, "ComboBox1").Text = "客户乙"
