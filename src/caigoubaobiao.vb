@@ -34,11 +34,11 @@ Public Class caigoubaobiao
     Dim pagenum As Integer = 1
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         '查询
+        Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim cnstr As String
             Dim zhu As New zhucebiao
             cnstr = zhu.str + "initial catalog = fuzhuang"
-            Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -60,11 +60,11 @@ Public Class caigoubaobiao
             cjzst = jiezhi.ToString
             ' The date bounds are written into the SQL as Jet #...# literals, using the default
             ' text form of the DateTime values.
-            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 进价,shoujia as 售价,pifa as 批发价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "#"
+            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 进价,shoujia as 售价,pifa as 批发价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "#"
             ca.Fill(datagd, "caigou")
             DataGrid1.DataSource = datagd
             DataGrid1.SetDataBinding(datagd, "caigou")
-            ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian >=#" & day & "# and shijian<=#" & jiezhi & "#"
+            ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian >=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "#"
             Dim drjin As OleDbDataReader
             drjin = ca.SelectCommand.ExecuteReader
             Dim jineng As Decimal
@@ -75,7 +75,7 @@ Public Class caigoubaobiao
                 jineng = jineng + drjin(0) * drjin(1)
             End While
             drjin.Close()
-            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian >=#" & day & "# and shijian<=#" & jiezhi & "#"
+            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian >=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "#"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
@@ -92,6 +92,7 @@ Public Class caigoubaobiao
             cn1.Dispose()
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            cn1.Close()
 
         Finally
 
@@ -100,6 +101,7 @@ Public Class caigoubaobiao
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         '按货号查询
+        Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
 
             ' An empty item code leaves the grid and totals as they were.
@@ -109,7 +111,6 @@ Public Class caigoubaobiao
             Dim cnstr As String
             Dim zu As New zhucebiao
             cnstr = zu.str + "initial catalog = fuzhuang"
-            Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -125,7 +126,7 @@ Public Class caigoubaobiao
             hao = "%" & Trim(TextBox1.Text) & "%"
             Dim daystring As Date = day
             Dim jiezhistring As Date = jiezhi
-            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,shoujia as 售价,pifa as 批发价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and bianhao like ?"
+            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,shoujia as 售价,pifa as 批发价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and bianhao like ?"
             ' OLE DB binds parameters by position, not by name, so this first parameter fills the
             ' only "?" in the query. The text of a parameter name has no effect on which
             ' placeholder it fills.
@@ -136,7 +137,7 @@ Public Class caigoubaobiao
             DataGrid1.DataSource = datagd
             DataGrid1.SetDataBinding(datagd, "caigou")
             '总金额
-            ca.SelectCommand.CommandText = "select sum(money) from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and bianhao like ?"
+            ca.SelectCommand.CommandText = "select sum([money]) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and bianhao like ?"
             Dim drmon As OleDbDataReader
             drmon = ca.SelectCommand.ExecuteReader
             drmon.Read()
@@ -147,7 +148,7 @@ Public Class caigoubaobiao
             mone = drmon(0)
             drmon.Close()
             '总数量
-            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and bianhao like ?"
+            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and bianhao like ?"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
@@ -163,6 +164,7 @@ Public Class caigoubaobiao
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            cn1.Close()
         Finally
 
         End Try
@@ -222,11 +224,11 @@ Public Class caigoubaobiao
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         '按类别查询
+        Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim cnstr As String
             Dim zhucebiao As New zhucebiao
             cnstr = zhucebiao.str + "initial catalog = fuzhuang"
-            Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -238,7 +240,7 @@ Public Class caigoubaobiao
             Dim cday2 As DateTime
             cday1 = day
             cday2 = jiezhi
-            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and leibie=?"
+            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and leibie=?"
             ' The text typed into the box is used, so a value not in the list is still queried and
             ' may match nothing.
             ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox1.Text
@@ -249,13 +251,13 @@ Public Class caigoubaobiao
             DataGrid1.SetDataBinding(datagd, "caigou")
             Dim drjin As OleDbDataReader
             Dim jin As Decimal
-            ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and leibie=?"
+            ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and leibie=?"
             drjin = ca.SelectCommand.ExecuteReader
             While drjin.Read
                 jin = jin + drjin(0) * drjin(1)
             End While
             drjin.Close()
-            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and leibie=?"
+            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and leibie=?"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
@@ -267,6 +269,7 @@ Public Class caigoubaobiao
             cn1.Dispose()
         Catch ex6 As Exception
             MessageBox.Show("缺少数据" & ex6.ToString)
+            cn1.Close()
         Finally
 
         End Try
@@ -302,10 +305,10 @@ Public Class caigoubaobiao
         pxiaoshi = DateTimePicker2.Value.ToString
         Dim cday1 As Date = New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
         Dim cday2 As Date = New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
-        cmd.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
         cmd.Parameters.Add("@day", OleDbType.Date).Value = cday1
         cmd.Parameters.Add("@jd", OleDbType.Date).Value = cday2
         cmd.Parameters.Add("@cang", OleDbType.VarWChar).Value = TextBox6.Text
+        cmd.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
         e.Graphics.DrawString(pmon, yourFont, Brushes.Black, marginLeft + 50, 20)
         e.Graphics.DrawString("采购报表 ", yourFont, Brushes.Black, marginLeft + 300, 20)
         e.Graphics.DrawString("时间：" & pxiaoshi, yourFont, Brushes.Black, marginLeft + 480, 20)
@@ -325,13 +328,15 @@ Public Class caigoubaobiao
         Dim dr As OleDbDataReader
         ' The columns are read by position into the lists below, so their order must match the
         ' indexes used in the loop.
-        cmd.CommandText = "select gongying,xiangmu,danwei,guige,CONVERT(varchar(50),shuliang,1),CONVERT(varchar(50),jinjia,1),CONVERT(varchar(50),money,1),CONVERT(varchar(50),shijian,20) from caigou where shijian>=@day and shijian<=@jd and cangku=@cang"
+        cmd.CommandText = "select gongying,xiangmu,danwei,guige,shuliang,jinjia,[money],shijian from caigou where shijian>=@day and shijian<=@jd and cangku=@cang"
         dr = cmd.ExecuteReader
         ' Each call to this handler reads the rows again and appends them to the field lists.
         ' Indexes from count onward therefore depend on the lists having been cleared after the
-        ' last short page.
+        ' last page.
+        i = 0
         While dr.Read
-            xiaoshi.Add(0)
+            xiaoshi.Add(dr(0))
+            i = i + 1
             armingcheng.Add(dr(1))
             ardanwei.Add(dr(2))
             arguige.Add(dr(3))
@@ -366,9 +371,11 @@ Public Class caigoubaobiao
             count = count + 1
             k = k + 1
         Next
-        ' A page with fewer than 41 rows is taken as the last page, so the lists are emptied only
-        ' then.
-        If k < 41 Then
+        e.HasMorePages = count < i
+        sumcount = sumcount + k + 2
+        pagenum = pagenum + 1
+        ' The lists are emptied, and the page state reset, after the last page.
+        If Not e.HasMorePages Then
             xiaoshi.Clear()
             arshuliang.Clear()
             ardanwei.Clear()
@@ -377,6 +384,9 @@ Public Class caigoubaobiao
             ardanjia.Clear()
             arguige.Clear()
             aryouhui.Clear()
+            count = 0
+            sumcount = 0
+            pagenum = 1
         End If
         cn2.Close()
     End Sub
@@ -412,7 +422,7 @@ Public Class caigoubaobiao
         Dim cjzst As String
         cdayst = day.ToString
         cjzst = jiezhi.ToString
-        ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "#"
+        ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "#"
         ca.Fill(datagd, "caigou")
         '方法二：无论GRIDVIEW中有无数据都可以导到EXCEL中
         Dim grid As System.Data.DataView
@@ -469,11 +479,11 @@ Public Class caigoubaobiao
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         '按尺码查询
+        Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim cnstr As String
             Dim zhucebiao As New zhucebiao
             cnstr = zhucebiao.str + "initial catalog = fuzhuang"
-            Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -486,7 +496,7 @@ Public Class caigoubaobiao
             cday1 = day
             cday2 = jiezhi
 
-            ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 尺码,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and guige=?"
+            ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 尺码,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and guige=?"
             ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox2.Text
             ca.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
             ca.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jiezhi
@@ -495,7 +505,7 @@ Public Class caigoubaobiao
             DataGrid1.SetDataBinding(datagd, "caigou")
 
             '总金额
-            ca.SelectCommand.CommandText = "select sum(money) from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and guige=?"
+            ca.SelectCommand.CommandText = "select sum([money]) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and guige=?"
             Dim drmon As OleDbDataReader
             drmon = ca.SelectCommand.ExecuteReader
             drmon.Read()
@@ -504,7 +514,7 @@ Public Class caigoubaobiao
             drmon.Close()
             '求总数量
 
-            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and guige=?"
+            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and guige=?"
             Dim eraoshuliang As OleDbDataReader
             eraoshuliang = ca.SelectCommand.ExecuteReader
             eraoshuliang.Read()
@@ -516,6 +526,7 @@ Public Class caigoubaobiao
             cn1.Dispose()
         Catch ex5 As Exception
             MessageBox.Show("缺少数据" & ex5.ToString)
+            cn1.Close()
         Finally
 
         End Try
@@ -530,11 +541,11 @@ Public Class caigoubaobiao
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         '按颜色查询
+        Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim cnstr As String
             Dim zhucebiao As New zhucebiao
             cnstr = zhucebiao.str + "initial catalog = fuzhuang"
-            Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -546,7 +557,7 @@ Public Class caigoubaobiao
             Dim cday2 As DateTime
             cday1 = day
             cday2 = jiezhi
-            ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and yanse=?"
+            ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and yanse=?"
             ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox3.Text
             ca.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
             ca.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jiezhi
@@ -554,7 +565,7 @@ Public Class caigoubaobiao
             DataGrid1.DataSource = datagd
             DataGrid1.SetDataBinding(datagd, "caigou")
             '总金额
-            ca.SelectCommand.CommandText = "select sum(money) from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and yanse=?"
+            ca.SelectCommand.CommandText = "select sum([money]) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and yanse=?"
             Dim drmon As OleDbDataReader
             drmon = ca.SelectCommand.ExecuteReader
             drmon.Read()
@@ -562,7 +573,7 @@ Public Class caigoubaobiao
             eraomony = drmon(0)
             drmon.Close()
             '求总数量
-            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and yanse=?"
+            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and yanse=?"
             Dim eraoshuliang As OleDbDataReader
             eraoshuliang = ca.SelectCommand.ExecuteReader
             eraoshuliang.Read()
@@ -575,6 +586,7 @@ Public Class caigoubaobiao
 
         Catch ex4 As Exception
             MessageBox.Show("缺少数据" & ex4.ToString)
+            cn1.Close()
         Finally
 
         End Try
@@ -590,9 +602,9 @@ Public Class caigoubaobiao
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         '按品牌查询
+        Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim zhucebiao As New zhucebiao
-            Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -604,7 +616,7 @@ Public Class caigoubaobiao
             Dim jiezhi As DateTime
             day = cday1
             jiezhi = cday2
-            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and pinpai=?"
+            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and pinpai=?"
             ' Only the brand value is bound here, so it fills the single "?" in this query and in
             ' the two total queries below.
             ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox4.Text
@@ -613,13 +625,13 @@ Public Class caigoubaobiao
             DataGrid1.SetDataBinding(datagd, "caigou")
             Dim drjin As OleDbDataReader
             Dim jin As Decimal
-            ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and pinpai=?"
+            ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and pinpai=?"
             drjin = ca.SelectCommand.ExecuteReader
             While drjin.Read
                 jin = jin + drjin(0) * drjin(1)
             End While
             drjin.Close()
-            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and pinpai=?"
+            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and pinpai=?"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
@@ -631,6 +643,7 @@ Public Class caigoubaobiao
             cn1.Dispose()
         Catch ex6 As Exception
             MessageBox.Show("缺少数据" & ex6.ToString)
+            cn1.Close()
         Finally
 
         End Try
@@ -638,11 +651,11 @@ Public Class caigoubaobiao
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         '按供应商查询
+        Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim cnstr As String
             Dim zhucebiao As New zhucebiao
             cnstr = zhucebiao.str + "initial catalog = fuzhuang"
-            Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -654,7 +667,7 @@ Public Class caigoubaobiao
             Dim jiezhi As DateTime
             day = cday1
             jiezhi = cday2
-            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and gongying=?"
+            ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and gongying=?"
             ' Only the supplier value is bound here, so it fills the single "?" in this query and
             ' in the two total queries below.
             ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox5.Text
@@ -663,13 +676,13 @@ Public Class caigoubaobiao
             DataGrid1.SetDataBinding(datagd, "caigou")
             Dim drjin As OleDbDataReader
             Dim jin As Decimal
-            ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and gongying=?"
+            ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and gongying=?"
             drjin = ca.SelectCommand.ExecuteReader
             While drjin.Read
                 jin = jin + drjin(0) * drjin(1)
             End While
             drjin.Close()
-            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & day & "# and shijian<=#" & jiezhi & "# and gongying=?"
+            ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and gongying=?"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
@@ -681,6 +694,7 @@ Public Class caigoubaobiao
             cn1.Dispose()
         Catch ex7 As Exception
             MessageBox.Show("缺少数据" & ex7.ToString)
+            cn1.Close()
         Finally
 
         End Try

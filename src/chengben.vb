@@ -182,10 +182,10 @@ Public Class chengben
                 ' The "001" branch adds the maoli column; other users get the same rows without
                 ' it.
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and huohao like '" & gh & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & gh & "'"
             Else
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and huohao like '" & gh & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & gh & "'"
             End If
            
             sqlda.Fill(mydataset, "xiaoshou")
@@ -195,7 +195,7 @@ Public Class chengben
             DataGrid1.DataSource = mydataset.Tables("xiaoshou")
 
             sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and huohao like '" & gh & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & gh & "'"
 
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
@@ -207,8 +207,8 @@ Public Class chengben
             tt.Close()
 
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and huohao like '" & gh & "'"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & gh & "'"
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
 
@@ -228,7 +228,7 @@ Public Class chengben
 
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and huohao like '" & gh & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & gh & "'"
 
             Dim jj As OleDb.OleDbDataReader
             Dim jji As Decimal
@@ -262,6 +262,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
     End Sub
@@ -321,18 +322,18 @@ Public Class chengben
                 ' Both branches select the same columns, without maoli. Cost is hidden only in the
                 ' totals further down.
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,fangshi as 付款方式,leibie as 类别,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# ORDER BY id"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# ORDER BY id"
             Else
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,fangshi as 付款方式,leibie as 类别,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# ORDER BY id"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# ORDER BY id"
 
             End If
             sqlda.Fill(ds, "xiaoshou")
 
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "#"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
 
 
             aa = sqlda.SelectCommand.ExecuteReader
@@ -349,7 +350,7 @@ Public Class chengben
             aa.Close()
 
             sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "#"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
 
 
             bb = sqlda.SelectCommand.ExecuteReader
@@ -361,7 +362,7 @@ Public Class chengben
             bb.Close()
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "#"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
 
             kk = sqlda.SelectCommand.ExecuteReader
 
@@ -374,7 +375,7 @@ Public Class chengben
             kk.Close()
             Label15.Text = "共：" & xsum3 & "件"
             sqlda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & _
-                dayone & "#and shijian<=#" & dayend & "#"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "#and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
 
             Dim yy As OleDb.OleDbDataReader
 
@@ -403,6 +404,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
     End Sub
@@ -441,10 +443,10 @@ Public Class chengben
             If Trim(onm) <> "001" Then
 
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                    dayone & "# and shijian<=#" & dayend & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
+                    Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
             Else
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                    dayone & "# and shijian<=#" & dayend & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
+                    Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
 
             End If
 
@@ -453,7 +455,7 @@ Public Class chengben
             DataGrid1.DataSource = mydataset.Tables("xiaoshou")
 
             sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
 
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
@@ -464,8 +466,8 @@ Public Class chengben
 
 
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
 
@@ -482,7 +484,7 @@ Public Class chengben
             TextBox3.Text = FormatNumber(rmmm - rr) & " 元"
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
             Dim rs As OleDb.OleDbDataReader
             Dim rrs As Decimal
             Try
@@ -515,6 +517,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
 
@@ -571,7 +574,7 @@ Public Class chengben
 
             DataGrid1.DataSource = mydataset.Tables("xiaoshou")
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>@day and shijian<=@jd"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>@day and shijian<=@jd"
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
@@ -581,7 +584,7 @@ Public Class chengben
             rmmm = FormatNumber(rmmm)
             r.Close()
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from chengben where shijian>@day and shijian<=@jd"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from chengben where shijian>@day and shijian<=@jd"
             qr = sqlda.SelectCommand.ExecuteReader
             qr.Read()
             rr = qr(0)
@@ -603,6 +606,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据")
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
 
@@ -659,9 +663,9 @@ Public Class chengben
         Dim dayend As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, _
                              DateTimePicker2.Value.Day, 23, 59, 59)
 
-        cmm.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
         cmm.Parameters.Add("@day", OleDb.OleDbType.Date).Value = dayone
         cmm.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = dayend
+        cmm.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
 
 
         e.Graphics.DrawString("销售报表 时间：" + pxiaoshi, printFont, Brushes.Black, xleft + 300, 20)
@@ -686,8 +690,10 @@ Public Class chengben
         ' position, and position 0 is shijian, which is not kept, so reordering the selected
         ' columns shifts every list.
         Dim dreader As OleDb.OleDbDataReader = cmm.ExecuteReader
+        i = 0
         While dreader.Read
             xiaoshi.Add(0)
+            i = i + 1
             armingcheng.Add(dreader(1))
 
             ardanwei.Add(dreader(2))
@@ -741,10 +747,12 @@ Public Class chengben
             count += 1
             zong += 1
         Next
-        ' The lists named below are cleared only when this page drew fewer than 41 rows, that is
-        ' on the last chunk. While rows remain they are kept, so the next call can continue from
-        ' count.
-        If zong < 41 Then
+        e.HasMorePages = count < i
+        sumcount = sumcount + zong + 2
+        pagenum = pagenum + 1
+        ' The lists are cleared, and the page state reset, after the last page. While rows remain
+        ' they are kept, so the next call can continue from count.
+        If Not e.HasMorePages Then
             xiaoshi.Clear()
 
             arshuliang.Clear()
@@ -753,6 +761,11 @@ Public Class chengben
             armoney.Clear()
             ardanjia.Clear()
             arguige.Clear()
+            aryouhui.Clear()
+            arkehu.Clear()
+            count = 0
+            sumcount = 0
+            pagenum = 1
         End If
 
 
@@ -805,10 +818,10 @@ Public Class chengben
 
             If Trim(cc) <> "001" Then
                 sqlda.SelectCommand.CommandText = "select  shijian AS 时间,kehu as 客户备注,haoma as 条码,xiangmu as 款式名称,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额 from xiaoshou where shijian>=#" & _
-               dayone & "# and shijian<=#" & dayend & "# and fangshi='" & Replace(ComboBox1.Text, "'", "''") & "'"
+               Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and fangshi='" & Replace(ComboBox1.Text, "'", "''") & "'"
             Else
                 sqlda.SelectCommand.CommandText = "select  shijian AS 时间,kehu as 客户备注,haoma as 条码,xiangmu as 款式名称,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利 from xiaoshou where shijian>=#" & _
-             dayone & "# and shijian<=#" & dayend & "# and fangshi='" & Replace(ComboBox1.Text, "'", "''") & "'"
+             Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and fangshi='" & Replace(ComboBox1.Text, "'", "''") & "'"
 
             End If
             sqlda.Fill(mydataset, "xiaoshou")
@@ -816,8 +829,8 @@ Public Class chengben
             DataGrid1.DataSource = mydataset.Tables("xiaoshou")
 
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and fangshi='" & Replace(ComboBox1.Text, "'", "''") & "'"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and fangshi='" & Replace(ComboBox1.Text, "'", "''") & "'"
 
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
@@ -830,7 +843,7 @@ Public Class chengben
 
 
             sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-               dayone & "# and shijian<=#" & dayend & "# and fangshi='" & Replace(ComboBox1.Text, "'", "''") & "'"
+               Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and fangshi='" & Replace(ComboBox1.Text, "'", "''") & "'"
 
             bb = sqlda.SelectCommand.ExecuteReader
 
@@ -860,6 +873,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
     End Sub
@@ -898,10 +912,10 @@ Public Class chengben
 
             If Trim(onm) <> "001" Then
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                  dayone & "# and shijian<=#" & dayend & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
+                  Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
             Else
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                  dayone & "# and shijian<=#" & dayend & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
+                  Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
 
 
             End If
@@ -912,7 +926,7 @@ Public Class chengben
 
 
             sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
 
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
@@ -924,8 +938,8 @@ Public Class chengben
 
 
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
 
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
@@ -942,7 +956,7 @@ Public Class chengben
 
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
 
             Dim rs As OleDb.OleDbDataReader
             Dim rrs As Decimal
@@ -971,6 +985,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
     End Sub
@@ -1020,18 +1035,18 @@ Public Class chengben
             If Trim(cc) <> "001" Then
 
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格型号,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,yingyeyuan as 售货员,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                   dayone & "# and shijian<=#" & dayend & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
+                   Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
             Else
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格型号,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,yingyeyuan as 售货员,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                  dayone & "# and shijian<=#" & dayend & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
+                  Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
             End If
             sqlda.Fill(ds, "xiaoshou")
 
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
             tt = sqlda.SelectCommand.ExecuteReader
 
             tt.Read()
@@ -1041,7 +1056,7 @@ Public Class chengben
             tt.Close()
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
 
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
@@ -1054,7 +1069,7 @@ Public Class chengben
             r.Close()
 
             sqlda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
             Dim rh As Decimal
             Dim hj As OleDb.OleDbDataReader
 
@@ -1087,6 +1102,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
 
         End Try
 
@@ -1148,10 +1164,10 @@ Public Class chengben
             If Trim(mls) = "001" Then
 
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,fangshi as 付款方式,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & _
-                  d1 & "# and shijian<=#" & d2 & "# ORDER BY id"
+                  Format(d1, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(d2, "yyyy-MM-dd HH:mm:ss") & "# ORDER BY id"
             Else
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,fangshi as 付款方式,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & _
-                  d1 & "# and shijian<=#" & d2 & "# ORDER BY id"
+                  Format(d1, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(d2, "yyyy-MM-dd HH:mm:ss") & "# ORDER BY id"
 
             End If
             sqlda.Fill(ds, "xiaoshou")
@@ -1199,7 +1215,9 @@ Public Class chengben
 
             cnn.Close()
             cnn.Dispose()
-        Catch
+        Catch ex As Exception
+            MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
 
@@ -1250,8 +1268,8 @@ Public Class chengben
 
             ' AVG(danjia) is a plain mean of the row prices, not weighted by quantity. Prices of
             ' 100 and 80 give 90 whether one or ten pieces sold at each.
-            sqlda.SelectCommand.CommandText = "select DISTINCT xiangmu as 款式名称,danwei as 单位,sum(shuliang) as 数量,AVG(danjia) as 售价,sum(money) as 金额 from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# GROUP BY xiangmu,danwei"
+            sqlda.SelectCommand.CommandText = "select DISTINCT xiangmu as 款式名称,danwei as 单位,sum(shuliang) as 数量,AVG(danjia) as 售价,sum([money]) as 金额 from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# GROUP BY xiangmu,danwei"
 
 
             sqlda.Fill(ds, "xiaoshou")
@@ -1260,8 +1278,8 @@ Public Class chengben
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "#"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
 
 
             tt = sqlda.SelectCommand.ExecuteReader
@@ -1277,7 +1295,7 @@ Public Class chengben
 
 
             sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "#"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
 
 
             pp = sqlda.SelectCommand.ExecuteReader
@@ -1290,7 +1308,7 @@ Public Class chengben
 
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "#"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
 
 
             aa = sqlda.SelectCommand.ExecuteReader
@@ -1304,7 +1322,7 @@ Public Class chengben
             Label15.Text = rr2 & "件"
 
             sqlda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "#"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
 
 
             bb = sqlda.SelectCommand.ExecuteReader
@@ -1332,6 +1350,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
 
@@ -1381,11 +1400,11 @@ Public Class chengben
                 If TextBox8.Text = "" Then
 
                     sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                     dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
+                     Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
 
                 Else
                     sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                                 dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
 
                 End If
 
@@ -1394,12 +1413,12 @@ Public Class chengben
                 If TextBox8.Text = "" Then
 
                     sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                     dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
+                     Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
 
                 Else
 
                     sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                     dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                     Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
 
                 End If
 
@@ -1412,11 +1431,11 @@ Public Class chengben
             ' rows.
             If TextBox8.Text = "" Then
                 sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                 dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
+                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
             Else
 
                 sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
             End If
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
@@ -1427,12 +1446,12 @@ Public Class chengben
 
 
             If TextBox8.Text = "" Then
-                sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-               dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
+                sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+               Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
             Else
 
-                sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                   dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                   Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
             End If
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
@@ -1448,10 +1467,10 @@ Public Class chengben
 
             If TextBox8.Text = "" Then
                 sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-              dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
+              Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'"
             Else
                 sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                  dayone & "# and shijian<=#" & dayend & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                  Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
             End If
             Dim rs As OleDb.OleDbDataReader
             Dim rrs As Decimal
@@ -1476,6 +1495,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
 
@@ -1524,10 +1544,10 @@ Public Class chengben
                 ' below.
                 If TextBox8.Text = "" Then
                     sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                              dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
+                              Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
                 Else
                     sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                             dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                             Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
 
 
                 End If
@@ -1536,11 +1556,11 @@ Public Class chengben
 
                 If TextBox8.Text = "" Then
                     sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                                 dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
+                                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
 
                 Else
                     sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                             dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                             Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
 
 
                 End If
@@ -1550,11 +1570,11 @@ Public Class chengben
 
             If TextBox8.Text = "" Then
                 sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                 dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
+                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
             Else
 
                 sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
             End If
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
@@ -1566,12 +1586,12 @@ Public Class chengben
 
             If TextBox8.Text = "" Then
 
-                sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                       dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
+                sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                       Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
 
             Else
-                sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                     dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                     Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
             End If
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
@@ -1589,11 +1609,11 @@ Public Class chengben
 
             If TextBox8.Text = "" Then
                 sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-              dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
+              Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'"
             Else
 
                 sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                   dayone & "# and shijian<=#" & dayend & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
+                   Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & Replace(ComboBox3.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
 
             End If
             Dim rs As OleDb.OleDbDataReader
@@ -1619,6 +1639,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
 
@@ -1679,10 +1700,10 @@ Public Class chengben
             If Trim(onm) <> "001" Then
 
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                  dayone & "# and shijian<=#" & dayend & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
+                  Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
             Else
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                  dayone & "# and shijian<=#" & dayend & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
+                  Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
             End If
 
             sqlda.Fill(mydataset, "xiaoshou")
@@ -1690,7 +1711,7 @@ Public Class chengben
 
 
             sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
 
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
@@ -1700,8 +1721,8 @@ Public Class chengben
             tt.Close()
 
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
@@ -1717,7 +1738,7 @@ Public Class chengben
 
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
 
             Dim rs As OleDb.OleDbDataReader
             Dim rrs As Decimal
@@ -1750,6 +1771,7 @@ Public Class chengben
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
 
@@ -1792,17 +1814,17 @@ Public Class chengben
             sqlda.SelectCommand.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
             If Trim(onm) <> "001" Then
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                        dayone & "# and shijian<=#" & dayend & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
+                        Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
             Else
                 sqlda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & _
-                 dayone & "# and shijian<=#" & dayend & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
+                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
 
             End If
             sqlda.Fill(mydataset, "xiaoshou")
             DataGrid1.DataSource = mydataset.Tables("xiaoshou")
 
             sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
-               dayone & "# and shijian<=#" & dayend & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
+               Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
 
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
@@ -1812,8 +1834,8 @@ Public Class chengben
             tt.Close()
 
 
-            sqlda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
+            sqlda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & _
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
@@ -1829,7 +1851,7 @@ Public Class chengben
 
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
-                dayone & "# and shijian<=#" & dayend & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
+                Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
 
             Dim rs As OleDb.OleDbDataReader
             Dim rrs As Decimal
@@ -1852,6 +1874,7 @@ Public Class chengben
             End If
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
 
     End Sub

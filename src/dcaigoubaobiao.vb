@@ -27,11 +27,11 @@ Public Class dcaigoubaobiao
     Dim pagenum As Integer = 1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
             Dim str As zhucebiao = New zhucebiao
             Dim cons As String = str.str + "initial catalog = fuzhuang"
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
@@ -65,7 +65,7 @@ Public Class dcaigoubaobiao
             While oder.Read
                 ' This total is quantity times purchase price, row by row; it does not read the
                 ' money column. For example, 3 × 45.50 + 2 × 10.00 gives 156.50. Button6, Button5
-                ' and Button2 use sum(money) instead, so the two totals match only where money
+                ' and Button2 use sum([money]) instead, so the two totals match only where money
                 ' equals shuliang × jinjia.
                 daihuo = daihuo + oder(0) * oder(1)
             End While
@@ -85,11 +85,13 @@ Public Class dcaigoubaobiao
             cn.Dispose()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            cn.Close()
         End Try
     End Sub
 
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+        Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             ' An empty box does nothing. Text with spaces only gets past this check, is trimmed,
             ' and becomes "%%", which matches every non-null bianhao.
@@ -97,7 +99,6 @@ Public Class dcaigoubaobiao
             '数据连接
             Dim str As zhucebiao = New zhucebiao
             Dim cons As String = str.str + "initial catalog = fuzhuang"
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
@@ -128,7 +129,7 @@ Public Class dcaigoubaobiao
             Dim daer As OleDbDataReader
             Dim daihuo As Decimal
             Dim shuliang As Decimal
-            da.SelectCommand.CommandText = "select sum(money) from caigou where shijian>=? and shijian<=? and bianhao like ?"
+            da.SelectCommand.CommandText = "select sum([money]) from caigou where shijian>=? and shijian<=? and bianhao like ?"
             oder = da.SelectCommand.ExecuteReader
             oder.Read()
             ' With no matching rows, SUM returns NULL and CDec throws, so the user sees the catch
@@ -145,6 +146,7 @@ Public Class dcaigoubaobiao
             cn.Dispose()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            cn.Close()
         End Try
     End Sub
 
@@ -205,11 +207,11 @@ Public Class dcaigoubaobiao
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
             Dim str As zhucebiao = New zhucebiao
             Dim cons As String = str.str + "initial catalog = fuzhuang"
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
@@ -252,6 +254,7 @@ Public Class dcaigoubaobiao
             cn.Dispose()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            cn.Close()
         End Try
     End Sub
 
@@ -294,10 +297,10 @@ Public Class dcaigoubaobiao
         Dim day, jz As DateTime
         day = New Date(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
         jz = New Date(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
-        cmd.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
         cmd.Parameters.Add("@day", OleDbType.Date).Value = day
         cmd.Parameters.Add("@jd", OleDbType.Date).Value = jz
         cmd.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox6.Text
+        cmd.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
         e.Graphics.DrawString(pmon, myFont1, System.Drawing.Brushes.Black, myLeft + 50, 20)
         e.Graphics.DrawString("采购报表 ", myFont1, System.Drawing.Brushes.Black, myLeft + 300, 20)
         e.Graphics.DrawString("时间：" + pxiaoshi, myFont1, System.Drawing.Brushes.Black, myLeft + 480, 20)
@@ -318,12 +321,14 @@ Public Class dcaigoubaobiao
 
         End If
         '写入数据
-        cmd.CommandText = "select gongying,xiangmu,danwei,guige,CONVERT(varchar(50),shuliang,1),CONVERT(varchar(50),jinjia,1),CONVERT(varchar(50),money,1),CONVERT(varchar(50),shijian,20) from caigou where shijian>=@day and shijian<=@jd and cangku=@cang"
+        cmd.CommandText = "select gongying,xiangmu,danwei,guige,shuliang,jinjia,[money],shijian from caigou where shijian>=@day and shijian<=@jd and cangku=@cang"
         sale = cmd.ExecuteReader
+        i = 0
         While sale.Read
             ' One entry is added to each list per row, so index n in every list refers to the same
             ' printed line.
-            xiaoshi.Add(0)
+            xiaoshi.Add(sale(0))
+            i = i + 1
             armingcheng.Add(sale(1))
             ardanwei.Add(sale(2))
             arguige.Add(sale(3))
@@ -361,10 +366,13 @@ Public Class dcaigoubaobiao
             count = count + 1
             count1 = count1 + 1
         Next
+        e.HasMorePages = count < i
+        sumcount = sumcount + count1 + 2
+        pagenum = pagenum + 1
 
-        ' The lists are kept while a page is full so the next page can continue from count. A page
-        ' with fewer than 41 rows is treated as the last one and empties every list.
-        If count1 < 41 Then
+        ' The lists are kept while rows remain so the next page can continue from count. The last
+        ' page empties every list and resets the page state.
+        If Not e.HasMorePages Then
             xiaoshi.Clear()
             arshuliang.Clear()
             ardanwei.Clear()
@@ -373,6 +381,9 @@ Public Class dcaigoubaobiao
             ardanjia.Clear()
             arguige.Clear()
             aryouhui.Clear()
+            count = 0
+            sumcount = 0
+            pagenum = 1
         End If
         cn.Close()
     End Sub
@@ -468,11 +479,11 @@ Public Class dcaigoubaobiao
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+        Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
             Dim str As zhucebiao = New zhucebiao
             Dim cons As String = str.str + "initial catalog = fuzhuang"
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
@@ -499,7 +510,7 @@ Public Class dcaigoubaobiao
             Dim shuliang As Decimal
             ' Both the amount and the quantity totals come from SUM, so an empty result throws on
             ' CDec and lands in the catch.
-            da.SelectCommand.CommandText = "select sum(money) from caigou where shijian>=? and shijian<=? and guige=?"
+            da.SelectCommand.CommandText = "select sum([money]) from caigou where shijian>=? and shijian<=? and guige=?"
             oder = da.SelectCommand.ExecuteReader
             oder.Read()
             daihuo = CDec(oder(0))
@@ -514,6 +525,7 @@ Public Class dcaigoubaobiao
             cn.Dispose()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            cn.Close()
         End Try
     End Sub
 
@@ -523,11 +535,11 @@ Public Class dcaigoubaobiao
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
             Dim str As zhucebiao = New zhucebiao
             Dim cons As String = str.str + "initial catalog = fuzhuang"
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
@@ -551,7 +563,7 @@ Public Class dcaigoubaobiao
             Dim daer As OleDbDataReader
             Dim daihuo As Decimal
             Dim shuliang As Decimal
-            da.SelectCommand.CommandText = "select sum(money) from caigou where shijian>=? and shijian<=? and yanse=?"
+            da.SelectCommand.CommandText = "select sum([money]) from caigou where shijian>=? and shijian<=? and yanse=?"
             oder = da.SelectCommand.ExecuteReader
             oder.Read()
             daihuo = CDec(oder(0))
@@ -566,6 +578,7 @@ Public Class dcaigoubaobiao
             cn.Dispose()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            cn.Close()
         End Try
     End Sub
 
@@ -578,10 +591,10 @@ Public Class dcaigoubaobiao
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
             Dim str As zhucebiao = New zhucebiao
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
@@ -624,15 +637,16 @@ Public Class dcaigoubaobiao
             cn.Dispose()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            cn.Close()
         End Try
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
             Dim str As zhucebiao = New zhucebiao
             Dim cons As String = str.str + "initial catalog = fuzhuang"
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
@@ -675,6 +689,7 @@ Public Class dcaigoubaobiao
             cn.Dispose()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            cn.Close()
         End Try
     End Sub
 End Class

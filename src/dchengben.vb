@@ -133,12 +133,12 @@ Public Class dchengben
     ''' quantity totals.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDbDataAdapter
@@ -168,15 +168,15 @@ Public Class dchengben
             If Trim(name) <> "001" Then
                 ' Both bounds go into the SQL text as #...# literals, using the Date's
                 ' current-culture string form.
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and huohao like '" & btm & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & btm & "'"
             Else
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and huohao like '" & btm & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & btm & "'"
             End If
 
             cmda.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
-            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and huohao like '" & btm & "'"
+            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & btm & "'"
             Dim mr As OleDbDataReader
 
             mr = cmda.SelectCommand.ExecuteReader
@@ -188,7 +188,7 @@ Public Class dchengben
             mr.Close()
 
             Dim reader As OleDbDataReader
-            cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and huohao like '" & btm & "'"
+            cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & btm & "'"
             reader = cmda.SelectCommand.ExecuteReader
             reader.Read()
             xianjin = reader(0)
@@ -202,7 +202,7 @@ Public Class dchengben
             Dim newreader As OleDbDataReader
 
             Dim newsumcount As Decimal
-            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and huohao like '" & btm & "'"
+            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & btm & "'"
             ' A Null quantity sum lands in this Catch and shows as "0.00件".
             Try
                 newreader = cmda.SelectCommand.ExecuteReader
@@ -227,6 +227,7 @@ Public Class dchengben
             End If
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
 
     End Sub
@@ -236,12 +237,12 @@ Public Class dchengben
     ''' discount totals. Both branches select the same columns.
     ''' </summary>
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        Dim conc As New OleDB.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDB.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
             Dim cmda As New OleDB.OleDbDataAdapter
             cmda.SelectCommand = New OleDB.OleDbCommand
@@ -264,15 +265,15 @@ Public Class dchengben
             ys = nys.ToString
             ss = nrs.ToString
             If Trim(name) = "001" Then
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,fangshi as 付款方式,leibie as 类别,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & nys & "# and shijian<=#" & nrs & "# ORDER BY id"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,fangshi as 付款方式,leibie as 类别,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "# ORDER BY id"
             Else
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,fangshi as 付款方式,leibie as 类别,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & nys & "# and shijian<=#" & nrs & "# ORDER BY id"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,fangshi as 付款方式,leibie as 类别,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "# ORDER BY id"
 
             End If
 
             cmda.Fill(ds2, "xiaoshou")
             DataGrid1.DataSource = ds2.Tables("xiaoshou")
-            cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & nys & "# and shijian<=#" & nrs & "#"
+            cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "#"
             Dim zong As Decimal
             Dim newreader As OleDbDataReader
 
@@ -287,7 +288,7 @@ Public Class dchengben
             zong = FormatNumber(zong, 2)
             newreader.Close()
 
-            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & nys & "# and shijian<=#" & nrs & "#"
+            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "#"
             Dim mr As OleDbDataReader
 
             mr = cmda.SelectCommand.ExecuteReader
@@ -295,7 +296,7 @@ Public Class dchengben
             chengben = mr(0)
             mr.Close()
 
-            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & nys & "# and shijian<=#" & nrs & "#"
+            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "#"
 
             Dim re1 As OleDbDataReader
             re1 = cmda.SelectCommand.ExecuteReader
@@ -308,7 +309,7 @@ Public Class dchengben
             Label15.Text = "共：" & shuliang & "件"
 
 
-            cmda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & nys & "#and shijian<=#" & nrs & "#"
+            cmda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "#and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "#"
 
             Dim re3 As OleDbDataReader
             re3 = cmda.SelectCommand.ExecuteReader
@@ -334,6 +335,7 @@ Public Class dchengben
             conc.Close()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
 
@@ -341,12 +343,12 @@ Public Class dchengben
     ''' Category query: exact match of leibie against ComboBox4's text, whether picked or typed.
     ''' </summary>
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDB.OleDbDataAdapter
@@ -365,16 +367,16 @@ Public Class dchengben
             ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
             If Trim(name) <> "001" Then
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
 
             Else
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
 
             End If
             cmda.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
-            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
             Dim mr As OleDbDataReader
 
             mr = cmda.SelectCommand.ExecuteReader
@@ -383,7 +385,7 @@ Public Class dchengben
             chengben = mr(0)
             mr.Close()
 
-            cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
             Dim reader As OleDbDataReader
             reader = cmda.SelectCommand.ExecuteReader
             reader.Read()
@@ -398,7 +400,7 @@ Public Class dchengben
             Dim newreader As OleDbDataReader
 
             Dim newsumcount As Decimal
-            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
             Try
                 newreader = cmda.SelectCommand.ExecuteReader
                 newreader.Read()
@@ -422,6 +424,7 @@ Public Class dchengben
             End If
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
     ''' <summary>
@@ -429,12 +432,12 @@ Public Class dchengben
     ''' chengben table.
     ''' </summary>
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDB.OleDbDataAdapter
@@ -460,7 +463,7 @@ Public Class dchengben
             cmda.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
-            cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>@day and shijian<=@jd"
+            cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>@day and shijian<=@jd"
             Dim newreader As OleDbDataReader
 
             newreader = cmda.SelectCommand.ExecuteReader
@@ -472,7 +475,7 @@ Public Class dchengben
 
             ' Cost here is summed from the money column of a separate chengben table, not from the
             ' chengben column of xiaoshou.
-            cmda.SelectCommand.CommandText = "select sum(money) from chengben where shijian>@day and shijian<=@jd"
+            cmda.SelectCommand.CommandText = "select sum([money]) from chengben where shijian>@day and shijian<=@jd"
             Dim mr As OleDbDataReader
 
             mr = cmda.SelectCommand.ExecuteReader
@@ -498,6 +501,7 @@ Public Class dchengben
             conc.Close()
         Catch ex As Exception
             MessageBox.Show("缺少数据")
+            conc.Close()
         End Try
 
 
@@ -542,9 +546,9 @@ Public Class dchengben
         ns = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
         nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
 
-        cmmand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
         cmmand.Parameters.Add("@day", OleDbType.Date).Value = ns
         cmmand.Parameters.Add("@jd", OleDbType.Date).Value = nr
+        cmmand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
 
         e.Graphics.DrawString("销售报表 时间：" & pxiaoshi, font, Brushes.Black, lefta + 300, 20)
         e.Graphics.DrawString("总金额： " & pmon, font, Brushes.Black, lefta + 50, 20)
@@ -568,8 +572,10 @@ Public Class dchengben
         Dim reader As OleDbDataReader
 
         reader = cmmand.ExecuteReader
+        i = 0
         While reader.Read
             xiaoshi.Add(0)
+            i = i + 1
             armingcheng.Add(reader(1))
             ardanwei.Add(reader(2))
             arguige.Add(reader(3))
@@ -607,9 +613,12 @@ Public Class dchengben
             hang += 1
 
         Next kaishi
+        e.HasMorePages = count < i
+        sumcount = sumcount + hang + 2
+        pagenum = pagenum + 1
 
-        ' The row lists are cleared only when this page drew fewer than 41 rows.
-        If hang < 41 Then
+        ' The row lists are cleared, and the page state reset, after the last page.
+        If Not e.HasMorePages Then
             xiaoshi.Clear()
             arshuliang.Clear()
             ardanwei.Clear()
@@ -617,6 +626,11 @@ Public Class dchengben
             armoney.Clear()
             ardanjia.Clear()
             arguige.Clear()
+            aryouhui.Clear()
+            arkehu.Clear()
+            count = 0
+            sumcount = 0
+            pagenum = 1
         End If
 
 
@@ -634,12 +648,12 @@ Public Class dchengben
         cell = DataGrid1.CurrentCell
         str = ComboBox1.Text
 
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDB.OleDbDataAdapter
@@ -657,16 +671,16 @@ Public Class dchengben
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
 
             If Trim(name) <> "001" Then
-                cmda.SelectCommand.CommandText = "select  shijian AS 时间,kehu as 客户备注,haoma as 条码,xiangmu as 款式名称,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and fangshi='" & zhuanyi(Me.ComboBox1.Text) & "'"
+                cmda.SelectCommand.CommandText = "select  shijian AS 时间,kehu as 客户备注,haoma as 条码,xiangmu as 款式名称,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and fangshi='" & zhuanyi(Me.ComboBox1.Text) & "'"
 
             Else
-                cmda.SelectCommand.CommandText = "select  shijian AS 时间,kehu as 客户备注,haoma as 条码,xiangmu as 款式名称,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and fangshi='" & zhuanyi(Me.ComboBox1.Text) & "'"
+                cmda.SelectCommand.CommandText = "select  shijian AS 时间,kehu as 客户备注,haoma as 条码,xiangmu as 款式名称,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and fangshi='" & zhuanyi(Me.ComboBox1.Text) & "'"
 
             End If
 
             cmda.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
-            cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and fangshi='" & zhuanyi(Me.ComboBox1.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and fangshi='" & zhuanyi(Me.ComboBox1.Text) & "'"
 
             Dim newreader As OleDbDataReader
 
@@ -681,7 +695,7 @@ Public Class dchengben
 
             TextBox2.Text = FormatNumber(zong, 2) & " 元"
 
-            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and fangshi='" & zhuanyi(Me.ComboBox1.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and fangshi='" & zhuanyi(Me.ComboBox1.Text) & "'"
             Dim mr As OleDbDataReader
 
             mr = cmda.SelectCommand.ExecuteReader
@@ -701,6 +715,7 @@ Public Class dchengben
             End If
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
 
@@ -708,12 +723,12 @@ Public Class dchengben
     ''' Brand query: exact match of pinpai against ComboBox6's text.
     ''' </summary>
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDb.OleDbDataAdapter
@@ -733,16 +748,16 @@ Public Class dchengben
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
 
             If Trim(name) <> "001" Then
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
             Else
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
 
             End If
 
             cmda.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
-            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
             Dim reda2 As OleDbDataReader
 
             reda2 = cmda.SelectCommand.ExecuteReader
@@ -750,7 +765,7 @@ Public Class dchengben
             chengben = reda2(0)
             reda2.Close()
 
-            cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
             Dim reb As OleDbDataReader
             reb = cmda.SelectCommand.ExecuteReader
 
@@ -766,7 +781,7 @@ Public Class dchengben
             Dim re As OleDbDataReader
             Dim newsumcount As Decimal
 
-            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
 
             Try
                 re = cmda.SelectCommand.ExecuteReader
@@ -790,6 +805,7 @@ Public Class dchengben
             End If
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
 
@@ -798,12 +814,12 @@ Public Class dchengben
     ''' discount totals.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDB.OleDbDataAdapter
@@ -824,16 +840,16 @@ Public Class dchengben
             ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
             If Trim(name) <> "001" Then
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格型号,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,yingyeyuan as 售货员,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格型号,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,yingyeyuan as 售货员,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
 
             Else
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格型号,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,yingyeyuan as 售货员,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格型号,shuliang as 数量,danjia as 售价,[money] as 金额,youhui as 优惠,yingyeyuan as 售货员,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
 
             End If
             cmda.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
-            cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
             Dim reader1 As OleDbDataReader
             reader1 = cmda.SelectCommand.ExecuteReader
 
@@ -841,7 +857,7 @@ Public Class dchengben
             ' Null on an empty range, which throws into the outer Catch.
             xianjin = reader1(0)
             reader1.Close()
-            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
 
             re2 = cmda.SelectCommand.ExecuteReader
 
@@ -851,7 +867,7 @@ Public Class dchengben
             shuliang = FormatNumber(shuliang, 2)
             re2.Close()
 
-            cmda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
 
             re3s = cmda.SelectCommand.ExecuteReader
 
@@ -876,6 +892,7 @@ Public Class dchengben
             Label9.Text = "优惠：" & FormatNumber(youhui, 2)
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
 
@@ -915,9 +932,9 @@ Public Class dchengben
         ' The export ignores the item, category and other filters and re-reads every sale in the
         ' date range, ordered by id. "001" also gets the maoli column.
         If Trim(name) = "001" Then
-            cmd1.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,fangshi as 付款方式,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# ORDER BY id"
+            cmd1.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,fangshi as 付款方式,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# ORDER BY id"
         Else
-            cmd1.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,fangshi as 付款方式,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# ORDER BY id"
+            cmd1.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,fangshi as 付款方式,yingyeyuan as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# ORDER BY id"
 
         End If
 
@@ -970,12 +987,12 @@ Public Class dchengben
     ''' </summary>
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
 
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmd1 As New OleDb.OleDbDataAdapter
@@ -1006,12 +1023,12 @@ Public Class dchengben
             ' One row per xiangmu and danwei pair. AVG(danjia) is the plain mean of row prices,
             ' not weighted by quantity. A row at 100 with 1 piece and a row at 80 with 3 pieces
             ' give 90, while revenue per piece would be 85.
-            cmd1.SelectCommand.CommandText = "select DISTINCT xiangmu as 款式名称,danwei as 单位,sum(shuliang) as 数量,AVG(danjia) as 售价,sum(money) as 金额 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# GROUP BY xiangmu,danwei"
+            cmd1.SelectCommand.CommandText = "select DISTINCT xiangmu as 款式名称,danwei as 单位,sum(shuliang) as 数量,AVG(danjia) as 售价,sum([money]) as 金额 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# GROUP BY xiangmu,danwei"
 
             cmd1.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
-            cmd1.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "#"
+            cmd1.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "#"
             Dim reader As OleDbDataReader
 
             reader = cmd1.SelectCommand.ExecuteReader
@@ -1020,7 +1037,7 @@ Public Class dchengben
             xianjin = reader(0)
             xianjin = FormatNumber(xianjin, 2)
             reader.Close()
-            cmd1.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "#"
+            cmd1.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "#"
 
             Dim mr As OleDbDataReader
 
@@ -1028,7 +1045,7 @@ Public Class dchengben
             mr.Read()
             chengben = mr(0)
             mr.Close()
-            cmd1.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "#"
+            cmd1.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "#"
 
             Dim newre As OleDbDataReader
             newre = cmd1.SelectCommand.ExecuteReader
@@ -1039,7 +1056,7 @@ Public Class dchengben
             shuliang = FormatNumber(shuliang, 2)
             newre.Close()
             Label15.Text = CStr(shuliang) & "件"
-            cmd1.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "#"
+            cmd1.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "#"
 
             Dim newrezhe As OleDbDataReader
             newrezhe = cmd1.SelectCommand.ExecuteReader
@@ -1064,6 +1081,7 @@ Public Class dchengben
             conc.Close()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
 
@@ -1071,12 +1089,12 @@ Public Class dchengben
     ''' Size query, optionally narrowed to one exact haoma typed in TextBox8.
     ''' </summary>
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDb.OleDbDataAdapter
@@ -1101,15 +1119,15 @@ Public Class dchengben
                 ' TextBox8 is tested without Trim, so a box holding only spaces takes the
                 ' exact-haoma branch.
                 If TextBox8.Text = "" Then
-                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
+                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
                 Else
-                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
                 End If
             Else
                 If TextBox8.Text = "" Then
-                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
+                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
                 Else
-                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
                 End If
             End If
 
@@ -1118,9 +1136,9 @@ Public Class dchengben
             ' Each total repeats the same TextBox8 test so the sums cover the same rows as the
             ' grid.
             If TextBox8.Text = "" Then
-                cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
             Else
-                cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
             End If
 
             Dim reda2 As OleDbDataReader
@@ -1130,9 +1148,9 @@ Public Class dchengben
             chengben = reda2(0)
             reda2.Close()
             If TextBox8.Text = "" Then
-                cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
             Else
-                cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
             End If
             Dim reb As OleDbDataReader
 
@@ -1148,9 +1166,9 @@ Public Class dchengben
             Dim re As OleDbDataReader
             Dim newsumcount As Decimal
             If TextBox8.Text = "" Then
-                cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
             Else
-                cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
             End If
             Try
 
@@ -1176,6 +1194,7 @@ Public Class dchengben
             End If
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
 
@@ -1184,12 +1203,12 @@ Public Class dchengben
     ''' the same test.
     ''' </summary>
     Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDb.OleDbDataAdapter
@@ -1212,24 +1231,24 @@ Public Class dchengben
             cmda.SelectCommand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
             If Trim(name) <> "001" Then
                 If TextBox8.Text = "" Then
-                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
+                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
                 Else
-                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
                 End If
             Else
                 If TextBox8.Text = "" Then
-                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
+                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
                 Else
-                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                    cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
                 End If
             End If
 
             cmda.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
             If TextBox8.Text = "" Then
-                cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
             Else
-                cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
             End If
 
             Dim reda2 As OleDbDataReader
@@ -1239,9 +1258,9 @@ Public Class dchengben
             chengben = reda2(0)
             reda2.Close()
             If TextBox8.Text = "" Then
-                cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
             Else
-                cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
             End If
             Dim reb As OleDbDataReader
 
@@ -1257,9 +1276,9 @@ Public Class dchengben
             Dim re As OleDbDataReader
             Dim newsumcount As Decimal
             If TextBox8.Text = "" Then
-                cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
             Else
-                cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
+                cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'and haoma='" & zhuanyi(Me.TextBox8.Text) & "'"
             End If
             Try
 
@@ -1284,6 +1303,7 @@ Public Class dchengben
             End If
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
 
@@ -1316,12 +1336,12 @@ Public Class dchengben
     ''' Customer query: exact match of kehu against ComboBox5's text.
     ''' </summary>
     Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDb.OleDbDataAdapter
@@ -1339,16 +1359,16 @@ Public Class dchengben
             ny = New DateTime(Me.DateTimePicker1.Value.Year, Me.DateTimePicker1.Value.Month, Me.DateTimePicker1.Value.Day, 0, 0, 1)
             nr = New DateTime(Me.DateTimePicker2.Value.Year, Me.DateTimePicker2.Value.Month, Me.DateTimePicker2.Value.Day, 23, 59, 59)
             If Trim(name) <> "001" Then
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
             Else
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,[money] as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
 
             End If
 
             cmda.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
-            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
             Dim reda2 As OleDbDataReader
 
             reda2 = cmda.SelectCommand.ExecuteReader
@@ -1356,7 +1376,7 @@ Public Class dchengben
             chengben = reda2(0)
             reda2.Close()
 
-            cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
             Dim reb As OleDbDataReader
             reb = cmda.SelectCommand.ExecuteReader
 
@@ -1369,7 +1389,7 @@ Public Class dchengben
             TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
             Dim re As OleDbDataReader
             Dim newsumcount As Decimal
-            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
 
             Try
                 re = cmda.SelectCommand.ExecuteReader
@@ -1393,6 +1413,7 @@ Public Class dchengben
             End If
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
 
@@ -1400,12 +1421,12 @@ Public Class dchengben
     ''' Supplier query: exact match of gongying against ComboBox7's text.
     ''' </summary>
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
             Dim varconnsrtingc As String
             varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
-            Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
             conc.Open()
 
             Dim cmda As New OleDb.OleDbDataAdapter
@@ -1426,17 +1447,17 @@ Public Class dchengben
             cmda.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = nr
             cmda.SelectCommand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
             If Trim(name) <> "001" Then
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
 
             Else
-                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
+                cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
 
             End If
 
             cmda.Fill(ds, "xiaoshou")
             DataGrid1.DataSource = ds.Tables("xiaoshou")
 
-            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
             Dim reda2 As OleDbDataReader
 
             reda2 = cmda.SelectCommand.ExecuteReader
@@ -1444,7 +1465,7 @@ Public Class dchengben
             chengben = reda2(0)
             reda2.Close()
 
-            cmda.SelectCommand.CommandText = "select sum(money) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
             Dim reb As OleDbDataReader
             reb = cmda.SelectCommand.ExecuteReader
 
@@ -1457,7 +1478,7 @@ Public Class dchengben
             TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
             Dim re As OleDbDataReader
             Dim newsumcount As Decimal
-            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & ny & "# and shijian<=#" & nr & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
+            cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
 
             Try
                 re = cmda.SelectCommand.ExecuteReader
@@ -1483,6 +1504,7 @@ Public Class dchengben
             End If
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
+            conc.Close()
         End Try
     End Sub
 End Class

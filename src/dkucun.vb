@@ -100,7 +100,7 @@ Public Class dkucun
                 ' Only the "001" name gets the cost price and cost amount columns. Other users get
                 ' the same query without them.
                 If Trim(username) = "001" Then
-                    objDataAdapter.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 货号,tiaoma as 条码,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 成本价,money as 成本金额,shoujia as 售价,shoujiamoney as 售价金额 from kucun where cangku=? order by bianhao"
+                    objDataAdapter.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 货号,tiaoma as 条码,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 成本价,[money] as 成本金额,shoujia as 售价,shoujiamoney as 售价金额 from kucun where cangku=? order by bianhao"
                 Else
                     objDataAdapter.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 货号,tiaoma as 条码,guige as 尺码,yanse as 颜色,shuliang as 数量,shoujia as 售价,shoujiamoney as 售价金额 from kucun where cangku=? order by bianhao"
                 End If
@@ -108,7 +108,7 @@ Public Class dkucun
                 objDataAdapter.Fill(objDs, "kucun")
                 DataGrid1.DataSource = objDs.Tables("kucun")
                 Dim kucuns As Decimal
-                objDataAdapter.SelectCommand.CommandText = "select sum(money) from kucun"
+                objDataAdapter.SelectCommand.CommandText = "select sum([money]) from kucun"
                 Dim dr As OleDbDataReader = objDataAdapter.SelectCommand.ExecuteReader
                 dr.Read()
                 kucuns = dr(0)
@@ -185,7 +185,7 @@ Public Class dkucun
             ' totals below reuse these two values.
             objDataAdapter2.SelectCommand.Parameters.AddWithValue("@cang", Me.TextBox3.Text)
             If Trim(username) = "001" Then
-                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,money as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价 from kucun where bianhao like ? and cangku=?"
+                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,[money] as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价 from kucun where bianhao like ? and cangku=?"
             Else
                 objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价 from kucun where bianhao like ? and cangku=?"
             End If
@@ -193,7 +193,7 @@ Public Class dkucun
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr As Decimal
-            objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where bianhao like ? and cangku=?"
+            objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where bianhao like ? and cangku=?"
             ' SUM over no matching rows returns Null, and assigning DBNull to a Decimal throws. A
             ' search with no hits therefore ends in the message box, after the grid has already
             ' been replaced with the empty result, and the labels keep their previous text.
@@ -311,7 +311,7 @@ Public Class dkucun
             username = dl.name()
             If Trim(username) = "001" Then
                 ' The grouped query has no ? placeholder, so the grid lists every cangku.
-                objDataAdapter2.SelectCommand.CommandText = "select DISTINCT bianhao as 款式编号,xiangmu as 名称,sum(shuliang) as 数量,sum(money) as 金额,sum(shoujiamoney) as 售价金额 from kucun  GROUP BY bianhao,xiangmu"
+                objDataAdapter2.SelectCommand.CommandText = "select DISTINCT bianhao as 款式编号,xiangmu as 名称,sum(shuliang) as 数量,sum([money]) as 金额,sum(shoujiamoney) as 售价金额 from kucun  GROUP BY bianhao,xiangmu"
             Else
                 objDataAdapter2.SelectCommand.CommandText = "select DISTINCT bianhao as 款式编号,xiangmu as 名称,sum(shuliang) as 数量,sum(shoujiamoney) as 售价金额 from kucun  GROUP BY bianhao,xiangmu"
             End If
@@ -320,7 +320,7 @@ Public Class dkucun
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr As Decimal
-            objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where cangku=?"
+            objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
             zz = dr(0)
@@ -462,7 +462,7 @@ Public Class dkucun
             Dim username As String
             username = dl.name()
             If Trim(username) = "001" Then
-                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,money as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价 from kucun where leibie=? and cangku=?"
+                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,[money] as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价 from kucun where leibie=? and cangku=?"
             Else
                 objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价 from kucun where leibie=? and cangku=?"
             End If
@@ -471,7 +471,7 @@ Public Class dkucun
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr As Decimal
             objDataAdapter2.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox3.Text
-            objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where leibie=? and cangku=?"
+            objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where leibie=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
             zz = dr(0)
@@ -525,7 +525,7 @@ Public Class dkucun
         Dim objDs As New DataSet
         nam = dl.name()
         If Trim(nam) = "001" Then
-            objDataAdapter.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,danwei as 单位,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 成本价,money as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,leibie as 类别 from kucun where cangku=? order by bianhao"
+            objDataAdapter.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,danwei as 单位,guige as 尺码,yanse as 颜色,shuliang as 数量,danjia as 成本价,[money] as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,leibie as 类别 from kucun where cangku=? order by bianhao"
         Else
             objDataAdapter.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,danwei as 单位,guige as 尺码,yanse as 颜色,shuliang as 数量,shoujia as 售价,shoujiamoney as 售价金额,leibie as 类别 from kucun where cangku=? order by bianhao"
         End If
@@ -630,7 +630,7 @@ Public Class dkucun
             Dim username As String
             username = dl.name()
             If Trim(username) = "001" Then
-                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,money as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价,gongying as 供货商 from kucun where gongying=? and cangku=?"
+                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,[money] as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价,gongying as 供货商 from kucun where gongying=? and cangku=?"
             Else
                 objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价,gongying as 供货商 from kucun where gongying=? and cangku=?"
             End If
@@ -638,7 +638,7 @@ Public Class dkucun
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr As Decimal
-            objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where gongying=? and cangku=?"
+            objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where gongying=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
             zz = dr(0)
@@ -755,9 +755,9 @@ Public Class dkucun
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr, kucun As Decimal
             If Me.TextBox7.Text = "" Then
-                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where yanse=? and cangku=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where yanse=? and cangku=?"
             Else
-                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where yanse=? and bianhao=? and cangku=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where yanse=? and bianhao=? and cangku=?"
             End If
 
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
@@ -831,9 +831,9 @@ Public Class dkucun
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr, kucun As Decimal
             If Me.TextBox7.Text = "" Then
-                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where guige=? and cangku=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where guige=? and cangku=?"
             Else
-                objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where guige=? and bianhao=? and cangku=?"
+                objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where guige=? and bianhao=? and cangku=?"
             End If
 
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
@@ -894,7 +894,7 @@ Public Class dkucun
             Dim username As String
             username = dl.name()
             If Trim(username) = "001" Then
-                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,money as 成本金额,shoujia as 售价,shoujiamoney as 售价金额 from kucun where xiangmu=? and cangku=?"
+                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,[money] as 成本金额,shoujia as 售价,shoujiamoney as 售价金额 from kucun where xiangmu=? and cangku=?"
             Else
                 objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,shoujia as 售价,shoujiamoney as 售价金额 from kucun where xiangmu=? and cangku=?"
             End If
@@ -903,7 +903,7 @@ Public Class dkucun
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr As Decimal
 
-            objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where xiangmu=? and cangku=?"
+            objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where xiangmu=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
             zz = dr(0)
@@ -966,7 +966,7 @@ Public Class dkucun
         If Trim(nam) = "001" Then
             ' The query has no ? placeholder and no parameter is added, so the summary covers
             ' every cangku.
-            objDataAdapter.SelectCommand.CommandText = "select DISTINCT bianhao as 款式编号,xiangmu as 名称,sum(shuliang) as 数量,danwei as 单位,sum(money) as 金额,sum(shoujiamoney) as 售价金额 from kucun  GROUP BY bianhao,xiangmu,danwei"
+            objDataAdapter.SelectCommand.CommandText = "select DISTINCT bianhao as 款式编号,xiangmu as 名称,sum(shuliang) as 数量,danwei as 单位,sum([money]) as 金额,sum(shoujiamoney) as 售价金额 from kucun  GROUP BY bianhao,xiangmu,danwei"
         Else
             objDataAdapter.SelectCommand.CommandText = "select DISTINCT bianhao as 款式编号,xiangmu as 名称,sum(shuliang) as 数量,danwei as 单位,sum(shoujiamoney) as 售价金额 from kucun  GROUP BY bianhao,xiangmu,danwei"
         End If
@@ -1021,7 +1021,7 @@ Public Class dkucun
             Dim username As String
             username = dl.name()
             If Trim(username) = "001" Then
-                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,money as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价 from kucun where pinpai=? and cangku=?"
+                objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,danjia as 平均成本,[money] as 成本金额,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价 from kucun where pinpai=? and cangku=?"
             Else
                 objDataAdapter2.SelectCommand.CommandText = "select xiangmu as 名称,bianhao as 编号,tiaoma as 条码,shuliang as 数量,danwei as 单位,guige as 尺码,yanse as 颜色,shoujia as 售价,shoujiamoney as 售价金额,pifa as 批发价 from kucun where pinpai=? and cangku=?"
             End If
@@ -1030,7 +1030,7 @@ Public Class dkucun
             DataGrid1.DataSource = objDs.Tables("kucun")
             Dim zz, rr As Decimal
             objDataAdapter2.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox3.Text
-            objDataAdapter2.SelectCommand.CommandText = "select sum(money) from kucun where pinpai=? and cangku=?"
+            objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where pinpai=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
             zz = dr(0)

@@ -162,7 +162,7 @@ Public Class panku
             mysqlc.ExecuteNonQuery()
             ' There is no target column list, so this select list must match the column order of
             ' panku exactly.
-            mysqlc.CommandText = "INSERT INTO panku SELECT shijian,gongying,xiangmu,bianhao,shuliang,danwei,money,danjia,shoujia,yanse,guige,cangku,leibie,youxiaoqi,chandi,caigoushu,caigoujin,xiaoshoujin,xiaoshoushu,xiaoshoudj,zhujima,huohao,shijishu FROM kucun where cangku=@cangku"
+            mysqlc.CommandText = "INSERT INTO panku SELECT shijian,gongying,xiangmu,bianhao,shuliang,danwei,[money],danjia,shoujia,yanse,guige,cangku,leibie,youxiaoqi,chandi,caigoushu,caigoujin,xiaoshoujin,xiaoshoushu,xiaoshoudj,zhujima,huohao,shijishu FROM kucun where cangku=@cangku"
             mysqlc.ExecuteNonQuery()
             mydata = New SqlClient.SqlDataAdapter
             mydata.SelectCommand = New SqlCommand

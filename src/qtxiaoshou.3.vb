@@ -95,7 +95,7 @@ Partial Public Class qtxiaoshou
 
             ' Matches today's day, year and month, one payment method and this cashier. Single
             ' quotes in the cashier name are doubled so the SQL literal stays closed.
-            sqlcmd.CommandText = "select sum(money) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs1 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs1 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
             mydater = sqlcmd.ExecuteReader
 
@@ -117,7 +117,7 @@ Partial Public Class qtxiaoshou
             ' All five must be set before Print is called.
             yinhang = CStr(dyinhang)
 
-            sqlcmd.CommandText = "select sum(money) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs2 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs2 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
             Dim mydater111 As OleDbDataReader
             mydater111 = sqlcmd.ExecuteReader
@@ -135,7 +135,7 @@ Partial Public Class qtxiaoshou
             ' FormatNumber gives text with two decimals, for example 35 becomes "35.00".
             xianjin = FormatNumber((dxianj), 2)
 
-            sqlcmd.CommandText = "select sum(money) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs11 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs11 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
             Dim mydater112 As OleDbDataReader
             mydater112 = sqlcmd.ExecuteReader
@@ -154,7 +154,7 @@ Partial Public Class qtxiaoshou
 
 
             sqlcmd.Parameters.Add("@shui", OleDbType.Integer).Value = 1
-            sqlcmd.CommandText = "select sum(money) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs3 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs3 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
             Dim mydater113 As OleDbDataReader
             mydater113 = sqlcmd.ExecuteReader

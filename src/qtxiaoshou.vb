@@ -96,9 +96,9 @@ Partial Public Class qtxiaoshou
                 ' A wholesale sale is priced from the pifa column. Every other sale type is priced
                 ' from shoujia. The other columns are read in the same order either way.
                 If Trim(ComboBox2.Text) = "批发" Then
-                    comm.CommandText = "select pifa,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
+                    comm.CommandText = "select pifa,shuliang,xiangmu,[money],danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
                 Else
-                    comm.CommandText = "select shoujia,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
+                    comm.CommandText = "select shoujia,shuliang,xiangmu,[money],danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
                 End If
                 comm.Parameters.AddWithValue("?", sptiaoma)
                 Dim bi As OleDbDataReader
@@ -214,7 +214,7 @@ Partial Public Class qtxiaoshou
 
                         ' The time is placed in the SQL as a Jet date literal between # signs.
                         ' Only the remaining 23 columns take parameters.
-                        comm.CommandText = "insert into xiaoshou(shijian,xiangmu,haoma,shuliang,danjia,yingshou,[money],chengben,zhiban,zhuangtai,guige,cangku,leibie,danwei,youhui,qiantai,jinjia,maoli,yingyeyuan,yanse,kehu,fangshi,huohao,pinpai)values(#" & Convert.ToDateTime(Now.ToString) & "#,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
+                        comm.CommandText = "insert into xiaoshou(shijian,xiangmu,haoma,shuliang,danjia,yingshou,[money],chengben,zhiban,zhuangtai,guige,cangku,leibie,danwei,youhui,qiantai,jinjia,maoli,yingyeyuan,yanse,kehu,fangshi,huohao,pinpai)values(#" & Format(Now, "yyyy-MM-dd HH:mm:ss") & "#,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
                         comm.Parameters.Clear()
                         ' OLE DB matches parameters by position, not by name. This array must keep
                         ' exactly the order of the column list above, 23 values for 23
@@ -232,7 +232,7 @@ Partial Public Class qtxiaoshou
                         Dim zzhje As Decimal
                         Dim fafa As Integer
                         Dim zongjia As Decimal
-                        comm.CommandText = "select shuliang,money,danjia,shoujiamoney,shoujia from kucun where tiaoma =?"
+                        comm.CommandText = "select shuliang,[money],danjia,shoujiamoney,shoujia from kucun where tiaoma =?"
                         comm.Parameters.Clear()
                         comm.Parameters.AddWithValue("?", sptiaoma)
                         Dim shk As OleDbDataReader
@@ -272,7 +272,7 @@ Partial Public Class qtxiaoshou
                         ' The summary row takes 18 positional values, and the array below must
                         ' follow the column list in the same order. yushu fills the purchase
                         ' quantity, purchase amount and unit price columns with 0 for a sale.
-                        comm.CommandText = "insert into huizong(shijian,guige,xiangmu,bianhao,caigoushu,caigoujin,danwei,danjia,xiaoshoujin,shoujia,xiaoshoushu,yushuliang,[money],yumoney,leibie,cangku,yanse,jinjiacaigou,jinjiaxiaoshou) values (#" & Convert.ToDateTime(Now.ToString) & "#,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
+                        comm.CommandText = "insert into huizong(shijian,guige,xiangmu,bianhao,caigoushu,caigoujin,danwei,danjia,xiaoshoujin,shoujia,xiaoshoushu,yushuliang,[money],yumoney,leibie,cangku,yanse,jinjiacaigou,jinjiaxiaoshou) values (#" & Format(Now, "yyyy-MM-dd HH:mm:ss") & "#,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
                         comm.Parameters.Clear()
                         For Each zhi As String In New String() {tiaomw, wmc, sptiaoma, yushu, yushu, chuguiliu, yushu, zhixiao, shr, shuliang.Text, fafa, jinjiakucun, dfgjk, geshu, fangshi, byyc, zhujia, jinzong}
                             comm.Parameters.AddWithValue("?", If(zhi, ""))

@@ -130,9 +130,9 @@ Partial Public Class xiaoshou
                 ' Wholesale reads pifa and any other mode reads shoujia. Either way the price is
                 ' column 0, so dj below always takes the chosen price.
                 If Trim(ComboBox2.Text) = "批发" Then
-                    tmp_cmd.CommandText = "select pifa,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
+                    tmp_cmd.CommandText = "select pifa,shuliang,xiangmu,[money],danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
                 Else
-                    tmp_cmd.CommandText = "select shoujia,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
+                    tmp_cmd.CommandText = "select shoujia,shuliang,xiangmu,[money],danwei,danjia,leibie,guige,yanse,bianhao,pinpai from kucun where tiaoma=?"
                 End If
                 ' The list was emptied above, so this is the only value and it fills the single ?
                 ' of the query.
@@ -283,7 +283,7 @@ Partial Public Class xiaoshou
                         tmp_cmd.ExecuteNonQuery()
                         ' Stock is read again just before the update, so the new level is based on
                         ' the stored count at that point.
-                        tmp_cmd.CommandText = "select shuliang,money,danjia,shoujiamoney,shoujia from kucun where tiaoma =?"
+                        tmp_cmd.CommandText = "select shuliang,[money],danjia,shoujiamoney,shoujia from kucun where tiaoma =?"
                         tmp_cmd.Parameters.Clear()
                         tmp_cmd.Parameters.AddWithValue("@tiaoma", sptiaoma)
                         Dim tmp_dr As OleDbDataReader = tmp_cmd.ExecuteReader

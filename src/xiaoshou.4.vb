@@ -104,9 +104,9 @@ Partial Public Class xiaoshou
             ' Wholesale ("批发") takes pifa as the base price, otherwise shoujia. Both sit in column
             ' 0, so the reader indexes below stay the same.
             If Trim(ComboBox2.Text) = "批发" Then
-                Kucuncomm.CommandText = "select pifa,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai,gongying from kucun where tiaoma=?"
+                Kucuncomm.CommandText = "select pifa,shuliang,xiangmu,[money],danwei,danjia,leibie,guige,yanse,bianhao,pinpai,gongying from kucun where tiaoma=?"
             Else
-                Kucuncomm.CommandText = "select shoujia,shuliang,xiangmu,money,danwei,danjia,leibie,guige,yanse,bianhao,pinpai,gongying from kucun where tiaoma=?"
+                Kucuncomm.CommandText = "select shoujia,shuliang,xiangmu,[money],danwei,danjia,leibie,guige,yanse,bianhao,pinpai,gongying from kucun where tiaoma=?"
             End If
             Kucuncomm.Parameters.Clear()
             Kucuncomm.Parameters.AddWithValue("?", scon)

@@ -3,8 +3,9 @@
 ' "Data Source" is opened by its name in the folder given by ZHIYING_DATA (default: the Data folder
 ' beside the program); a missing file is made from schema.sql. What the given SQL relies on from
 ' Jet is done here: ? and @name markers, and names that name no column, take the parameters by
-' position; #date# literals are read in the current culture; day(), month() and year(). As in Jet,
-' a reader left open does not stop other connections' writes: the file keeps SQLite's WAL journal.
+' position; #date# literals are read month-first, as Jet reads them; day(), month() and year(). As
+' in Jet, a reader left open does not stop other connections' writes: the file keeps SQLite's WAL
+' journal.
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
@@ -123,7 +124,7 @@ Namespace Global.System.Data.OleDb
         Private Function Zhunbei(ByVal sql As String) As SqliteCommand
             Dim shu As Integer = 0
             sql = Waimian(sql, Function(s) Regex.Replace(s, "#([^#]+)#|\?|@\w+", Function(m)
-                                                                                     If m.Groups(1).Success Then Return "'" & Riqi(Date.Parse(m.Groups(1).Value, CultureInfo.CurrentCulture)) & "'"
+                                                                                     If m.Groups(1).Success Then Return "'" & Riqi(Date.Parse(m.Groups(1).Value, CultureInfo.InvariantCulture)) & "'"
                                                                                      shu += 1
                                                                                      Return "?"
                                                                                  End Function))

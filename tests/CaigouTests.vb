@@ -38,6 +38,7 @@ Public Class CaigouTests
 
     <Theory, InlineData(GetType(caigoubaobiao)), InlineData(GetType(dcaigoubaobiao))>
     Public Sub EachFilterSelectsItsRowsWithTheirTotals(ByVal chuang As Type)
+        Rixianyuehou()
         Dim f As Form = Kaichuang(chuang)
         For Each chaxun As String() In {({"TextBox1", "B6901", "Button6"}), ({"ComboBox1", "上衣", "Button7"}), ({"ComboBox2", "L", "Button5"}), ({"ComboBox3", "红", "Button2"}), ({"ComboBox4", "品牌甲", "Button8"}), ({"ComboBox5", "供货商甲", "Button4"})}
             Kj(f, chaxun(0)).Text = chaxun(1)

@@ -19,6 +19,7 @@ Public MustInherit Class Changjing
     Private ReadOnly daan As New Queue(Of Object)
     Private ReadOnly jiu As String(,) = GetAllSettings(App, "zhucebiao")
     Private ReadOnly kaishi As Date = Now
+    Private ReadOnly wenhua As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
     Private WithEvents jishiqi As Timer
 
     Protected Sub New()
@@ -29,6 +30,7 @@ Public MustInherit Class Changjing
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If jishiqi IsNot Nothing Then jishiqi.Stop()
+        Threading.Thread.CurrentThread.CurrentCulture = wenhua
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
             f.Dispose()
         Next
@@ -39,6 +41,11 @@ Public MustInherit Class Changjing
             Next
         End If
         If Directory.Exists(Mulu) Then Directory.Delete(Mulu, True)
+    End Sub
+
+    ''' <summary>The machine writes dates day-first, as in Britain.</summary>
+    Protected Shared Sub Rixianyuehou()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
     End Sub
 
     Protected Sub Sheding(ByVal jian As String, ByVal zhi As String)

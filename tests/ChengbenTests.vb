@@ -48,6 +48,7 @@ Public Class ChengbenTests
 
     <Theory, InlineData(GetType(chengben)), InlineData(GetType(dchengben))>
     Public Sub EachFilterSelectsItsRowsWithTheirTotals(ByVal chuang As Type)
+        Rixianyuehou()
         Dim f As Form = Kaichuang(chuang)
         For Each chaxun As String() In {({"TextBox8", "6901", "Button2"}), ({"ComboBox4", "上衣", "Button5"}), ({"ComboBox1", "现金", "Button8"}), ({"ComboBox6", "品牌甲", "Button10"}),
                                         ({"TextBox4", "张三", "Button1"}), ({"ComboBox2", "L", "Button11"}), ({"ComboBox3", "红", "Button12"}), ({"ComboBox5", "客户甲", "Button13"}), ({"ComboBox7", "供货商甲", "Button4"})}
