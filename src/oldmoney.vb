@@ -8,13 +8,9 @@ Public Class oldmoney
     Function oldmy(ByVal kh) As Decimal
         Dim mycn As OleDb.OleDbConnection
         Try '获取系统余额
-            Dim mycom As Integer '数字
-            Dim mybuad As Integer '波特率
-            Dim mycia As zhucebiao = New zhucebiao
-            Dim mycm, mycm1 As OleDb.OleDbCommand
+            Dim mycm As OleDb.OleDbCommand
             Dim myread As OleDb.OleDbDataReader
             Dim mymoney As Decimal
-            Dim mycard As String
             mycn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             mycn.Open()
             mycm = New OleDb.OleDbCommand

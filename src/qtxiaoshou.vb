@@ -1,5 +1,4 @@
 Imports System.Data.OleDb
-Imports System.Data.OleDb.OleDbCommand
 Imports System.Drawing.Printing
 Partial Public Class qtxiaoshou
     Inherits System.Windows.Forms.Form
@@ -52,10 +51,10 @@ Partial Public Class qtxiaoshou
                 bianhao.Text = sptiaoma
                 Dim sk As New zhucebiao
                 qtai = sk.tai
-                Dim classty As Decimal
-                Dim geshu As String
+                Dim shijia As Decimal
+                Dim spleibie As String
                 Dim a As Integer
-                Dim c As String
+                Dim yingyeyuan As String
 
                 Dim conn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
                 conn.Open()
@@ -89,10 +88,6 @@ Partial Public Class qtxiaoshou
                 End If
                 ctiao.Close()
                 count = count + 1
-                Dim g As Integer
-                For g = 0 To 1000
-                    g = g + 1
-                Next
                 ' A wholesale sale is priced from the pifa column. Every other sale type is priced
                 ' from shoujia. The other columns are read in the same order either way.
                 If Trim(ComboBox2.Text) = "批发" Then
@@ -106,37 +101,37 @@ Partial Public Class qtxiaoshou
 
                     bi = comm.ExecuteReader()
 
-                    Dim chuguiliu As String
+                    Dim danwei As String
                     Dim yanse As String
-                    Dim wzlsh As String  '物资零售货号从库存中取出
-                    Dim wmc As String
-                    Dim tiaom As String
-                    Dim zjmc16 As String
+                    Dim huohao As String  '物资零售货号从库存中取出
+                    Dim xiangmu As String
+                    Dim guige As String
+                    Dim pinpai As String
                     ' If several kucun rows share the barcode, the last row's values win.
                     While bi.Read()
                         dj = bi(0)
                         kushu = bi(1)
-                        wmc = bi(2)
+                        xiangmu = bi(2)
                         kumoney = bi(3)
-                        chuguiliu = bi(4)
+                        danwei = bi(4)
                         kudan = bi(5)
-                        geshu = bi(6)
-                        tiaom = bi(7)
+                        spleibie = bi(6)
+                        guige = bi(7)
                         yanse = bi(8)
-                        wzlsh = bi(9)
-                        zjmc16 = bi(10)
+                        huohao = bi(9)
+                        pinpai = bi(10)
 
                     End While
                     bi.Close()
-                    Label12.Text = wmc
-                    leibie.Text = geshu
+                    Label12.Text = xiangmu
+                    leibie.Text = spleibie
                     linshidj = dj
-                    Label4.Text = wzlsh
+                    Label4.Text = huohao
                     If danjia.Text = "" Then
                         danjia.Text = Math.Round(dj, 1)
-                        classty = Math.Round(dj, 1)
+                        shijia = Math.Round(dj, 1)
                     Else
-                        classty = CStr(Math.Round(CType(danjia.Text, Decimal), 1))
+                        shijia = Math.Round(CType(danjia.Text, Decimal), 1)
                     End If
 
                     Dim jibie As String
@@ -146,53 +141,41 @@ Partial Public Class qtxiaoshou
                     If Trim(jibie) = "是" Then
                         If (Trim(Label17.Text) = "白金卡") Then
                             danjia.Text = Math.Round(dj * 80 / 100, 1)
-                            classty = Math.Round(dj * 80 / 100, 1)
+                            shijia = Math.Round(dj * 80 / 100, 1)
                         ElseIf (Trim(Label17.Text) = "金卡") Then
                             danjia.Text = Math.Round(dj * 85 / 100, 1)
-                            classty = Math.Round(dj * 85 / 100, 1)
+                            shijia = Math.Round(dj * 85 / 100, 1)
                         ElseIf (Trim(Label17.Text) = "银卡") Then
                             danjia.Text = Math.Round(dj * 90 / 100, 1)
-                            classty = Math.Round(dj * 90 / 100, 1)
+                            shijia = Math.Round(dj * 90 / 100, 1)
                         ElseIf (Trim(Label17.Text) = "普通卡") Then
                             danjia.Text = Math.Round(dj * 95 / 100, 1)
-                            classty = Math.Round(dj * 95 / 100, 1)
+                            shijia = Math.Round(dj * 95 / 100, 1)
                         End If
                     End If
                     ' Label29 holds a whole-number percentage, which overrides the price above. For
                     ' example, 75 on dj 200 gives 150.
                     If (Trim(Label29.Text) <> "") Then
                         danjia.Text = Math.Round(dj * CType(Label29.Text, Integer) / 100, 2)
-                        classty = Math.Round(dj * CType(Label29.Text, Integer) / 100, 2)
+                        shijia = Math.Round(dj * CType(Label29.Text, Integer) / 100, 2)
                     End If
 
                     Dim zhixiao As String
-                    zhixiao = Math.Round(classty * CType(shuliang.Text, Decimal), 1)
+                    zhixiao = Math.Round(shijia * CType(shuliang.Text, Decimal), 1)
                     jilushu = jilushu + 1
-                    Dim woiuc As String
-                    woiuc = bianhao.Text
-                    Dim clw As String
-                    clw = Now.ToString
                     Try
-                        yingshou.Text = Math.Round(classty * CType(shuliang.Text, Decimal), 1)
-                        Dim yj As String
-                        yj = Math.Round(classty * CType(shuliang.Text, Decimal), 1)
+                        yingshou.Text = Math.Round(shijia * CType(shuliang.Text, Decimal), 1)
                         ' Label7 is the running total of the current receipt. It is printed as the
                         ' grand total and reset to 0 after printing.
-                        Label7.Text = Math.Round(classty * CType(shuliang.Text, Decimal) + CType(Label7.Text, Decimal), 1)
+                        Label7.Text = Math.Round(shijia * CType(shuliang.Text, Decimal) + CType(Label7.Text, Decimal), 1)
                         Dim danheshouyinyuan As String = sk.name
                         qtai = sk.tai
                         jilushu = jilushu + 1
                         Dim sd As String
                         sd = sk.shouhuo
                         If Trim(sd) = "yes" Then
-                            c = ""
+                            yingyeyuan = ""
                         End If
-                        Dim shr As String
-                        shr = classty
-                        Dim byyc As String
-                        byyc = yanse
-                        Dim tiaomw As String
-                        tiaomw = tiaom
 
                         Dim zhuangtai As String
                         zhuangtai = "未打印"
@@ -200,15 +183,15 @@ Partial Public Class qtxiaoshou
                         fangshi = "01"
                         Dim mao As Decimal
                         ' mao is the discount given on this line: list price minus charged price,
-                        ' times quantity. For example, dj 100, classty 80 and quantity 2 give 40.
-                        mao = dj * CType(shuliang.Text, Decimal) - classty * CType(shuliang.Text, Decimal)
+                        ' times quantity. For example, dj 100, shijia 80 and quantity 2 give 40.
+                        mao = dj * CType(shuliang.Text, Decimal) - shijia * CType(shuliang.Text, Decimal)
                         mao = Math.Round(mao, 1)
 
 
                         Dim maoli As Decimal
-                        ' maoli is the margin over cost price kudan. For example, classty 80,
+                        ' maoli is the margin over cost price kudan. For example, shijia 80,
                         ' kudan 50 and quantity 2 give 60.
-                        maoli = classty * CType(shuliang.Text, Decimal) - kudan * CType(shuliang.Text, Decimal)
+                        maoli = shijia * CType(shuliang.Text, Decimal) - kudan * CType(shuliang.Text, Decimal)
                         Dim jinjia As Decimal
                         jinjia = kudan * CType(shuliang.Text, Decimal)
 
@@ -219,8 +202,8 @@ Partial Public Class qtxiaoshou
                         ' OLE DB matches parameters by position, not by name. This array must keep
                         ' exactly the order of the column list above, 23 values for 23
                         ' placeholders. Numbers are turned into strings on the way in.
-                        For Each zhi As String In New String() {wmc, sptiaoma, shuliang.Text, shr, zhixiao, yj, jinjia, danheshouyinyuan, zhuangtai, tiaomw, fangshi, geshu, chuguiliu, mao, qtai, kudan, maoli, c, byyc, fangshi, fangshi, wzlsh, zjmc16}
-                            ' A variable left unassigned, such as c, is Nothing and is sent as an
+                        For Each zhi As String In New String() {xiangmu, sptiaoma, shuliang.Text, shijia, zhixiao, zhixiao, jinjia, danheshouyinyuan, zhuangtai, guige, fangshi, spleibie, danwei, mao, qtai, kudan, maoli, yingyeyuan, yanse, fangshi, fangshi, huohao, pinpai}
+                            ' A variable left unassigned, such as yingyeyuan, is Nothing and is sent as an
                             ' empty string.
                             comm.Parameters.AddWithValue("?", If(zhi, ""))
                         Next
@@ -228,36 +211,36 @@ Partial Public Class qtxiaoshou
                         comm.ExecuteNonQuery()
                         Dim shdj As Decimal 'shdj
                         Dim shje As Decimal 'shje
-                        Dim khhd As Decimal '库存
-                        Dim zzhje As Decimal
-                        Dim fafa As Integer
-                        Dim zongjia As Decimal
+                        Dim kucunshu As Decimal '库存
+                        Dim kucunjine As Decimal
+                        Dim yushuliang As Integer
+                        Dim shoujiajine As Decimal
                         comm.CommandText = "select shuliang,[money],danjia,shoujiamoney,shoujia from kucun where tiaoma =?"
                         comm.Parameters.Clear()
                         comm.Parameters.AddWithValue("?", sptiaoma)
                         Dim shk As OleDbDataReader
                         shk = comm.ExecuteReader()
                         While shk.Read()
-                            khhd = shk(0)
-                            zzhje = shk(1)
+                            kucunshu = shk(0)
+                            kucunjine = shk(1)
                             shdj = shk(2)
-                            zongjia = shk(3)
+                            shoujiajine = shk(3)
                             shje = shk(4)
                         End While
                         shk.Close()
                         ' Stock is reduced without checking it is sufficient, so selling more than
-                        ' khhd leaves a negative quantity. fafa is an Integer, so fractional
+                        ' kucunshu leaves a negative quantity. yushuliang is an Integer, so fractional
                         ' quantities are rounded.
-                        fafa = khhd - CType(shuliang.Text, Decimal)
-                        Dim dfgjk As Decimal
+                        yushuliang = kucunshu - CType(shuliang.Text, Decimal)
+                        Dim shoujiakucun As Decimal
                         ' The remaining stock is valued at the list price shje. For example, 10 in
                         ' stock at 100 with 1 sold gives 900.
-                        dfgjk = (khhd - CType(shuliang.Text, Decimal)) * shje
+                        shoujiakucun = (kucunshu - CType(shuliang.Text, Decimal)) * shje
                         Dim jinjiakucun As Decimal
                         ' The remaining stock is also valued at cost shdj. For example, 9 left at
                         ' 50 gives 450.
-                        jinjiakucun = (khhd - CType(shuliang.Text, Decimal)) * shdj
-                        comm.CommandText = "update kucun set shuliang='" & fafa & "',[money]='" & jinjiakucun & "',shoujiamoney='" & dfgjk & "' where tiaoma =?"
+                        jinjiakucun = (kucunshu - CType(shuliang.Text, Decimal)) * shdj
+                        comm.CommandText = "update kucun set shuliang='" & yushuliang & "',[money]='" & jinjiakucun & "',shoujiamoney='" & shoujiakucun & "' where tiaoma =?"
                         comm.Parameters.Clear()
                         comm.Parameters.AddWithValue("?", sptiaoma)
                         comm.ExecuteNonQuery()
@@ -274,7 +257,7 @@ Partial Public Class qtxiaoshou
                         ' quantity, purchase amount and unit price columns with 0 for a sale.
                         comm.CommandText = "insert into huizong(shijian,guige,xiangmu,bianhao,caigoushu,caigoujin,danwei,danjia,xiaoshoujin,shoujia,xiaoshoushu,yushuliang,[money],yumoney,leibie,cangku,yanse,jinjiacaigou,jinjiaxiaoshou) values (#" & Format(Now, "yyyy-MM-dd HH:mm:ss") & "#,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
                         comm.Parameters.Clear()
-                        For Each zhi As String In New String() {tiaomw, wmc, sptiaoma, yushu, yushu, chuguiliu, yushu, zhixiao, shr, shuliang.Text, fafa, jinjiakucun, dfgjk, geshu, fangshi, byyc, zhujia, jinzong}
+                        For Each zhi As String In New String() {guige, xiangmu, sptiaoma, yushu, yushu, danwei, yushu, zhixiao, shijia, shuliang.Text, yushuliang, jinjiakucun, shoujiakucun, spleibie, fangshi, yanse, zhujia, jinzong}
                             comm.Parameters.AddWithValue("?", If(zhi, ""))
                         Next
                         comm.ExecuteNonQuery()
@@ -291,7 +274,7 @@ Partial Public Class qtxiaoshou
 
                         ' Label19 accumulates the discount given on this receipt. The text operand
                         ' is converted to a number before adding. It is reset to 0 after printing.
-                        Label19.Text = CType(Convert.ToDouble((dj * CType(shuliang.Text, Decimal)) - (classty * CType(shuliang.Text, Decimal))), Double) + Label19.Text
+                        Label19.Text = Convert.ToDouble((dj * CType(shuliang.Text, Decimal)) - (shijia * CType(shuliang.Text, Decimal))) + Label19.Text
                         conn.Close()
                         conn.Dispose()
 
@@ -431,20 +414,9 @@ Partial Public Class qtxiaoshou
         comm2.CommandText = "update xiaoshou set zhuangtai='" & ztc & "' where zhuangtai='" & zhuangtai & "'"
         comm2.ExecuteNonQuery()
         qtai = sh.tai
-        Dim xk As New DataSet
-        Dim comm3 As OleDbCommand
-        comm3 = New OleDbCommand
-        comm3.Connection = conn
-
-        comm3.Parameters.Add("@ztc", OleDbType.VarWChar).Value = ("未打印")
-        comm3.Parameters.Add("@cangc", OleDbType.VarWChar).Value = (Label1.Text)
-        comm3.Parameters.Add("@qiantc", OleDbType.VarChar).Value = (qtai)
-
-
         ' Clearing the grid and the totals below resets the screen for the next customer once the
         ' receipt is produced.
-        xk = Nothing
-        DataGridView1.DataSource = xk
+        DataGridView1.DataSource = Nothing
         shuliang.Text = "1"
         bianhao.Text = ""
         cshishou = Nothing

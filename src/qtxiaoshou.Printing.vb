@@ -1,5 +1,4 @@
 Imports System.Data.OleDb
-Imports System.Management
 Imports System.Drawing.Printing
 Partial Public Class qtxiaoshou
     Inherits System.Windows.Forms.Form
@@ -168,7 +167,6 @@ Partial Public Class qtxiaoshou
         '查询流水号
 
         qtai = mzhucebiao.tai()
-        Dim dmlblds As New DataSet
         Dim sdcomd As New OleDbCommand
         sdcomd.Connection = sqlconston
         ' This runs after the update, so it removes only rows that became 未打印 after that
@@ -177,8 +175,7 @@ Partial Public Class qtxiaoshou
         sdcomd.ExecuteNonQuery()
 
         ' Binding Nothing empties the sale grid.
-        dmlblds = Nothing
-        DataGridView1.DataSource = dmlblds
+        DataGridView1.DataSource = Nothing
         Label7.Text = "0"
         yingshou.Text = "0"
         shuliang.Text = "1"
@@ -250,11 +247,11 @@ Partial Public Class qtxiaoshou
     End Sub
 
     ''' <summary>
-    ''' piaoshu is the payment code: 1 cash, 2 bank card, 3 cash card, 4 on account, 5 cash plus
+    ''' fangshi is the payment code: 1 cash, 2 bank card, 3 cash card, 4 on account, 5 cash plus
     ''' bank card. 0 returns at once, before any database work.
     ''' </summary>
-    Private Sub dayin(ByVal piaoshu As Integer)
-        If piaoshu = 0 Then
+    Private Sub dayin(ByVal fangshi As Integer)
+        If fangshi = 0 Then
             Exit Sub
         End If
 
@@ -407,7 +404,6 @@ Partial Public Class qtxiaoshou
 
             Dim lsshi As Decimal
 
-            Dim dsls As New DataSet
             mycomd.Parameters.Add("@zt", OleDbType.VarWChar).Value = "未打印"
             qtai = mzhucebiao.tai()
             mycomd.Parameters.Add("@yijj", OleDbType.VarWChar).Value = "已打印"
@@ -442,122 +438,120 @@ Partial Public Class qtxiaoshou
             pkehu = guakehu
             '判断单据打印方式
             If Trim(dayinf) = "小票打印机" Then
-                If piaoshu = 1 Then
+                If fangshi = 1 Then
                     prfangshi = "付款方式： 现金"
 
-                ElseIf piaoshu = 2 Then
+                ElseIf fangshi = 2 Then
                     prfangshi = "付款结账方式： 银行卡"
-                ElseIf piaoshu = 3 Then
+                ElseIf fangshi = 3 Then
                     prfangshi = "付款方式： 现金卡"
 
-                ElseIf piaoshu = 4 Then
+                ElseIf fangshi = 4 Then
                     prfangshi = "付款方式： 挂账"
 
 
                 End If
-                Dim xianjin, yinhangk, xianjink, guazhang, lsstr, yijdy, weidy As String
-                xianjin = "现金"
-                yinhangk = "银行卡"
-                xianjink = "现金卡"
-                guazhang = "挂账"
-                lsstr = "现金+银行卡"
-                yijdy = "已打印"
-                weidy = "未打印"
+                Dim fsxianjin, fsyinhang, fsxianjinka, fsguazhang, fsxianjinyinhang, yidayin, weidayin As String
+                fsxianjin = "现金"
+                fsyinhang = "银行卡"
+                fsxianjinka = "现金卡"
+                fsguazhang = "挂账"
+                fsxianjinyinhang = "现金+银行卡"
+                yidayin = "已打印"
+                weidayin = "未打印"
 
                 '在未打印的中加入客户
-                Dim kehucomd As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidy & "'", sqlconston)
+                Dim kehucomd As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidayin & "'", sqlconston)
                 ' If(guakehu, "") stores an empty customer instead of Nothing when no customer was
                 ' chosen.
                 kehucomd.Parameters.AddWithValue("@kehu", If(guakehu, ""))
                 kehucomd.ExecuteNonQuery()
 
-                If piaoshu = 1 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & xianjin & "' where zhuangtai='" & weidy & "'"
+                If fangshi = 1 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsxianjin & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 2 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & yinhangk & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 2 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsyinhang & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 3 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & xianjink & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 3 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsxianjinka & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 4 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & guazhang & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 4 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsguazhang & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 5 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & lsstr & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 5 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsxianjinyinhang & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
                 End If
                 PrintDocument2.Print()
                 bianhao.Focus()
             ElseIf Trim(dayinf) = "发票" Then
-                Dim xianjin, yinhangk, xianjink, guazhang, lsstr, yijdy, weidy As String
-                xianjin = "现金"
-                yinhangk = "银行卡"
-                xianjink = "现金卡"
-                guazhang = "挂账"
-                lsstr = "现金+银行卡"
-                yijdy = "已打印"
-                weidy = "未打印"
-                Dim kehucomd As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidy & "'", sqlconston)
+                Dim fsxianjin, fsyinhang, fsxianjinka, fsguazhang, fsxianjinyinhang, yidayin, weidayin As String
+                fsxianjin = "现金"
+                fsyinhang = "银行卡"
+                fsxianjinka = "现金卡"
+                fsguazhang = "挂账"
+                fsxianjinyinhang = "现金+银行卡"
+                yidayin = "已打印"
+                weidayin = "未打印"
+                Dim kehucomd As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidayin & "'", sqlconston)
                 kehucomd.Parameters.AddWithValue("@kehu", If(guakehu, ""))
                 kehucomd.ExecuteNonQuery()
-                If piaoshu = 1 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & xianjin & "' where zhuangtai='" & weidy & "'"
+                If fangshi = 1 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsxianjin & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 2 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & yinhangk & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 2 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsyinhang & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 3 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & xianjink & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 3 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsxianjinka & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 4 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & guazhang & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 4 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsguazhang & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 5 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & lsstr & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 5 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsxianjinyinhang & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
                 End If
                 PrintDocument3.Print()
             Else
-                Dim xianjin, yinhangk, xianjink, guazhang, yijdy, weidy, lsstr As String
-                xianjin = "现金"
-                yinhangk = "银行卡"
-                xianjink = "现金卡"
-                guazhang = "挂账"
-                yijdy = "已打印"
-                weidy = "未打印"
-                lsstr = "现金+银行卡"
-                Dim kehucomd As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidy & "' and zhiban=?", sqlconston)
+                Dim fsxianjin, fsyinhang, fsxianjinka, fsguazhang, yidayin, weidayin, fsxianjinyinhang As String
+                fsxianjin = "现金"
+                fsyinhang = "银行卡"
+                fsxianjinka = "现金卡"
+                fsguazhang = "挂账"
+                yidayin = "已打印"
+                weidayin = "未打印"
+                fsxianjinyinhang = "现金+银行卡"
+                Dim kehucomd As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidayin & "' and zhiban=?", sqlconston)
                 kehucomd.Parameters.AddWithValue("@kehu", If(guakehu, ""))
                 kehucomd.Parameters.AddWithValue("@zhiban", myzhiban)
                 kehucomd.ExecuteNonQuery()
-                If piaoshu = 1 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & xianjin & "' where zhuangtai='" & weidy & "'"
+                If fangshi = 1 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsxianjin & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 2 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & yinhangk & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 2 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsyinhang & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 3 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & xianjink & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 3 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsxianjinka & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 4 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & guazhang & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 4 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsguazhang & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
-                ElseIf piaoshu = 5 Then
-                    mycomd.CommandText = "update xiaoshou set fangshi='" & lsstr & "' where zhuangtai='" & weidy & "'"
+                ElseIf fangshi = 5 Then
+                    mycomd.CommandText = "update xiaoshou set fangshi='" & fsxianjinyinhang & "' where zhuangtai='" & weidayin & "'"
                     mycomd.ExecuteNonQuery()
 
                 End If
 
                 ' No page handler runs in this branch, so pending lines must be switched to 已打印
                 ' here. Otherwise they would stay in the next sale.
-                mycomd.CommandText = "update xiaoshou set zhuangtai='" & yijdy & "'where zhuangtai='" & weidy & "'"
+                mycomd.CommandText = "update xiaoshou set zhuangtai='" & yidayin & "'where zhuangtai='" & weidayin & "'"
                 mycomd.ExecuteNonQuery()
                 qtai = mzhucebiao.tai()
-                Dim dmsdr As New DataSet
                 qtai = mzhucebiao.tai()
-                dmsdr = Nothing
-                DataGridView1.DataSource = dmsdr
+                DataGridView1.DataSource = Nothing
                 DataGridView1.Refresh()
                 sqlconston.Close()
                 sqlconston.Dispose()
@@ -582,7 +576,7 @@ Partial Public Class qtxiaoshou
             bianhao.Focus()
             ' Code 3 (cash card) opens the youkajiayou form without blocking, after the sale has
             ' been recorded.
-            If piaoshu = 3 Then
+            If fangshi = 3 Then
                 Dim dky As New youkajiayou
                 dky.Show()
             End If

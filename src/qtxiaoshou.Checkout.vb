@@ -1,4 +1,3 @@
-Imports System.Management
 Imports System.Data
 Imports System.Data.OleDb
 Imports Microsoft.Win32
@@ -38,8 +37,7 @@ Partial Public Class qtxiaoshou
 
         Dim cn As OleDbConnection
         Try
-            Dim nmy3 As New zhucebiao
-            Dim mrr As String = nmy3.str + "initial catalog = obdaria"
+            Dim mzhucebiao As New zhucebiao
 
             cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
 
@@ -67,35 +65,33 @@ Partial Public Class qtxiaoshou
             sqlcmd.Parameters.Add("@yey", OleDbType.Integer).Value = Now.Year
             sqlcmd.Parameters.Add("@mon", OleDbType.Integer).Value = Now.Month
 
-            nmy = nmy3.name
+            nmy = mzhucebiao.name
 
-            Dim tkh As String = Now.Day.ToString
-            Dim tnoww As Date = Now
-            Dim tyey As String = Now.Year.ToString
-            Dim tmon As String = Now.Month.ToString
+            Dim ri As String = Now.Day.ToString
+            Dim nian As String = Now.Year.ToString
+            Dim yue As String = Now.Month.ToString
 
 
             sqlcmd.Parameters.Add("@zhi", OleDbType.WChar).Value = nmy
             sqlcmd.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
             sqlcmd.Parameters.Add("@shuiwu", OleDbType.Integer).Value = 1
             sqlcmd.Parameters.Add("@xj", OleDbType.VarWChar).Value = "现金"
-            Dim gs1 As String = "银行卡"
+            Dim fsyinhang As String = "银行卡"
             sqlcmd.Parameters.Add("@czk", OleDbType.VarWChar).Value = "现金卡"
             sqlcmd.Parameters.Add("@gz", OleDbType.VarWChar).Value = "挂账"
-            Dim gs11 As String = "现金卡"
-            Dim gs2 As String = "现金"
-            Dim gs3 As String = "挂账"
+            Dim fsxianjinka As String = "现金卡"
+            Dim fsxianjin As String = "现金"
+            Dim fsguazhang As String = "挂账"
 
             Dim dyinhang As Decimal
             Dim dxianj As Decimal
             Dim dxianjc As Decimal
             Dim dguaz As Decimal
-            Dim dguazc As Decimal
             Dim dyouh As Decimal
 
             ' Matches today's day, year and month, one payment method and this cashier. Single
             ' quotes in the cashier name are doubled so the SQL literal stays closed.
-            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs1 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsyinhang + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
             mydater = sqlcmd.ExecuteReader
 
@@ -106,96 +102,96 @@ Partial Public Class qtxiaoshou
                     dyinhang = CDec(mydater.Item(0))
                 End If
                 ' Rounds the total to two decimals while keeping it a Decimal.
-                dyinhang = FormatNumber((dyinhang), 2)
+                dyinhang = FormatNumber(dyinhang, 2)
                 mydater.Close()
             Catch
                 mydater.Close()
-                dyinhang = CDec("0")
+                dyinhang = 0
             End Try
 
             ' yinhang, xianjin, chuzhi, guazhang and youhui are read by PrintDocument1_PrintPage.
             ' All five must be set before Print is called.
             yinhang = CStr(dyinhang)
 
-            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs2 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsxianjin + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
-            Dim mydater111 As OleDbDataReader
-            mydater111 = sqlcmd.ExecuteReader
+            Dim drxianjin As OleDbDataReader
+            drxianjin = sqlcmd.ExecuteReader
 
             Try
-                If mydater111.Read Then
-                    dxianj = CDec(mydater111.Item(0))
+                If drxianjin.Read Then
+                    dxianj = CDec(drxianjin.Item(0))
                 End If
-                mydater111.Close()
+                drxianjin.Close()
             Catch
-                mydater111.Close()
-                dxianj = CDec("0")
+                drxianjin.Close()
+                dxianj = 0
             End Try
 
             ' FormatNumber gives text with two decimals, for example 35 becomes "35.00".
-            xianjin = FormatNumber((dxianj), 2)
+            xianjin = FormatNumber(dxianj, 2)
 
-            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs11 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsxianjinka + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
-            Dim mydater112 As OleDbDataReader
-            mydater112 = sqlcmd.ExecuteReader
+            Dim drchuzhi As OleDbDataReader
+            drchuzhi = sqlcmd.ExecuteReader
 
             Try
-                If mydater112.Read Then
-                    dxianjc = CDec(mydater112.Item(0))
+                If drchuzhi.Read Then
+                    dxianjc = CDec(drchuzhi.Item(0))
                 End If
-                mydater112.Close()
+                drchuzhi.Close()
             Catch
-                dxianjc = CDec("0")
-                mydater112.Close()
+                dxianjc = 0
+                drchuzhi.Close()
             End Try
 
-            chuzhi = FormatNumber((dxianjc), 2)
+            chuzhi = FormatNumber(dxianjc, 2)
 
 
             sqlcmd.Parameters.Add("@shui", OleDbType.Integer).Value = 1
-            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and fangshi = '" + gs3 + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsguazhang + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
-            Dim mydater113 As OleDbDataReader
-            mydater113 = sqlcmd.ExecuteReader
+            Dim drguazhang As OleDbDataReader
+            drguazhang = sqlcmd.ExecuteReader
 
 
             Try
-                If mydater113.Read Then
+                If drguazhang.Read Then
 
-                    dguaz = CDec(mydater113.Item(0))
+                    dguaz = CDec(drguazhang.Item(0))
 
                 End If
-                mydater113.Close()
+                drguazhang.Close()
 
             Catch
 
-                dguaz = CDec("0")
-                mydater113.Close()
+                dguaz = 0
+                drguazhang.Close()
 
             End Try
 
-            guazhang = FormatNumber((dguaz), 2)
+            guazhang = FormatNumber(dguaz, 2)
 
 
             ' The discount total is not filtered by payment method, so it covers every sale this
             ' cashier made today.
-            sqlcmd.CommandText = "select sum(youhui) from xiaoshou where day(shijian) = '" + tkh + "' and year(shijian)='" + tyey + "' and month(shijian) = '" + tmon + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum(youhui) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
 
-            Dim mydatye As OleDbDataReader
-            mydatye = sqlcmd.ExecuteReader
+            Dim dryouhui As OleDbDataReader
+            dryouhui = sqlcmd.ExecuteReader
 
             Try
-                If mydatye.Read Then
-                    dyouh = CDec(mydatye.Item(0))
+                If dryouhui.Read Then
+                    dyouh = CDec(dryouhui.Item(0))
                 End If
-                mydatye.Close()
+                dryouhui.Close()
             Catch
-                dyouh = CDec("0")
-                mydatye.Close()
+                dyouh = 0
+                dryouhui.Close()
             End Try
 
-            youhui = FormatNumber((dyouh), 2)
+            youhui = FormatNumber(dyouh, 2)
             ' The connection is closed before printing, because the page only uses the stored
             ' strings.
             cn.Close()
@@ -217,12 +213,10 @@ Partial Public Class qtxiaoshou
         Dim MSCOMM32str As String = System.AppDomain.CurrentDomain.BaseDirectory & "\" & "MSCOMM32.OCX"
         Dim MSCOMM32DESC As String = "C:\WINDOWS\system32\" & "MSCOMM.SRG"
         Dim MSCOMM32SRGstr As String = System.AppDomain.CurrentDomain.BaseDirectory & "\" & "MSCOMM.SRG"
-        Dim mainDirectorystr As String
         Dim MSCOMM32SRGdestr As String = System.AppDomain.CurrentDomain.SetupInformation.ApplicationBase & "\" & "MSCOMM.SRG"
         Dim MSCOMM32OCXdesstr As String = "C:\WINDOWS\system32\" & "MSCOMM32.OCX"
         Dim MSCOMM32DEPdesStr As String = "C:\WINDOWS\system32\" & "MSCOMM32.DEP"
         Dim MSCOMM32DEPstr As String = System.AppDomain.CurrentDomain.BaseDirectory & "\" & "MSCOMM32.DEP"
-        Dim iszhuce As Boolean
 
         ' Installs the serial-port control only when its marker file is missing from system32 and
         ' present next to the program. An OCX or DEP already there is overwritten.
@@ -256,8 +250,8 @@ Partial Public Class qtxiaoshou
             defaults = "1"    ' 设置缺省值。
             ' 显示信息、标题和缺省值。
 
-            Dim nmy120 As New zhucebiao
-            Dim dingz As String = nmy120.fangshi
+            Dim mzhucebiao As New zhucebiao
+            Dim dingz As String = mzhucebiao.fangshi
 
             ' The payment prompt appears only when zhucebiao.fangshi is "是". Otherwise the sale
             ' settles as cash (1).
@@ -294,30 +288,30 @@ Partial Public Class qtxiaoshou
 
             sqlcmd.CommandText = "select dayin from ziliao"
 
-            Dim mydater100 As OleDbDataReader
-            mydater100 = sqlcmd.ExecuteReader
+            Dim drdayin As OleDbDataReader
+            drdayin = sqlcmd.ExecuteReader
 
-            If mydater100.Read Then
+            If drdayin.Read Then
 
-                rr = mydater100.Item(0)
+                rr = drdayin.Item(0)
 
             End If
-            mydater100.Close()
+            drdayin.Close()
 
             ' Points earned equal the sale total, at one point per unit of money.
             pjifen = Label7.Text
 
             Dim ckahao As String = TextBox1.Text
 
-            Dim zybyioo As zhucebiao = New zhucebiao
+            Dim zhuce As zhucebiao = New zhucebiao
 
-            Dim zby104 As String = zybyioo.name
+            Dim zhiban As String = zhuce.name
 
             ' Card points are handled only when the card box is shown and filled in.
             If TextBox1.Visible = True And TextBox1.Text <> "" Then
 
-                Dim kths As String
-                Dim mydater12 As OleDbDataReader
+                Dim jifen As String
+                Dim drjifen As OleDbDataReader
 
                 Try
                     ' RadioButton2 switches the lookup from card number to phone number. The
@@ -332,44 +326,41 @@ Partial Public Class qtxiaoshou
                     sqlcmd.Parameters.Clear()
                     sqlcmd.Parameters.AddWithValue("@key", TextBox1.Text)
 
-                    mydater12 = sqlcmd.ExecuteReader
+                    drjifen = sqlcmd.ExecuteReader
                     ' When no card matches, Read returns False, Item(0) throws, and the balance
                     ' starts at 0.
-                    mydater12.Read()
-                    kths = mydater12.Item(0)
-                    mydater12.Close()
+                    drjifen.Read()
+                    jifen = drjifen.Item(0)
+                    drjifen.Close()
 
                 Catch
-                    kths = "0"
-                    mydater12.Close()
+                    jifen = "0"
+                    drjifen.Close()
                 End Try
 
-                Label24.Text = kths
+                Label24.Text = jifen
 
-                Dim sa06 As String = ""
-                Dim tnoww As Date = Now
 
                 Dim tuphao As String = ""
 
                 Dim tuixiangmu As String = "积分卡"
                 ' New balance = sale total + old points. For example, 120 + 300 gives "420".
-                Dim tzzzz As String = CDec(Label7.Text) + CDec(kths)
+                Dim zongjifen As String = CDec(Label7.Text) + CDec(jifen)
 
-                Label23.Text = "总积分：" + FormatNumber(CDec(kths) + CDec(Label7.Text), 2)
+                Label23.Text = "总积分：" + FormatNumber(CDec(jifen) + CDec(Label7.Text), 2)
                 Label23.Visible = True
                 Label24.Visible = True
-                pzongjifen = FormatNumber(CDec(kths) + CDec(Label7.Text), 2)
+                pzongjifen = FormatNumber(CDec(jifen) + CDec(Label7.Text), 2)
 
                 ' The two ? placeholders take the card key and then the cashier, in the order the
                 ' parameters are added below.
-                sqlcmd.CommandText = "insert into xiaofei(shijian,fangshi,cardkey,xiangmu,[money],zhiban,jifen,nam)values(#" + Convert.ToDateTime(Now.ToString) + "#,'" + tuixiangmu + "',?,'" + "0" + "','" + Label7.Text + "',?,'" + Label7.Text + "','" + tuphao + "')"
+                sqlcmd.CommandText = "insert into xiaofei(shijian,fangshi,cardkey,xiangmu,[money],zhiban,jifen,nam)values(#" + Now + "#,'" + tuixiangmu + "',?,'" + "0" + "','" + Label7.Text + "',?,'" + Label7.Text + "','" + tuphao + "')"
                 sqlcmd.Parameters.Clear()
                 sqlcmd.Parameters.AddWithValue("@cardkey", TextBox1.Text)
                 ' An empty string is used when the cashier name is Nothing, so the second
                 ' placeholder always gets a value.
-                sqlcmd.Parameters.AddWithValue("@zhiban", If(zby104, ""))
+                sqlcmd.Parameters.AddWithValue("@zhiban", If(zhiban, ""))
 
-                Dim mydater As OleDbDataReader
 
                 sqlcmd.ExecuteNonQuery()
 
@@ -378,15 +369,15 @@ Partial Public Class qtxiaoshou
                 sqlcmd.Parameters.Clear()
                 sqlcmd.Parameters.AddWithValue("@key", TextBox1.Text)
                 If RadioButton2.Checked Then
-                    sqlcmd.CommandText = "update huiyuanka set zongjifen='" + tzzzz + "',jifen='" + tzzzz + "' where dianhua=?"
+                    sqlcmd.CommandText = "update huiyuanka set zongjifen='" + zongjifen + "',jifen='" + zongjifen + "' where dianhua=?"
                     sqlcmd.ExecuteNonQuery()
                 Else
-                    sqlcmd.CommandText = "update huiyuanka set zongjifen='" + tzzzz + "',jifen='" + tzzzz + "' where cardkey=?"
+                    sqlcmd.CommandText = "update huiyuanka set zongjifen='" + zongjifen + "',jifen='" + zongjifen + "' where cardkey=?"
                     sqlcmd.ExecuteNonQuery()
                 End If
 
                 Dim dianl As String
-                dianl = zybyioo.jibie
+                dianl = zhuce.jibie
 
                 ' When jibie is "是", the member's discount type is recalculated from the new
                 ' balance. For example, 300 + 120 passes 420 to leixing.
@@ -394,7 +385,7 @@ Partial Public Class qtxiaoshou
                     Dim fangsh As String
 
 
-                    Dim lexingn As Integer = CInt(kths) + CInt(Label7.Text)
+                    Dim lexingn As Integer = CInt(jifen) + CInt(Label7.Text)
                     Dim ijibie As zhekou = New zhekou
                     fangsh = ijibie.leixing(lexingn)
 
@@ -466,7 +457,7 @@ Partial Public Class qtxiaoshou
     End Sub
 
     Private Sub MenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
-        Dim x, y As Integer
+        Dim x As Integer
         Dim prompt, title, defaults As String
         Dim nmyinfo As String
 
@@ -498,7 +489,6 @@ Partial Public Class qtxiaoshou
 
             Dim fangshi As Integer
             Dim prompt, title, defaults As String
-            Dim nmyinfo As String
 
             prompt = "请输入付款方式数字代码后按回车键   1 现金；  2 银行卡；  3 现金卡； 4 挂账； 0 退出"    ' 设置提示信息。
             title = "输入提示框！"    ' 设置标题。 
@@ -526,28 +516,28 @@ Partial Public Class qtxiaoshou
 
             sqlcmd.CommandText = "select dayin from ziliao"
 
-            Dim mydater100 As OleDbDataReader
-            mydater100 = sqlcmd.ExecuteReader
+            Dim drdayin As OleDbDataReader
+            drdayin = sqlcmd.ExecuteReader
 
-            If mydater100.Read Then
+            If drdayin.Read Then
 
-                rr = mydater100.Item(0)
+                rr = drdayin.Item(0)
 
             End If
-            mydater100.Close()
+            drdayin.Close()
 
             pjifen = Label7.Text
 
             Dim ckahao As String = TextBox1.Text
 
-            Dim zybyioo As zhucebiao = New zhucebiao
+            Dim zhuce As zhucebiao = New zhucebiao
 
-            Dim zby104 As String = zybyioo.name
+            Dim zhiban As String = zhuce.name
 
             If TextBox1.Visible = True And TextBox1.Text <> "" Then
 
-                Dim kths As String
-                Dim mydater12 As OleDbDataReader
+                Dim jifen As String
+                Dim drjifen As OleDbDataReader
 
                 Try
 
@@ -555,39 +545,36 @@ Partial Public Class qtxiaoshou
                     sqlcmd.Parameters.Clear()
                     sqlcmd.Parameters.AddWithValue("@key", TextBox1.Text)
 
-                    mydater12 = sqlcmd.ExecuteReader
-                    mydater12.Read()
-                    kths = mydater12.Item(0)
-                    mydater12.Close()
+                    drjifen = sqlcmd.ExecuteReader
+                    drjifen.Read()
+                    jifen = drjifen.Item(0)
+                    drjifen.Close()
 
                 Catch
-                    kths = "0"
-                    mydater12.Close()
+                    jifen = "0"
+                    drjifen.Close()
                 End Try
 
-                Label24.Text = kths
+                Label24.Text = jifen
 
-                Dim sa06 As String = ""
-                Dim tnoww As Date = Now
 
                 Dim tuphao As String = ""
 
 
                 Dim tuixiangmu As String = "积分卡"
-                Dim tzzzz As String = CDec(Label7.Text) + CDec(kths)
+                Dim zongjifen As String = CDec(Label7.Text) + CDec(jifen)
 
-                Label23.Text = "总积分：" + FormatNumber(CDec(kths) + CDec(Label7.Text), 2)
-                pzongjifen = FormatNumber(CDec(kths) + CDec(Label7.Text), 2)
+                Label23.Text = "总积分：" + FormatNumber(CDec(jifen) + CDec(Label7.Text), 2)
+                pzongjifen = FormatNumber(CDec(jifen) + CDec(Label7.Text), 2)
 
                 sqlcmd.CommandText = "insert into xiaofei(shijian,fangshi,cardkey,xiangmu,[money],zhiban,jifen,nam)values('" + Now + "','" + tuixiangmu + "',?,'" + "0" + "','" + Label7.Text + "',?,'" + Label7.Text + "','" + tuphao + "')"
                 sqlcmd.Parameters.Clear()
                 sqlcmd.Parameters.AddWithValue("@cardkey", TextBox1.Text)
-                sqlcmd.Parameters.AddWithValue("@zhiban", If(zby104, ""))
+                sqlcmd.Parameters.AddWithValue("@zhiban", If(zhiban, ""))
 
-                Dim mydater As OleDbDataReader
 
                 sqlcmd.ExecuteNonQuery()
-                sqlcmd.CommandText = "update huiyuanka set zongjifen='" + tzzzz + "',jifen='" + tzzzz + "' where cardkey=?"
+                sqlcmd.CommandText = "update huiyuanka set zongjifen='" + zongjifen + "',jifen='" + zongjifen + "' where cardkey=?"
                 sqlcmd.Parameters.Clear()
                 sqlcmd.Parameters.AddWithValue("@key", TextBox1.Text)
                 sqlcmd.ExecuteNonQuery()
@@ -613,7 +600,6 @@ Partial Public Class qtxiaoshou
     ''' </summary>
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         If e.KeyChar = vbCr Then
-            Dim hh As String
             Dim myadta As OleDbDataReader
             Dim cn As OleDbConnection
             Dim sqlcmd As OleDbCommand
@@ -623,13 +609,13 @@ Partial Public Class qtxiaoshou
                 pjifen = Label7.Text
                 Dim ckahao As String = TextBox1.Text
 
-                Dim zybyioo As zhucebiao = New zhucebiao
+                Dim zhuce As zhucebiao = New zhucebiao
 
                 cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
                 cn.Open()
                 sqlcmd = New OleDbCommand
                 sqlcmd.Connection = cn
-                Dim zby104 As String = zybyioo.name
+                Dim zhiban As String = zhuce.name
 
                 If RadioButton2.Checked Then
                     sqlcmd.CommandText = "select zongjifen,yhfangshi from huiyuanka where dianhua=?"

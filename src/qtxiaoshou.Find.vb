@@ -20,7 +20,7 @@ Partial Public Class qtxiaoshou
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim Msg, Style, Title, Help, Ctxt As String, Response As Integer, MyString As String
+        Dim Msg, Title As String, Response As Integer, MyString As String
         Msg = "请输入打折比例 如：85 代表原价的85% 即85折，输入完成按回车键！ " ' 定义消息。
         Title = "输入提示框！" ' 定义标题。
         ' The box starts empty; Cancel, an empty entry or text that is not a number shows no rate.
