@@ -37,41 +37,40 @@ Partial Public Class xiaoshou
     Private Sub DataGridView2_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellDoubleClick
         ' A header-row double-click reports a negative RowIndex.
         If e.RowIndex < 0 Then Exit Sub
-        Dim tiaom As String = Convert.ToString(DataGridView2.Rows(e.RowIndex).Cells(0).Value)
-        If tiaom = "" Then Exit Sub
-        Dim scon As String = tiaom
-        Dim mytsm As New zhucebiao
-        qtai = mytsm.tai()
+        Dim tiaoma As String = Convert.ToString(DataGridView2.Rows(e.RowIndex).Cells(0).Value)
+        If tiaoma = "" Then Exit Sub
+        Dim mzhucebiao As New zhucebiao
+        qtai = mzhucebiao.tai()
         Dim kucunconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         kucunconn.Open()
 
         Dim Kucuncomm As New OleDb.OleDbCommand
         Kucuncomm.Connection = kucunconn
-        Dim conbh As String
-        Dim conname As String
-        Dim constandar As String
-        Dim xiangm As String
-        Dim dwei As String
-        Dim kuyanse As String
-        Dim pinpaimy As String
-        Dim gongyingmy As String
+        Dim huohao As String
+        Dim guige As String
+        Dim spleibie As String
+        Dim xiangmu As String
+        Dim danwei As String
+        Dim yanse As String
+        Dim pinpai As String
+        Dim gongying As String
         Dim bsReader As OleDb.OleDbDataReader
 
         Try
-            Kucuncomm.Parameters.Add("@your", OleDb.OleDbType.VarWChar).Value = tiaom
+            Kucuncomm.Parameters.Add("@your", OleDb.OleDbType.VarWChar).Value = tiaoma
             Kucuncomm.Parameters.Add("@cangr", OleDb.OleDbType.VarWChar).Value = Label1.Text
             Kucuncomm.CommandText = "select count(bianhao) from kucun where tiaoma=?"
             ' Clear drops the two named parameters added above. OleDb binds "?" by position, so
             ' only the barcode value reaches this query.
             Kucuncomm.Parameters.Clear()
-            Kucuncomm.Parameters.AddWithValue("?", scon)
+            Kucuncomm.Parameters.AddWithValue("?", tiaoma)
             ''判断库存中是否有该商品的库存
-            Dim dtreader As OleDb.OleDbDataReader = Kucuncomm.ExecuteReader
+            Dim ty As OleDb.OleDbDataReader = Kucuncomm.ExecuteReader
 
-            dtreader.Read()
+            ty.Read()
             ' A count query always returns one row; zero means no kucun row carries this barcode.
-            Dim total As Integer = dtreader.Item(0)
-            dtreader.Close()
+            Dim total As Integer = ty.Item(0)
+            ty.Close()
             If total = 0 Then
                 MessageBox.Show("当前条码没有库存，请选择正确条码")
                 kucunconn.Close()
@@ -79,28 +78,22 @@ Partial Public Class xiaoshou
             End If
 
             ''根据条码查找单价
-            Dim imp As Decimal
-            Dim saddtime As String = Now.ToString
+            Dim shijia As Decimal
 
             Dim myda As New OleDb.OleDbDataAdapter
             myda.SelectCommand = New OleDb.OleDbCommand
             myda.SelectCommand.Connection = kucunconn
-            Dim zt As String
+            Dim zhixiao As String
 
-            Dim my1 As Integer
             Dim rr As String
             Kucuncomm.CommandText = "select dayin from ziliao"
-            Dim my2X As OleDb.OleDbDataReader = Kucuncomm.ExecuteReader
-            If my2X.Read = True Then
-                rr = my2X(0)
+            Dim ctiao As OleDb.OleDbDataReader = Kucuncomm.ExecuteReader
+            If ctiao.Read = True Then
+                rr = ctiao(0)
             End If
-            my2X.Close()
+            ctiao.Close()
 
             count = count + 1
-
-            For my1 = 0 To 1000
-                my1 = my1 + 1
-            Next
             ' Wholesale ("批发") takes pifa as the base price, otherwise shoujia. Both sit in column
             ' 0, so the reader indexes below stay the same.
             If Trim(ComboBox2.Text) = "批发" Then
@@ -109,7 +102,7 @@ Partial Public Class xiaoshou
                 Kucuncomm.CommandText = "select shoujia,shuliang,xiangmu,[money],danwei,danjia,leibie,guige,yanse,bianhao,pinpai,gongying from kucun where tiaoma=?"
             End If
             Kucuncomm.Parameters.Clear()
-            Kucuncomm.Parameters.AddWithValue("?", scon)
+            Kucuncomm.Parameters.AddWithValue("?", tiaoma)
             Try
                 bsReader = Kucuncomm.ExecuteReader
 
@@ -118,177 +111,172 @@ Partial Public Class xiaoshou
 
                     dj = bsReader(0)
                     kushu = bsReader(1)
-                    xiangm = bsReader(2)
+                    xiangmu = bsReader(2)
                     kumoney = bsReader(3)
-                    dwei = bsReader(4)
+                    danwei = bsReader(4)
                     kudan = bsReader(5)
-                    constandar = bsReader(6)
-                    conname = bsReader(7)
-                    kuyanse = bsReader(8)
-                    conbh = bsReader(9)
-                    pinpaimy = bsReader(10)
-                    gongyingmy = bsReader(11)
+                    spleibie = bsReader(6)
+                    guige = bsReader(7)
+                    yanse = bsReader(8)
+                    huohao = bsReader(9)
+                    pinpai = bsReader(10)
+                    gongying = bsReader(11)
                 End While
 
                 bsReader.Close()
                 ''获取到商品的名称
-                Label12.Text = xiangm
-                leibie.Text = constandar
+                Label12.Text = xiangmu
+                leibie.Text = spleibie
                 linshidj = dj
-                Label4.Text = conbh
+                Label4.Text = huohao
 
                 ' Price precedence: a percentage in Label29 wins, then a typed danjia, then the
                 ' stock price. For example, dj 200 with Label29 "80" gives 160.
                 If Trim(Label29.Text) <> "" Then
-                    imp = Math.Round((dj * CInt(Label29.Text)) / 100, 2)
+                    shijia = Math.Round((dj * CInt(Label29.Text)) / 100, 2)
                 ElseIf danjia.Text = "" Then
                     danjia.Text = CStr(Math.Round(dj, 1))
-                    imp = Math.Round(dj, 1)
+                    shijia = Math.Round(dj, 1)
                 Else
-                    imp = Math.Round(CDec(danjia.Text), 1)
+                    shijia = Math.Round(CDec(danjia.Text), 1)
                 End If
                 ''如果采用的卡消费。那么首先获取到卡类型
-                Dim kahuh As String = mytsm.jibie()
-                If Trim(kahuh) = "是" Then
+                Dim jibie As String = mzhucebiao.jibie()
+                If Trim(jibie) = "是" Then
                     If Trim(Label17.Text) = "钻石卡" Then
                         ''根据系统设置的不同折扣
 
                         danjia.Text = CStr(Math.Round(dj * 75 / 100, 1))
 
-                        imp = Math.Round(dj * 75 / 100, 1)
+                        shijia = Math.Round(dj * 75 / 100, 1)
                     ElseIf Trim(Label17.Text) = "白金卡" Then
                         danjia.Text = CStr(Math.Round(dj * 80 / 100, 1))
 
-                        imp = Math.Round(dj * 80 / 100, 1)
+                        shijia = Math.Round(dj * 80 / 100, 1)
 
                     ElseIf Trim(Label17.Text) = "金卡" Then
                         danjia.Text = CStr(Math.Round(dj * 85 / 100, 1))
 
-                        imp = Math.Round(dj * 85 / 100, 1)
+                        shijia = Math.Round(dj * 85 / 100, 1)
 
                     ElseIf Trim(Label17.Text) = "银卡" Then
                         danjia.Text = CStr(Math.Round(dj * 90 / 100, 1))
 
-                        imp = Math.Round(dj * 90 / 100, 1)
+                        shijia = Math.Round(dj * 90 / 100, 1)
 
                     ElseIf Trim(Label17.Text) = "普通卡" Then
                         danjia.Text = CStr(Math.Round(dj * 95 / 100, 1))
 
-                        imp = Math.Round(dj * 95 / 100, 1)
+                        shijia = Math.Round(dj * 95 / 100, 1)
                     End If
 
                 End If
 
-                zt = CStr(Math.Round(imp * CDec(shuliang.Text), 1))
+                zhixiao = CStr(Math.Round(shijia * CDec(shuliang.Text), 1))
                 jilushu = jilushu + 1
-                Dim htiaom As String = tiaom
-                Dim caddtime As String = Now.ToString
                 Try
                     ''计算商品折扣过后的应该付款的金额
 
-                    yingshou.Text = CStr(Math.Round(imp * CDec(shuliang.Text), 1))
-                    Dim tmone As String = CStr(Math.Round(imp * CDec(shuliang.Text), 1))
+                    yingshou.Text = CStr(Math.Round(shijia * CDec(shuliang.Text), 1))
                     ''单价乘取数量求取总金额
 
-                    Label7.Text = CStr(Math.Round(imp * CDec(shuliang.Text) + CDec(Label7.Text), 1))
-                    Dim xsh As String = mytsm.name()
-                    qtai = mytsm.tai()
+                    Label7.Text = CStr(Math.Round(shijia * CDec(shuliang.Text) + CDec(Label7.Text), 1))
+                    Dim zhiban As String = mzhucebiao.name()
+                    qtai = mzhucebiao.tai()
                     jilushu = jilushu + 1
-                    Dim mysh As String = mytsm.shouhuo()
-                    Dim bb As String
+                    Dim shouhuo As String = mzhucebiao.shouhuo()
+                    Dim yingyeyuan As String
 
-                    If Trim(mysh) = "yes" Then
-                        bb = InputBox("请输入销售员编号连续按回车键结账", "输入提示", "", 300, 100)
+                    If Trim(shouhuo) = "yes" Then
+                        yingyeyuan = InputBox("请输入销售员编号连续按回车键结账", "输入提示", "", 300, 100)
                     End If
 
-                    Dim sbianhao As String
-                    sbianhao = CStr(imp)
-                    Dim strzt As String = "未打印"
-                    Dim jinlifang As String = "01"
-                    Dim x As Decimal
-                    Dim guige As String = conname
-                    Dim yanse As String = kuyanse
-                    Dim kuney As Decimal
-                    Dim kesh As Decimal
+                    Dim sdanjia As String
+                    sdanjia = CStr(shijia)
+                    Dim zhuangtai As String = "未打印"
+                    Dim fangshi As String = "01"
+                    Dim maoli As Decimal
+                    Dim chengben As Decimal
+                    Dim youhuijine As Decimal
 
-                    ' kesh is the discount given: (list − charged) × quantity. For example, dj
-                    ' 199, imp 159, qty 2 gives 80.
-                    kesh = (dj * CDec(shuliang.Text)) - (imp * CDec(shuliang.Text))
+                    ' youhuijine is the discount given: (list − charged) × quantity. For example, dj
+                    ' 199, shijia 159, qty 2 gives 80.
+                    youhuijine = (dj * CDec(shuliang.Text)) - (shijia * CDec(shuliang.Text))
 
-                    kesh = Math.Round(kesh, 1)
+                    youhuijine = Math.Round(youhuijine, 1)
 
-                    ' x is the margin over the cost price kudan for this quantity.
-                    x = (imp * CDec(shuliang.Text)) - (kudan * CDec(shuliang.Text))
-                    kuney = kudan * CDec(shuliang.Text)
+                    ' maoli is the margin over the cost price kudan for this quantity.
+                    maoli = (shijia * CDec(shuliang.Text)) - (kudan * CDec(shuliang.Text))
+                    chengben = kudan * CDec(shuliang.Text)
 
                     ' OleDb fills "?" by position. The Date parameter plus the 24 array items must
                     ' follow this column list exactly, or values land in the wrong columns.
                     Kucuncomm.CommandText = "insert into xiaoshou(shijian,xiangmu,haoma,shuliang,danjia,yingshou,[money],chengben,zhiban,zhuangtai,guige,cangku,leibie,danwei,youhui,qiantai,jinjia,maoli,yingyeyuan,yanse,kehu,fangshi,huohao,pinpai,gongying)values(?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
                     Kucuncomm.Parameters.Clear()
                     Kucuncomm.Parameters.Add("?", OleDb.OleDbType.Date).Value = Convert.ToDateTime(Now.ToString)
-                    For Each xsz As Object In New Object() {xiangm, scon, shuliang.Text, sbianhao, zt, tmone, CStr(kuney), xsh, strzt, guige, jinlifang, constandar, dwei, CStr(kesh), qtai, CStr(kudan), CStr(x), bb, yanse, jinlifang, jinlifang, conbh, pinpaimy, gongyingmy}
-                        ' Nothing becomes "" so every placeholder gets a value; bb stays Nothing
-                        ' when the salesperson prompt is skipped.
+                    For Each xsz As Object In New Object() {xiangmu, tiaoma, shuliang.Text, sdanjia, zhixiao, zhixiao, CStr(chengben), zhiban, zhuangtai, guige, fangshi, spleibie, danwei, CStr(youhuijine), qtai, CStr(kudan), CStr(maoli), yingyeyuan, yanse, fangshi, fangshi, huohao, pinpai, gongying}
+                        ' Nothing becomes "" so every placeholder gets a value; yingyeyuan stays
+                        ' Nothing when the salesperson prompt is skipped.
                         Kucuncomm.Parameters.AddWithValue("?", If(xsz, ""))
                     Next
                     Kucuncomm.ExecuteNonQuery()
 
-                    Dim knum As Integer
-                    Dim knums As Decimal
-                    Dim kmoney As Decimal
+                    Dim yushuliang As Integer
+                    Dim shoujiakucun As Decimal
+                    Dim jinjiakucun As Decimal
                     ' Remaining stock. money is revalued at cost and shoujiamoney at the price
                     ' just charged, so shoujiamoney follows the latest sale price.
-                    knum = CInt(kushu - CDec(shuliang.Text))
-                    knums = (kushu - CDec(shuliang.Text)) * imp
-                    kmoney = (kushu - CDec(shuliang.Text)) * kudan
+                    yushuliang = CInt(kushu - CDec(shuliang.Text))
+                    shoujiakucun = (kushu - CDec(shuliang.Text)) * shijia
+                    jinjiakucun = (kushu - CDec(shuliang.Text)) * kudan
                     ''更新盘库
                     Kucuncomm.CommandText = "update kucun set shuliang=?,[money]=?,shoujiamoney=? where tiaoma =?"
                     Kucuncomm.Parameters.Clear()
-                    For Each xsz As Object In New Object() {CStr(knum), CStr(kmoney), CStr(knums), scon}
+                    For Each xsz As Object In New Object() {CStr(yushuliang), CStr(jinjiakucun), CStr(shoujiakucun), tiaoma}
                         Kucuncomm.Parameters.AddWithValue("?", If(xsz, ""))
                     Next
                     Kucuncomm.ExecuteNonQuery()
 
-                    Dim jya As Integer = 0
+                    Dim yushu As Integer = 0
 
-                    Dim sdvdf As String = " 0"
+                    Dim zhujia As String = " 0"
 
-                    Dim cd As Decimal
-                    cd = CDec(FormatNumber(CDec(shuliang.Text) * kudan, 2))
+                    Dim jinzong As Decimal
+                    jinzong = CDec(FormatNumber(CDec(shuliang.Text) * kudan, 2))
 
                     ' Summary row for a sale: the purchase columns get 0 and the remaining
                     ' quantity and values mirror the kucun update above.
                     Kucuncomm.CommandText = "insert into huizong(shijian,guige,xiangmu,bianhao,caigoushu,caigoujin,danwei,danjia,xiaoshoujin,shoujia,xiaoshoushu,yushuliang,[money],yumoney,leibie,cangku,yanse,jinjiacaigou,jinjiaxiaoshou) values (?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?)"
                     Kucuncomm.Parameters.Clear()
                     Kucuncomm.Parameters.Add("?", OleDb.OleDbType.Date).Value = Convert.ToDateTime(Now.ToString)
-                    For Each xsz As Object In New Object() {guige, xiangm, scon, CStr(jya), CStr(jya), dwei, CStr(jya), zt, sbianhao, shuliang.Text, CStr(knum), CStr(kmoney), CStr(knums), constandar, jinlifang, yanse, sdvdf, CStr(cd)}
+                    For Each xsz As Object In New Object() {guige, xiangmu, tiaoma, CStr(yushu), CStr(yushu), danwei, CStr(yushu), zhixiao, sdanjia, shuliang.Text, CStr(yushuliang), CStr(jinjiakucun), CStr(shoujiakucun), spleibie, fangshi, yanse, zhujia, CStr(jinzong)}
                         Kucuncomm.Parameters.AddWithValue("?", If(xsz, ""))
                     Next
                     Kucuncomm.ExecuteNonQuery()
-                    Dim bsds As New DataSet
+                    Dim ds As New DataSet
                     ''存放数据到列表中
                     myda.SelectCommand.Parameters.Add("@zt", OleDb.OleDbType.WChar).Value = "未打印"
                     myda.SelectCommand.Parameters.Add("@qiantai", OleDb.OleDbType.VarChar).Value = qtai
                     myda.SelectCommand.Parameters.Add("@cang", OleDb.OleDbType.WChar).Value = Trim(Label1.Text)
                     ' The grid shows every row still marked 未打印, which is the ticket awaiting
                     ' print.
-                    myda.SelectCommand.CommandText = "select haoma as 条码,xiangmu as 项目,guige as 尺码,yanse as 颜色,shuliang as 数量,yingshou as 金额,huohao as 货号 from xiaoshou where zhuangtai='" & strzt & "'"
-                    myda.Fill(bsds, "xiaoshou")
-                    DataGridView1.DataSource = bsds.Tables("xiaoshou")
+                    myda.SelectCommand.CommandText = "select haoma as 条码,xiangmu as 项目,guige as 尺码,yanse as 颜色,shuliang as 数量,yingshou as 金额,huohao as 货号 from xiaoshou where zhuangtai='" & zhuangtai & "'"
+                    myda.Fill(ds, "xiaoshou")
+                    DataGridView1.DataSource = ds.Tables("xiaoshou")
 
                     ' With a numeric left operand, VB adds Label19's text as a number, so Label19
                     ' accumulates the ticket's total discount until printing resets it.
-                    Label19.Text = CDbl(dj * CDec(shuliang.Text) - imp * CDec(shuliang.Text)) + Label19.Text
+                    Label19.Text = CDbl(dj * CDec(shuliang.Text) - shijia * CDec(shuliang.Text)) + Label19.Text
 
                     kucunconn.Close()
                     kucunconn.Dispose()
-                    Dim chk As Integer = mytsm.baojing()
+                    Dim baojing As Integer = mzhucebiao.baojing()
 
-                    Dim sh As String = "库存数量还剩：" & knum
+                    Dim tishi As String = "库存数量还剩：" & yushuliang
                     ' Warns when the remaining quantity is at or below the threshold from baojing;
                     ' zero or negative stock also triggers it.
-                    If knum <= chk Then
-                        MessageBox.Show(sh)
+                    If yushuliang <= baojing Then
+                        MessageBox.Show(tishi)
                     End If
                     ''初始化
                     bianhao.Text = ""
@@ -363,8 +351,8 @@ Partial Public Class xiaoshou
 
     Private Sub xiaoshou_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         bianhao.Focus()
-        Dim mytsm As New zhucebiao
-        qtai = mytsm.tai()
+        Dim mzhucebiao As New zhucebiao
+        qtai = mzhucebiao.tai()
 
         Dim bsconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         bsconn.Open()
@@ -409,10 +397,10 @@ Partial Public Class xiaoshou
         Dim prnFont As New Font("宋体", 9)
 
         prdazhe = "0"
-        Dim nhhh As Integer = 105
-        Dim myd As Integer = 5
-        Dim mytsm As New zhucebiao
-        qtai = mytsm.tai()
+        Dim y As Integer = 105
+        Dim x As Integer = 5
+        Dim mzhucebiao As New zhucebiao
+        qtai = mzhucebiao.tai()
 
 
         Dim conn As OleDb.OleDbConnection
@@ -422,23 +410,23 @@ Partial Public Class xiaoshou
         comm = New OleDb.OleDbCommand
         comm.Connection = conn
         Dim rdr As OleDb.OleDbDataReader
-        Dim str3 As String = "未打印"
+        Dim zhuangtai As String = "未打印"
         comm.Parameters.Add("@qiant", OleDb.OleDbType.VarChar).Value = qtai
         comm.Parameters.Add("@cang", OleDb.OleDbType.VarWChar).Value = Label1.Text
 
-        comm.CommandText = "select huohao,shuliang,yingshou,guige,yanse,youhui from xiaoshou where zhuangtai='" & str3 & "'"
+        comm.CommandText = "select huohao,shuliang,yingshou,guige,yanse,youhui from xiaoshou where zhuangtai='" & zhuangtai & "'"
         rdr = comm.ExecuteReader
 
         e.Graphics.DrawString(pdanming & "销售单", printFont, Brushes.Black, 35, 10)
         e.Graphics.DrawString("单号： " & danjuh, printFont, Brushes.Black, 10, 33)
         e.Graphics.DrawString("时间： " & Now.ToString(), printFont, Brushes.Black, 10, 55)
-        e.Graphics.DrawString("==========================================", printFont, Brushes.Black, myd, 75)
+        e.Graphics.DrawString("==========================================", printFont, Brushes.Black, x, 75)
 
-        e.Graphics.DrawString("货号", prnFont, Brushes.Black, 5, nhhh)
-        e.Graphics.DrawString("尺码", prnFont, Brushes.Black, 70, nhhh)
-        e.Graphics.DrawString("颜色", prnFont, Brushes.Black, 120, nhhh)
-        e.Graphics.DrawString("数量", prnFont, Brushes.Black, 170, nhhh)
-        e.Graphics.DrawString("金额", prnFont, Brushes.Black, 220, nhhh)
+        e.Graphics.DrawString("货号", prnFont, Brushes.Black, 5, y)
+        e.Graphics.DrawString("尺码", prnFont, Brushes.Black, 70, y)
+        e.Graphics.DrawString("颜色", prnFont, Brushes.Black, 120, y)
+        e.Graphics.DrawString("数量", prnFont, Brushes.Black, 170, y)
+        e.Graphics.DrawString("金额", prnFont, Brushes.Black, 220, y)
         Do While rdr.Read
             phuohao = rdr.Item(0)
             pshul = FormatNumber(rdr(1), 2)
@@ -450,13 +438,13 @@ Partial Public Class xiaoshou
             ' that sum is above zero.
             prdazhe = CStr(CDec(prdazhe) + FormatNumber(rdr(5), 2))
 
-            e.Graphics.DrawString(phuohao, prnFont, Brushes.Black, 5, nhhh + 20)
-            e.Graphics.DrawString(pguige, prnFont, Brushes.Black, 70, nhhh + 20)
-            e.Graphics.DrawString(pyanse, prnFont, Brushes.Black, 120, nhhh + 20)
-            e.Graphics.DrawString(pshul, prnFont, Brushes.Black, 170, nhhh + 20)
-            e.Graphics.DrawString(pjine, prnFont, Brushes.Black, 220, nhhh + 20)
+            e.Graphics.DrawString(phuohao, prnFont, Brushes.Black, 5, y + 20)
+            e.Graphics.DrawString(pguige, prnFont, Brushes.Black, 70, y + 20)
+            e.Graphics.DrawString(pyanse, prnFont, Brushes.Black, 120, y + 20)
+            e.Graphics.DrawString(pshul, prnFont, Brushes.Black, 170, y + 20)
+            e.Graphics.DrawString(pjine, prnFont, Brushes.Black, 220, y + 20)
             ' Each item row is drawn 25 units below the previous one on a single page.
-            nhhh = nhhh + 25
+            y = y + 25
 
         Loop
 
@@ -464,43 +452,43 @@ Partial Public Class xiaoshou
         rdr.Close()
         pzongheji = Label7.Text
         pkehu = guakehu
-        e.Graphics.DrawString("-----------------------------------------------------------", printFont, Brushes.Black, 10, nhhh + 20)
+        e.Graphics.DrawString("-----------------------------------------------------------", printFont, Brushes.Black, 10, y + 20)
         If CDec(prdazhe) > 0 Then
-            e.Graphics.DrawString("总计：" & pzongheji & " ,已优惠：" & prdazhe, prnFont, Brushes.Black, myd, nhhh + 40)
+            e.Graphics.DrawString("总计：" & pzongheji & " ,已优惠：" & prdazhe, prnFont, Brushes.Black, x, y + 40)
         Else
-            e.Graphics.DrawString("总计：" & pzongheji, prnFont, Brushes.Black, myd, nhhh + 40)
+            e.Graphics.DrawString("总计：" & pzongheji, prnFont, Brushes.Black, x, y + 40)
         End If
         ' A non-empty TextBox1 adds the points line. The address and phone lines then sit higher
         ' than when no points are printed.
         If TextBox1.Text <> "" Then
-            e.Graphics.DrawString("本次积分：" & pjifen & " 总积分：" & pzongjifen, prnFont, Brushes.Black, myd, nhhh + 60)
-            e.Graphics.DrawString("地址：" & pdiming, prnFont, Brushes.Black, myd, nhhh + 80)
-            e.Graphics.DrawString("电话：" & pdianhming, prnFont, Brushes.Black, myd, nhhh + 100)
+            e.Graphics.DrawString("本次积分：" & pjifen & " 总积分：" & pzongjifen, prnFont, Brushes.Black, x, y + 60)
+            e.Graphics.DrawString("地址：" & pdiming, prnFont, Brushes.Black, x, y + 80)
+            e.Graphics.DrawString("电话：" & pdianhming, prnFont, Brushes.Black, x, y + 100)
         Else
-            e.Graphics.DrawString("地址：" & pdiming, prnFont, Brushes.Black, myd, nhhh + 120)
-            e.Graphics.DrawString("电话：" & pdianhming, prnFont, Brushes.Black, myd, nhhh + 140)
+            e.Graphics.DrawString("地址：" & pdiming, prnFont, Brushes.Black, x, y + 120)
+            e.Graphics.DrawString("电话：" & pdianhming, prnFont, Brushes.Black, x, y + 140)
         End If
 
 
         ''获取到打印时候的员工姓名
-        pgonghao = mytsm.name()
+        pgonghao = mzhucebiao.name()
 
         ''获取打印分隔
         dayinkong = "."
-        e.Graphics.DrawString("前台收银：" & pgonghao, prnFont, Brushes.Black, myd, nhhh + 160)
-        e.Graphics.DrawString(dayinkong, prnFont, Brushes.Black, myd, nhhh + 210)
+        e.Graphics.DrawString("前台收银：" & pgonghao, prnFont, Brushes.Black, x, y + 160)
+        e.Graphics.DrawString(dayinkong, prnFont, Brushes.Black, x, y + 210)
 
         Dim rk As String
-        rk = mytsm.ruku()
+        rk = mzhucebiao.ruku()
         Dim len As Integer
         len = rk.Length
         Dim qt As String = "已打印"
 
         ' This runs after the lines are drawn, so the delete that follows finds only rows inserted
         ' in between.
-        comm.CommandText = "update xiaoshou set zhuangtai='" & qt & "' where zhuangtai='" & str3 & "'"
+        comm.CommandText = "update xiaoshou set zhuangtai='" & qt & "' where zhuangtai='" & zhuangtai & "'"
         comm.ExecuteNonQuery()
-        qtai = mytsm.tai()
+        qtai = mzhucebiao.tai()
         Dim dsb As New DataSet
         Dim comm1 As New OleDb.OleDbCommand
         comm1.Connection = conn
@@ -508,7 +496,7 @@ Partial Public Class xiaoshou
         comm1.Parameters.Add("@cangc", OleDb.OleDbType.VarWChar).Value = Label1.Text
         comm1.Parameters.Add("@qiantc", OleDb.OleDbType.VarChar).Value = qtai
 
-        comm1.CommandText = "delete from xiaoshou where zhuangtai='" & str3 & "'"
+        comm1.CommandText = "delete from xiaoshou where zhuangtai='" & zhuangtai & "'"
         comm1.ExecuteNonQuery()
 
 

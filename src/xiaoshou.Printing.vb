@@ -37,16 +37,16 @@ Partial Public Class xiaoshou
         prnian = Now.Year
         pryue = Now.Month
         pri = Now.Day
-        Dim fongshi As Font = New Font("宋体", 9)
-        Dim titlefongshi As Font = New Font("宋体", 13)
-        e.Graphics.DrawString(pdanming + "销售单", titlefongshi, System.Drawing.Brushes.Black, 230, 30)
-        e.Graphics.DrawString(prnian + " 年", fongshi, System.Drawing.Brushes.Black, 30, 70)
-        e.Graphics.DrawString(pryue + " 月", fongshi, System.Drawing.Brushes.Black, 80, 70)
-        e.Graphics.DrawString(pri + " 日", fongshi, System.Drawing.Brushes.Black, 110, 70)
+        Dim printFont As Font = New Font("宋体", 9)
+        Dim titleFont As Font = New Font("宋体", 13)
+        e.Graphics.DrawString(pdanming + "销售单", titleFont, System.Drawing.Brushes.Black, 230, 30)
+        e.Graphics.DrawString(prnian + " 年", printFont, System.Drawing.Brushes.Black, 30, 70)
+        e.Graphics.DrawString(pryue + " 月", printFont, System.Drawing.Brushes.Black, 80, 70)
+        e.Graphics.DrawString(pri + " 日", printFont, System.Drawing.Brushes.Black, 110, 70)
 
 
-        e.Graphics.DrawString("客户名称: " + pkehu, fongshi, System.Drawing.Brushes.Black, 230, 70)
-        e.Graphics.DrawString(danjuh, fongshi, System.Drawing.Brushes.Black, 510, 70)
+        e.Graphics.DrawString("客户名称: " + pkehu, printFont, System.Drawing.Brushes.Black, 230, 70)
+        e.Graphics.DrawString(danjuh, printFont, System.Drawing.Brushes.Black, 510, 70)
         Dim x1 As Integer = 30
         Dim xm As Integer = 160
         Dim guige As Integer = 330
@@ -59,23 +59,23 @@ Partial Public Class xiaoshou
         Dim y As Integer
 
         y = 115
-        e.Graphics.DrawString("条码号", fongshi, System.Drawing.Brushes.Black, x1, y)
-        e.Graphics.DrawString("商品名称", fongshi, System.Drawing.Brushes.Black, xm, y)
-        e.Graphics.DrawString("规格型号", fongshi, System.Drawing.Brushes.Black, guige, y)
-        e.Graphics.DrawString("单位", fongshi, System.Drawing.Brushes.Black, dw, y)
-        e.Graphics.DrawString("数量", fongshi, System.Drawing.Brushes.Black, shul, y)
-        e.Graphics.DrawString("单价", fongshi, System.Drawing.Brushes.Black, dan, y)
-        e.Graphics.DrawString("金额", fongshi, System.Drawing.Brushes.Black, xj, y)
-        e.Graphics.DrawString("备注", fongshi, System.Drawing.Brushes.Black, bz, y)
+        e.Graphics.DrawString("条码号", printFont, System.Drawing.Brushes.Black, x1, y)
+        e.Graphics.DrawString("商品名称", printFont, System.Drawing.Brushes.Black, xm, y)
+        e.Graphics.DrawString("规格型号", printFont, System.Drawing.Brushes.Black, guige, y)
+        e.Graphics.DrawString("单位", printFont, System.Drawing.Brushes.Black, dw, y)
+        e.Graphics.DrawString("数量", printFont, System.Drawing.Brushes.Black, shul, y)
+        e.Graphics.DrawString("单价", printFont, System.Drawing.Brushes.Black, dan, y)
+        e.Graphics.DrawString("金额", printFont, System.Drawing.Brushes.Black, xj, y)
+        e.Graphics.DrawString("备注", printFont, System.Drawing.Brushes.Black, bz, y)
 
-        e.Graphics.DrawString("------------------------------------------------------------------------------------------------------------------------------------------------------------------------", fongshi, System.Drawing.Brushes.Black, 10, y + 15)
-        Dim hqtai As zhucebiao = New zhucebiao
-        qtai = hqtai.tai()
+        e.Graphics.DrawString("------------------------------------------------------------------------------------------------------------------------------------------------------------------------", printFont, System.Drawing.Brushes.Black, 10, y + 15)
+        Dim mzhucebiao As zhucebiao = New zhucebiao
+        qtai = mzhucebiao.tai()
 
         Dim conn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         conn.Open()
-        Dim zhuangtaishow As String
-        zhuangtaishow = "未打印"
+        Dim zhuangtai As String
+        zhuangtai = "未打印"
 
         Dim com As OleDbCommand = New OleDbCommand
         com.Connection = conn
@@ -85,7 +85,7 @@ Partial Public Class xiaoshou
         com.Parameters.Add("@cang", OleDbType.VarWChar).Value = Label1.Text
         ' Reads every line still marked 未打印. There is no ORDER BY, so rows come in whatever order
         ' Jet returns them.
-        com.CommandText = "select xiangmu,haoma,guige,danwei,shuliang,danjia,yingshou from xiaoshou where zhuangtai='" & zhuangtaishow & "'"
+        com.CommandText = "select xiangmu,haoma,guige,danwei,shuliang,danjia,yingshou from xiaoshou where zhuangtai='" & zhuangtai & "'"
         Dim dr As OleDbDataReader = com.ExecuteReader
         Do While dr.Read()
             pxm = dr.Item(0)
@@ -97,13 +97,13 @@ Partial Public Class xiaoshou
             pdan = Math.Round(dr.Item(5), 2)
             pjine = Math.Round(dr.Item(6), 2)
 
-            e.Graphics.DrawString(ppbianhao, fongshi, System.Drawing.Brushes.Black, x1, y + 30)
-            e.Graphics.DrawString(pxm, fongshi, System.Drawing.Brushes.Black, xm, y + 30)
-            e.Graphics.DrawString(ppguige, fongshi, System.Drawing.Brushes.Black, guige, y + 30)
-            e.Graphics.DrawString(pdanwei, fongshi, System.Drawing.Brushes.Black, dw, y + 30)
-            e.Graphics.DrawString(pshul, fongshi, System.Drawing.Brushes.Black, shul, y + 30)
-            e.Graphics.DrawString(pdan, fongshi, System.Drawing.Brushes.Black, dan, y + 30)
-            e.Graphics.DrawString(pjine, fongshi, System.Drawing.Brushes.Black, xj, y + 30)
+            e.Graphics.DrawString(ppbianhao, printFont, System.Drawing.Brushes.Black, x1, y + 30)
+            e.Graphics.DrawString(pxm, printFont, System.Drawing.Brushes.Black, xm, y + 30)
+            e.Graphics.DrawString(ppguige, printFont, System.Drawing.Brushes.Black, guige, y + 30)
+            e.Graphics.DrawString(pdanwei, printFont, System.Drawing.Brushes.Black, dw, y + 30)
+            e.Graphics.DrawString(pshul, printFont, System.Drawing.Brushes.Black, shul, y + 30)
+            e.Graphics.DrawString(pdan, printFont, System.Drawing.Brushes.Black, dan, y + 30)
+            e.Graphics.DrawString(pjine, printFont, System.Drawing.Brushes.Black, xj, y + 30)
 
             ' Each item row sits 20 units below the previous one, and the total line is drawn 60
             ' below the final offset.
@@ -118,7 +118,7 @@ Partial Public Class xiaoshou
         If Decimal.Compare(Label7.Text, 0) > 0 Then
             e.Graphics.DrawString("大写:" + pdaxie, Me.Font, System.Drawing.Brushes.Black, 200, y + 60)
         End If
-        e.Graphics.DrawString("------------------------------------------------------------------------------------------------------------------------------------------------------------------------", fongshi, System.Drawing.Brushes.Black, 10, y + 80)
+        e.Graphics.DrawString("------------------------------------------------------------------------------------------------------------------------------------------------------------------------", printFont, System.Drawing.Brushes.Black, 10, y + 80)
         e.Graphics.DrawString("制单人： " + pzhidan, Me.Font, System.Drawing.Brushes.Black, x1, y + 100)
         e.Graphics.DrawString("业务员", Me.Font, System.Drawing.Brushes.Black, 130, y + 100)
         e.Graphics.DrawString("收款人", Me.Font, System.Drawing.Brushes.Black, 230, y + 100)
@@ -126,23 +126,21 @@ Partial Public Class xiaoshou
         e.Graphics.DrawString("收货人", Me.Font, System.Drawing.Brushes.Black, 430, y + 100)
         e.Graphics.DrawString("电话： " + pdianhming, Me.Font, System.Drawing.Brushes.Black, 530, y + 100)
         e.Graphics.DrawString(pdiming, Me.Font, System.Drawing.Brushes.Black, 660, y + 100)
-        Dim yiyijin As String
-        yiyijin = "已打印"
+        Dim yidayin As String
+        yidayin = "已打印"
         ' Lines are marked only after all rows are drawn, and the next print reads only 未打印 lines,
         ' so a later sale does not reprint them.
-        com.CommandText = "update xiaoshou set zhuangtai='" + yiyijin + "' where zhuangtai='" + zhuangtaishow + "'"
+        com.CommandText = "update xiaoshou set zhuangtai='" + yidayin + "' where zhuangtai='" + zhuangtai + "'"
         com.ExecuteNonQuery()
 
 
-        qtai = hqtai.tai()
+        qtai = mzhucebiao.tai()
 
-        Dim ds As New DataSet
         Dim DelOledb As New OleDb.OleDbCommand
         DelOledb.Connection = conn
-        DelOledb.CommandText = "delete from xiaoshou where zhuangtai='" & zhuangtaishow & "'"
+        DelOledb.CommandText = "delete from xiaoshou where zhuangtai='" & zhuangtai & "'"
         DelOledb.ExecuteNonQuery()
-        ds = Nothing
-        DataGridView1.DataSource = ds
+        DataGridView1.DataSource = Nothing
         Label7.Text = "0"
         yingshou.Text = "0"
         shuliang.Text = "1"
@@ -156,8 +154,8 @@ Partial Public Class xiaoshou
         bianhao.Focus()
         conn.Close()
         conn.Dispose()
-        fongshi.Dispose()
-        titlefongshi.Dispose()
+        printFont.Dispose()
+        titleFont.Dispose()
 
     End Sub
 
@@ -171,7 +169,6 @@ Partial Public Class xiaoshou
     Private Sub bianhao_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bianhao.TextChanged
         If bianhao.Text = "" Then Exit Sub
         Dim adapgrid As OleDbDataAdapter
-        Dim hardxm As zhucebiao = New zhucebiao
         Dim connagrid As OleDbConnection
         connagrid = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         connagrid.Open()
@@ -216,14 +213,14 @@ Partial Public Class xiaoshou
         Me.Close()
     End Sub
     ''' <summary>
-    ''' ss is the payment method: 1 cash, 2 bank card, 3 cash card, 4 on account, 5 cash plus bank
-    ''' card. A value of 0 returns at once, and other values leave fangshi unchanged.
+    ''' fangshi is the payment method: 1 cash, 2 bank card, 3 cash card, 4 on account, 5 cash plus bank
+    ''' card. A value of 0 returns at once, and other values leave the lines' fangshi as it is.
     ''' </summary>
-    Private Sub dayin(ByVal ss As Integer)
+    Private Sub dayin(ByVal fangshi As Integer)
 
-        If ss = 0 Then Exit Sub
-        Dim gethuizhu As zhucebiao = New zhucebiao
-        qtai = gethuizhu.tai()
+        If fangshi = 0 Then Exit Sub
+        Dim mzhucebiao As zhucebiao = New zhucebiao
+        qtai = mzhucebiao.tai()
         Dim conn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         Try
             xianjinrj = cyingshou
@@ -231,9 +228,9 @@ Partial Public Class xiaoshou
             ' error before anything is written.
             pyouhui = FormatNumber(CDec(Label19.Text), 2)
             Dim mingzi As String
-            mingzi = gethuizhu.name
+            mingzi = mzhucebiao.name
             pzhidan = mingzi
-            qtai = gethuizhu.tai()
+            qtai = mzhucebiao.tai()
             conn.Open()
             Dim com As OleDbCommand = New OleDbCommand
             com.Connection = conn
@@ -241,7 +238,7 @@ Partial Public Class xiaoshou
             Dim ds As DataSet
             ds = New DataSet
             Dim strzhiban As String
-            strzhiban = gethuizhu.name()
+            strzhiban = mzhucebiao.name()
             com.Parameters.Add("@zhiban", OleDbType.WChar).Value = strzhiban
             com.Parameters.Add("@zh", OleDbType.VarWChar).Value = "未打印"
             com.Parameters.Add("@cang", OleDbType.VarWChar).Value = Label1.Text
@@ -253,15 +250,15 @@ Partial Public Class xiaoshou
             com.CommandText = "select danwei,dizhi,dianhua,dayin from ziliao"
 
             Dim dr As OleDbDataReader = com.ExecuteReader
-            Dim dczh As String
+            Dim dayinf As String
             ' Each row of ziliao overwrites the shop name, address, phone and print mode, so the
-            ' last row wins. With no rows dczh stays Nothing, Trim turns that into "", and the
+            ' last row wins. With no rows dayinf stays Nothing, Trim turns that into "", and the
             ' last branch below runs.
             Do While dr.Read()
                 pdanming = dr.Item(0)
                 pdiming = dr.Item(1)
                 pdianhming = dr.Item(2)
-                dczh = dr.Item(3)
+                dayinf = dr.Item(3)
             Loop
             dr.Close()
             com.Parameters.Add("@shuliang", OleDbType.Currency).Value = 0
@@ -365,18 +362,17 @@ Partial Public Class xiaoshou
             cyingshou = 0
             cshishou = 0
             leibie.Text = ""
-            Dim dskk As New DataSet
             com.Parameters.Add("@zt", OleDbType.VarWChar).Value = "未打印"
-            qtai = gethuizhu.tai()
+            qtai = mzhucebiao.tai()
             com.Parameters.Add("@yijj", OleDbType.VarWChar).Value = "已打印"
             ' A negative total is negated and formatted to two decimals before conversion, so
             ' -12.5 becomes "12.50". A positive total is passed exactly as shown in Label7. A zero
-            ' total, or input that ChineseNum reports as not valid, leaves pdaxie empty.
+            ' total, or input that chinesenum reports as not valid, leaves pdaxie empty.
             If CDec(Label7.Text) < 0 Then
                 dumin = 0 - CDec(Label7.Text)
                 daxie = FormatNumber(dumin, 2)
-                Dim myChineseNum As ChineseNum
-                myChineseNum = New ChineseNum()
+                Dim myChineseNum As chinesenum
+                myChineseNum = New chinesenum()
                 myChineseNum.InputString = daxie
                 If myChineseNum.Valiad Then
                     pdaxie = myChineseNum.OutString
@@ -388,8 +384,8 @@ Partial Public Class xiaoshou
                 pdaxie = ""
             ElseIf CDec(Label7.Text) > 0 Then
                 daxie = Label7.Text
-                Dim myChineseNum As ChineseNum
-                myChineseNum = New ChineseNum()
+                Dim myChineseNum As chinesenum
+                myChineseNum = New chinesenum()
                 myChineseNum.InputString = daxie
                 If myChineseNum.Valiad Then
                     pdaxie = myChineseNum.OutString
@@ -400,79 +396,79 @@ Partial Public Class xiaoshou
             End If
 
             pkehu = guakehu
-            ' dczh picks the output. "小票打印机" prints the receipt and "发票" prints the invoice.
+            ' dayinf picks the output. "小票打印机" prints the receipt and "发票" prints the invoice.
             ' Anything else prints nothing and marks the pending lines 已打印 in that branch itself.
             ' In the invoice branch, the PrintPage handler of PrintDocument3 does that marking
             ' instead.
-            If Trim(dczh) = "小票打印机" Then
-                If ss = 1 Then
+            If Trim(dayinf) = "小票打印机" Then
+                If fangshi = 1 Then
                     prfangshi = "付款方式： 现金"
-                ElseIf ss = 2 Then
+                ElseIf fangshi = 2 Then
                     prfangshi = "付款结账方式： 银行卡"
-                ElseIf ss = 3 Then
+                ElseIf fangshi = 3 Then
                     prfangshi = "付款方式： 现金卡"
-                ElseIf ss = 4 Then
+                ElseIf fangshi = 4 Then
                     prfangshi = "付款方式： 挂账"
 
-                ElseIf ss = 5 Then
+                ElseIf fangshi = 5 Then
                     prfangshi = "付款方式： 现金+银行卡"
                 End If
 
-                Dim xma As String = "现金"
-                Dim ymingca As String = "银行卡"
-                Dim mockka As String = "现金卡"
-                Dim mockua As String = "挂账"
-                Dim xyingyang As String = "现金+银行卡"
-                Dim yiwkk As String = "已打印"
-                Dim wdwd As String = "未打印"
+                Dim fsxianjin As String = "现金"
+                Dim fsyinhang As String = "银行卡"
+                Dim fsxianjinka As String = "现金卡"
+                Dim fsguazhang As String = "挂账"
+                Dim fsxianjinyinhang As String = "现金+银行卡"
+                Dim yidayin As String = "已打印"
+                Dim weidayin As String = "未打印"
                 ' Single quotes in the customer name are doubled so the name can sit inside the
                 ' quoted SQL literal.
-                com.CommandText = "update xiaoshou set kehu='" & Replace(guakehu, "'", "''") & "' where zhuangtai='" & wdwd & "'"
+                com.CommandText = "update xiaoshou set kehu='" & Replace(guakehu, "'", "''") & "' where zhuangtai='" & weidayin & "'"
                 com.ExecuteNonQuery()
-                If ss = 1 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & xma & "' where zhuangtai='" & wdwd & "'"
+                If fangshi = 1 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsxianjin & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 2 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & ymingca & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 2 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsyinhang & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 3 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & mockka & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 3 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsxianjinka & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 4 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & mockua & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 4 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsguazhang & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 5 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & xyingyang & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 5 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsxianjinyinhang & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
                 End If
 
                 PrintDocument2.Print()
                 bianhao.Focus()
-            ElseIf Trim(dczh) = "发票" Then
-                Dim xma As String = "现金"
-                Dim ymingca As String = "银行卡"
-                Dim mockka As String = "现金卡"
-                Dim mockua As String = "挂账"
-                Dim xyingyang As String = "现金+银行卡"
-                Dim yiwkk As String = "已打印"
-                Dim wdwd As String = "未打印"
-                Dim kehucom As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & wdwd & "'", conn)
+            ElseIf Trim(dayinf) = "发票" Then
+                Dim fsxianjin As String = "现金"
+                Dim fsyinhang As String = "银行卡"
+                Dim fsxianjinka As String = "现金卡"
+                Dim fsguazhang As String = "挂账"
+                Dim fsxianjinyinhang As String = "现金+银行卡"
+                Dim yidayin As String = "已打印"
+                Dim weidayin As String = "未打印"
+                Dim kehucom As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidayin & "'", conn)
                 kehucom.Parameters.AddWithValue("@kehu", guakehu)
                 kehucom.ExecuteNonQuery()
-                If ss = 1 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & xma & "' where zhuangtai='" & wdwd & "'"
+                If fangshi = 1 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsxianjin & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 2 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & ymingca & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 2 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsyinhang & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 3 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & mockka & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 3 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsxianjinka & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 4 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & mockua & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 4 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsguazhang & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 5 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & xyingyang & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 5 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsxianjinyinhang & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
                 End If
 
@@ -480,40 +476,38 @@ Partial Public Class xiaoshou
                 PrintDocument3.Print()
 
             Else
-                Dim xma As String = "现金"
-                Dim ymingca As String = "银行卡"
-                Dim mockka As String = "现金卡"
-                Dim mockua As String = "挂账"
-                Dim yiwkk As String = "已打印"
-                Dim wdwd As String = "未打印"
-                Dim xyingyang As String = "现金+银行卡"
-                Dim kehucom As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & wdwd & "' and zhiban=?", conn)
+                Dim fsxianjin As String = "现金"
+                Dim fsyinhang As String = "银行卡"
+                Dim fsxianjinka As String = "现金卡"
+                Dim fsguazhang As String = "挂账"
+                Dim yidayin As String = "已打印"
+                Dim weidayin As String = "未打印"
+                Dim fsxianjinyinhang As String = "现金+银行卡"
+                Dim kehucom As New OleDbCommand("update xiaoshou set kehu=? where zhuangtai='" & weidayin & "' and zhiban=?", conn)
                 kehucom.Parameters.AddWithValue("@kehu", guakehu)
                 kehucom.Parameters.AddWithValue("@zhiban", strzhiban)
                 kehucom.ExecuteNonQuery()
-                If ss = 1 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & xma & "' where zhuangtai='" & wdwd & "'"
+                If fangshi = 1 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsxianjin & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 2 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & ymingca & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 2 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsyinhang & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 3 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & mockka & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 3 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsxianjinka & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 4 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & mockua & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 4 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsguazhang & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
-                ElseIf ss = 5 Then
-                    com.CommandText = "update xiaoshou set fangshi='" & xyingyang & "' where zhuangtai='" & wdwd & "'"
+                ElseIf fangshi = 5 Then
+                    com.CommandText = "update xiaoshou set fangshi='" & fsxianjinyinhang & "' where zhuangtai='" & weidayin & "'"
                     com.ExecuteNonQuery()
                 End If
-                com.CommandText = "update xiaoshou set zhuangtai='" + yiwkk + "'where zhuangtai='" + wdwd + "'"
+                com.CommandText = "update xiaoshou set zhuangtai='" + yidayin + "'where zhuangtai='" + weidayin + "'"
                 com.ExecuteNonQuery()
-                qtai = gethuizhu.tai()
-                Dim dswk As New DataSet
-                qtai = gethuizhu.tai()
-                dswk = Nothing
-                DataGridView1.DataSource = dswk
+                qtai = mzhucebiao.tai()
+                qtai = mzhucebiao.tai()
+                DataGridView1.DataSource = Nothing
                 DataGridView1.Refresh()
 
                 conn.Close()
@@ -541,7 +535,7 @@ Partial Public Class xiaoshou
             guakehu = ""
             bianhao.Focus()
             ' The cash-card form opens only after the sale is finished and the screen reset.
-            If ss = 3 Then
+            If fangshi = 3 Then
                 Dim yq As New youkajiayou
                 yq.Show()
             End If
