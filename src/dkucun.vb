@@ -59,35 +59,35 @@ Public Class dkucun
                 objDataAdapter2.SelectCommand = New OleDbCommand
                 objDataAdapter2.SelectCommand.Connection = objConn
                 objDataAdapter2.SelectCommand.CommandText = "select DISTINCT leibie from kucun"
-                Dim objDs2 As New DataSet
+                Dim dsleibie As New DataSet
                 ' The connection is already open, so Fill leaves it open. The same connection then
                 ' serves every query below until the Close at the end.
-                objDataAdapter2.Fill(objDs2, "kucun")
-                Me.ComboBox1.DataSource = objDs2.Tables("kucun")
+                objDataAdapter2.Fill(dsleibie, "kucun")
+                Me.ComboBox1.DataSource = dsleibie.Tables("kucun")
                 Me.ComboBox1.DisplayMember = "leibie"
 
                 objDataAdapter2.SelectCommand.CommandText = "select DISTINCT pinpai from kucun"
-                Dim objDs5 As New DataSet
-                objDataAdapter2.Fill(objDs5, "kucun")
-                Me.ComboBox4.DataSource = objDs5.Tables("kucun")
+                Dim dspinpai As New DataSet
+                objDataAdapter2.Fill(dspinpai, "kucun")
+                Me.ComboBox4.DataSource = dspinpai.Tables("kucun")
                 Me.ComboBox4.DisplayMember = "pinpai"
 
                 objDataAdapter2.SelectCommand.CommandText = "select DISTINCT yanse from kucun"
-                Dim objDs1 As New DataSet
-                objDataAdapter2.Fill(objDs1, "kucun")
-                Me.ComboBox2.DataSource = objDs1.Tables("kucun")
+                Dim dsyanse As New DataSet
+                objDataAdapter2.Fill(dsyanse, "kucun")
+                Me.ComboBox2.DataSource = dsyanse.Tables("kucun")
                 Me.ComboBox2.DisplayMember = "yanse"
 
                 objDataAdapter2.SelectCommand.CommandText = "select DISTINCT guige from kucun"
-                Dim objDs11 As New DataSet
-                objDataAdapter2.Fill(objDs11, "kucun")
-                Me.ComboBox3.DataSource = objDs11.Tables("kucun")
+                Dim dsguige As New DataSet
+                objDataAdapter2.Fill(dsguige, "kucun")
+                Me.ComboBox3.DataSource = dsguige.Tables("kucun")
                 Me.ComboBox3.DisplayMember = "guige"
 
                 objDataAdapter2.SelectCommand.CommandText = "select DISTINCT gongying from kucun"
-                Dim objDs3 As New DataSet
-                objDataAdapter2.Fill(objDs3, "kucun")
-                Me.ComboBox5.DataSource = objDs3.Tables("kucun")
+                Dim dsgongying As New DataSet
+                objDataAdapter2.Fill(dsgongying, "kucun")
+                Me.ComboBox5.DataSource = dsgongying.Tables("kucun")
                 Me.ComboBox5.DisplayMember = "gongying"
 
                 objDataAdapter = New OleDbDataAdapter
@@ -107,38 +107,38 @@ Public Class dkucun
                 objDs = New DataSet
                 objDataAdapter.Fill(objDs, "kucun")
                 DataGrid1.DataSource = objDs.Tables("kucun")
-                Dim kucuns As Decimal
+                Dim jinjiajine As Decimal
                 objDataAdapter.SelectCommand.CommandText = "select sum([money]) from kucun"
                 Dim dr As OleDbDataReader = objDataAdapter.SelectCommand.ExecuteReader
                 dr.Read()
-                kucuns = dr(0)
+                jinjiajine = dr(0)
                 ' Each reader is closed before the next ExecuteReader. An OLE DB connection allows
                 ' only one open reader at a time, so a second command while this one is open would
                 ' throw.
                 dr.Close()
 
-                Dim kucunsh As Decimal
+                Dim zongshu As Decimal
                 objDataAdapter.SelectCommand.CommandText = "select sum(shuliang) from kucun"
                 Dim dr3 As OleDbDataReader = objDataAdapter.SelectCommand.ExecuteReader
                 dr3.Read()
-                kucunsh = dr3(0)
+                zongshu = dr3(0)
                 dr3.Close()
                 ' FormatNumber with 2 decimals and current-culture separators: 1234.5 becomes
                 ' "1,234.50".
-                Me.Label6.Text = FormatNumber(kucunsh, 2) & " 件"
+                Me.Label6.Text = FormatNumber(zongshu, 2) & " 件"
 
-                Dim jieshou As Decimal
+                Dim shoujiajine As Decimal
                 objDataAdapter.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun"
                 Dim dr1 As OleDbDataReader = objDataAdapter.SelectCommand.ExecuteReader
                 dr1.Read()
-                jieshou = dr1(0)
+                shoujiajine = dr1(0)
                 dr1.Close()
 
 
                 If Trim(username) = "001" Then
-                    Me.Label2.Text = "进价金额：" & FormatNumber(kucuns, 2) & " 售价金额：" & FormatNumber(jieshou, 2)
+                    Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
                 Else
-                    Me.Label2.Text = " 售价金额：" & FormatNumber(jieshou, 2)
+                    Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
                 End If
 
                 Dim kucun As Decimal
@@ -168,7 +168,7 @@ Public Class dkucun
             Dim dl As New zhucebiao
             Dim objConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             Dim objDataAdapter2 As OleDbDataAdapter
-            Dim h As Decimal
+            Dim kucun As Decimal
             objConn.Open()
             objDataAdapter2 = New OleDbDataAdapter
             objDataAdapter2.SelectCommand = New OleDbCommand
@@ -192,31 +192,31 @@ Public Class dkucun
             objDs = New DataSet
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
-            Dim zz, rr As Decimal
+            Dim jinjiajine, shoujiajine As Decimal
             objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where bianhao like ? and cangku=?"
             ' SUM over no matching rows returns Null, and assigning DBNull to a Decimal throws. A
             ' search with no hits therefore ends in the message box, after the grid has already
             ' been replaced with the empty result, and the labels keep their previous text.
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
-            zz = dr(0)
+            jinjiajine = dr(0)
             dr.Close()
 
             objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where bianhao like ? and cangku=?"
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr1.Read()
-            rr = dr1(0)
+            shoujiajine = dr1(0)
             dr1.Close()
             objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where bianhao like ? and cangku=?"
             Dim dr2 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr2.Read()
-            h = dr2(0)
+            kucun = dr2(0)
             dr2.Close()
-            Me.Label6.Text = FormatNumber(h, 2) & "件"
+            Me.Label6.Text = FormatNumber(kucun, 2) & "件"
             If Trim(username) = "001" Then
-                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
             Else
-                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
             End If
             objConn.Close()
             objConn.Dispose()
@@ -230,7 +230,7 @@ Public Class dkucun
             Dim dl As New zhucebiao
             Dim objConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             Dim objDataAdapter2 As OleDbDataAdapter
-            Dim i, zong As Decimal
+            Dim kuanshi, jinjiajine As Decimal
             objConn.Open()
             objDataAdapter2 = New OleDbDataAdapter
             objDataAdapter2.SelectCommand = New OleDbCommand
@@ -255,30 +255,30 @@ Public Class dkucun
             While dr3.Read()
                 ' The cost total is built row by row as quantity times unit cost. Rows of 3 ×
                 ' 45.50 and 2 × 10.00 give 156.50. Only user "001" sees it below.
-                zong = zong + dr3(0) * dr3(1)
+                jinjiajine = jinjiajine + dr3(0) * dr3(1)
             End While
             dr3.Close()
             objDataAdapter2.SelectCommand.CommandText = "select count(*) from (select distinct bianhao from kucun where cangku=?)"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
-            i = dr(0)
+            kuanshi = dr(0)
             dr.Close()
             ' One decimal place: 37 shows as "37.0".
-            Me.Label4.Text = "款式数量" & FormatNumber(i, 1)
-            Dim zz As Decimal
+            Me.Label4.Text = "款式数量" & FormatNumber(kuanshi, 1)
+            Dim shoujiajine As Decimal
 
             objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where cangku=?"
             ' An empty cangku gives a Null sum here, which throws on assignment and skips the
             ' label updates below.
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr1.Read()
-            zz = dr1(0)
+            shoujiajine = dr1(0)
             dr1.Close()
 
             If Trim(username) = "001" Then
-                Me.Label2.Text = "进价金额：" & FormatNumber(zong, 2) & " 售价金额：" & FormatNumber(zz, 2)
+                Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
             Else
-                Me.Label2.Text = " 售价金额：" & FormatNumber(zz, 2)
+                Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
             End If
 
             Dim kucun As Decimal
@@ -300,7 +300,7 @@ Public Class dkucun
             Dim dl As New zhucebiao
             Dim objConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             Dim objDataAdapter2 As OleDbDataAdapter
-            Dim h As Decimal
+            Dim pinzhong As Decimal
             objConn.Open()
             objDataAdapter2 = New OleDbDataAdapter
             objDataAdapter2.SelectCommand = New OleDbCommand
@@ -319,11 +319,11 @@ Public Class dkucun
             objDs = New DataSet
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
-            Dim zz, rr As Decimal
+            Dim jinjiajine, shoujiajine As Decimal
             objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
-            zz = dr(0)
+            jinjiajine = dr(0)
             dr.Close()
 
             ' Counts rows of this cangku, so each size and colour row counts separately.
@@ -331,19 +331,19 @@ Public Class dkucun
             objDataAdapter2.SelectCommand.CommandText = "select count(*) from kucun where cangku=?"
             Dim dr3 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr3.Read()
-            h = dr3(0)
+            pinzhong = dr3(0)
             dr3.Close()
-            Me.Label4.Text = "品种：" & FormatNumber(h, 2)
+            Me.Label4.Text = "品种：" & FormatNumber(pinzhong, 2)
 
             objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where cangku=?"
             Dim dr2 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr2.Read()
-            rr = dr2(0)
+            shoujiajine = dr2(0)
             dr2.Close()
             If Trim(username) = "001" Then
-                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
             Else
-                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
             End If
             objConn.Close()
             objConn.Dispose()
@@ -378,12 +378,6 @@ Public Class dkucun
         ' PadRight counts characters, so this is linewidth dashes, not a line linewidth units
         ' long. A margin width of 650 gives 570 dashes.
         line = line.PadRight(CInt(linewidth), CChar("-"))
-        Dim strd, nam As String
-
-        Dim dl As New zhucebiao
-        nam = dl.name()
-        strd = dl.str() + "initial catalog = fuzhuang"
-
         objconn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         objconn.Open()
         objcommand = New OleDbCommand
@@ -448,7 +442,7 @@ Public Class dkucun
             Dim dl As New zhucebiao
             Dim objConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             Dim objDataAdapter2 As OleDbDataAdapter
-            Dim h As Decimal
+            Dim kucun As Decimal
             objConn.Open()
             objDataAdapter2 = New OleDbDataAdapter
             objDataAdapter2.SelectCommand = New OleDbCommand
@@ -469,29 +463,29 @@ Public Class dkucun
             objDs = New DataSet
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
-            Dim zz, rr As Decimal
+            Dim jinjiajine, shoujiajine As Decimal
             objDataAdapter2.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox3.Text
             objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where leibie=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
-            zz = dr(0)
+            jinjiajine = dr(0)
             dr.Close()
 
             objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where leibie=? and cangku=?"
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr1.Read()
-            rr = dr1(0)
+            shoujiajine = dr1(0)
             dr1.Close()
             objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where leibie=? and cangku=?"
             Dim dr2 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr2.Read()
-            h = dr2(0)
+            kucun = dr2(0)
             dr2.Close()
-            Me.Label6.Text = FormatNumber(h, 2) & "件"
+            Me.Label6.Text = FormatNumber(kucun, 2) & "件"
             If Trim(username) = "001" Then
-                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
             Else
-                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
             End If
             objConn.Close()
             objConn.Dispose()
@@ -513,9 +507,8 @@ Public Class dkucun
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim objDataAdapter As OleDbDataAdapter
         Dim objConn As OleDbConnection
-        Dim strn, nam As String
+        Dim nam As String
         Dim dl As New zhucebiao
-        strn = dl.str() + "initial catalog = fuzhuang"
         objConn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         objConn.Open()
         objDataAdapter = New OleDbDataAdapter()
@@ -575,10 +568,9 @@ Public Class dkucun
         Dim k As Integer
         Dim mysqlcmd As OleDbCommand
         Dim objConn As OleDbConnection
-        Dim strname, SqlCmd2 As String
-        Dim dr48 As OleDbDataReader
+        Dim strname As String
+        Dim dr As OleDbDataReader
         Dim dl As New zhucebiao
-        SqlCmd2 = dl.name()
         objConn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         objConn.Open()
         strname = dl.name()
@@ -586,11 +578,11 @@ Public Class dkucun
         mysqlcmd.Connection = objConn
         mysqlcmd.Parameters.AddWithValue("@xingming", strname)
         mysqlcmd.CommandText = "select kucun from yonghu where xingming=?"
-        dr48 = mysqlcmd.ExecuteReader()
-        If dr48.Read() Then
-            k = dr48(0)
+        dr = mysqlcmd.ExecuteReader()
+        If dr.Read() Then
+            k = dr(0)
         End If
-        dr48.Close()
+        dr.Close()
         ' As in the single delete, a missing yonghu row leaves k at 0 and refuses the delete.
         If k = 0 Then
             MessageBox.Show("没有权限")
@@ -617,7 +609,7 @@ Public Class dkucun
             Dim dl As New zhucebiao
             Dim objConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             Dim objDataAdapter2 As OleDbDataAdapter
-            Dim h As Decimal
+            Dim kucun As Decimal
             objConn.Open()
             objDataAdapter2 = New OleDbDataAdapter
             objDataAdapter2.SelectCommand = New OleDbCommand
@@ -637,28 +629,28 @@ Public Class dkucun
             objDs = New DataSet
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
-            Dim zz, rr As Decimal
+            Dim jinjiajine, shoujiajine As Decimal
             objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where gongying=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
-            zz = dr(0)
+            jinjiajine = dr(0)
             dr.Close()
             objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where gongying=? and cangku=?"
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr1.Read()
-            rr = dr1(0)
+            shoujiajine = dr1(0)
             dr1.Close()
             objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where gongying=? and cangku=?"
             Dim dr2 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr2.Read()
-            h = dr2(0)
+            kucun = dr2(0)
             dr2.Close()
-            Me.Label6.Text = FormatNumber(h, 2) & "件"
+            Me.Label6.Text = FormatNumber(kucun, 2) & "件"
             If Trim(username) = "001" Then
-                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
 
             Else
-                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
             End If
 
             objConn.Close()
@@ -671,11 +663,10 @@ Public Class dkucun
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim mysqlcmd As OleDbCommand
         Dim objConn As OleDbConnection
-        Dim strname, SqlCmd1 As String
-        Dim dr47 As OleDbDataReader
+        Dim strname As String
+        Dim dr As OleDbDataReader
         Dim k As Integer
         Dim dl As New zhucebiao
-        SqlCmd1 = dl.name()
         ' The confirmation comes before any connection is opened, so answering No touches nothing.
         If MessageBox.Show("删除后数据不能恢复，是否确认删除?", "提示信息", MessageBoxButtons.YesNo) = DialogResult.No Then
             Return
@@ -687,11 +678,11 @@ Public Class dkucun
         mysqlcmd.Connection = objConn
         mysqlcmd.Parameters.AddWithValue("@xingming", strname)
         mysqlcmd.CommandText = "select kucun from yonghu where xingming=?"
-        dr47 = mysqlcmd.ExecuteReader()
-        If dr47.Read() Then
-            k = dr47(0)
+        dr = mysqlcmd.ExecuteReader()
+        If dr.Read() Then
+            k = dr(0)
         End If
-        dr47.Close()
+        dr.Close()
         ' k stays 0 when yonghu has no row for the name. Unknown names are therefore refused, as
         ' are names whose kucun value is 0.
         If k = 0 Then
@@ -753,7 +744,7 @@ Public Class dkucun
             objDs = New DataSet
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
-            Dim zz, rr, kucun As Decimal
+            Dim jinjiajine, shoujiajine, kucun As Decimal
             If Me.TextBox7.Text = "" Then
                 objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where yanse=? and cangku=?"
             Else
@@ -762,7 +753,7 @@ Public Class dkucun
 
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
-            zz = dr(0)
+            jinjiajine = dr(0)
             dr.Close()
             If Me.TextBox7.Text = "" Then
                 objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where yanse=? and cangku=?"
@@ -772,7 +763,7 @@ Public Class dkucun
 
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr1.Read()
-            rr = dr1(0)
+            shoujiajine = dr1(0)
             dr1.Close()
 
             If Me.TextBox7.Text = "" Then
@@ -787,9 +778,9 @@ Public Class dkucun
             dr2.Close()
             Me.Label6.Text = FormatNumber(kucun, 1)
             If Trim(dl.name()) = "001" Then
-                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
             Else
-                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
             End If
             Me.Label6.Text = FormatNumber(kucun, 1)
 
@@ -829,7 +820,7 @@ Public Class dkucun
             objDs = New DataSet
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
-            Dim zz, rr, kucun As Decimal
+            Dim jinjiajine, shoujiajine, kucun As Decimal
             If Me.TextBox7.Text = "" Then
                 objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where guige=? and cangku=?"
             Else
@@ -838,7 +829,7 @@ Public Class dkucun
 
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
-            zz = dr(0)
+            jinjiajine = dr(0)
             dr.Close()
             If Me.TextBox7.Text = "" Then
                 objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where guige=? and cangku=?"
@@ -848,7 +839,7 @@ Public Class dkucun
 
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr1.Read()
-            rr = dr1(0)
+            shoujiajine = dr1(0)
             dr1.Close()
 
             If Me.TextBox7.Text = "" Then
@@ -864,9 +855,9 @@ Public Class dkucun
             dr2.Close()
             Me.Label6.Text = FormatNumber(kucun, 1)
             If Trim(dl.name()) = "001" Then
-                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
             Else
-                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
             End If
             Me.Label6.Text = FormatNumber(kucun, 1)
 
@@ -882,7 +873,7 @@ Public Class dkucun
             Dim dl As New zhucebiao
             Dim objConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             Dim objDataAdapter2 As OleDbDataAdapter
-            Dim h As Decimal
+            Dim kucun As Decimal
             objConn.Open()
             objDataAdapter2 = New OleDbDataAdapter
             objDataAdapter2.SelectCommand = New OleDbCommand
@@ -901,30 +892,30 @@ Public Class dkucun
             objDs = New DataSet
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
-            Dim zz, rr As Decimal
+            Dim jinjiajine, shoujiajine As Decimal
 
             objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where xiangmu=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
-            zz = dr(0)
+            jinjiajine = dr(0)
             dr.Close()
 
             objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where xiangmu=? and cangku=?"
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr1.Read()
-            rr = dr1(0)
+            shoujiajine = dr1(0)
             dr1.Close()
             objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where xiangmu=? and cangku=?"
             Dim dr2 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr2.Read()
-            h = dr2(0)
+            kucun = dr2(0)
             dr2.Close()
             ' Two decimals plus the unit: 12 shows as "12.00件".
-            Me.Label6.Text = FormatNumber(h, 2) & "件"
+            Me.Label6.Text = FormatNumber(kucun, 2) & "件"
             If Trim(username) = "001" Then
-                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
             Else
-                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
             End If
             objConn.Close()
             objConn.Dispose()
@@ -953,9 +944,8 @@ Public Class dkucun
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
         Dim objDataAdapter As OleDbDataAdapter
         Dim objConn As OleDbConnection
-        Dim strn, nam As String
+        Dim nam As String
         Dim dl As New zhucebiao
-        strn = dl.str() + "initial catalog = fuzhuang"
         objConn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         objConn.Open()
         objDataAdapter = New OleDbDataAdapter()
@@ -1008,7 +998,7 @@ Public Class dkucun
             Dim dl As New zhucebiao
             Dim objConn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             Dim objDataAdapter2 As OleDbDataAdapter
-            Dim h As Decimal
+            Dim kucun As Decimal
             objConn.Open()
             objDataAdapter2 = New OleDbDataAdapter
             objDataAdapter2.SelectCommand = New OleDbCommand
@@ -1028,29 +1018,29 @@ Public Class dkucun
             objDs = New DataSet
             objDataAdapter2.Fill(objDs, "kucun")
             DataGrid1.DataSource = objDs.Tables("kucun")
-            Dim zz, rr As Decimal
+            Dim jinjiajine, shoujiajine As Decimal
             objDataAdapter2.SelectCommand.Parameters.Add("@cang", OleDbType.VarWChar).Value = Me.TextBox3.Text
             objDataAdapter2.SelectCommand.CommandText = "select sum([money]) from kucun where pinpai=? and cangku=?"
             Dim dr As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr.Read()
-            zz = dr(0)
+            jinjiajine = dr(0)
             dr.Close()
 
             objDataAdapter2.SelectCommand.CommandText = "select sum(shoujiamoney) from kucun where pinpai=? and cangku=?"
             Dim dr1 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr1.Read()
-            rr = dr1(0)
+            shoujiajine = dr1(0)
             dr1.Close()
             objDataAdapter2.SelectCommand.CommandText = "select sum(shuliang) from kucun where pinpai=? and cangku=?"
             Dim dr2 As OleDbDataReader = objDataAdapter2.SelectCommand.ExecuteReader
             dr2.Read()
-            h = dr2(0)
+            kucun = dr2(0)
             dr2.Close()
-            Me.Label6.Text = FormatNumber(h, 2) & "件"
+            Me.Label6.Text = FormatNumber(kucun, 2) & "件"
             If Trim(username) = "001" Then
-                Me.Label2.Text = "进价金额：" & FormatNumber(zz, 2) & " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = "进价金额：" & FormatNumber(jinjiajine, 2) & " 售价金额：" & FormatNumber(shoujiajine, 2)
             Else
-                Me.Label2.Text = " 售价金额：" & FormatNumber(rr, 2)
+                Me.Label2.Text = " 售价金额：" & FormatNumber(shoujiajine, 2)
             End If
             objConn.Close()
             objConn.Dispose()

@@ -24,32 +24,28 @@ Public Class panku
     ''' </summary>
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         If e.KeyChar = Chr(13) Then
-            Dim cangku, riqi As String
+            Dim cangku, xinshiji As String
             Dim count As Integer
             Dim shuliang As String '查库存表数量
             Dim xiangmu As String '查库存表项目
-            Dim connect As System.Data.SqlClient.SqlConnection
-            Dim mysqlc As System.Data.SqlClient.SqlCommand
             Dim connect2 As System.Data.OleDb.OleDbConnection
             Dim mysqlc2 As System.Data.OleDb.OleDbCommand
             Dim ds As System.Data.DataSet
             Dim myread, myread2 As System.Data.OleDb.OleDbDataReader
             Dim mydata As System.Data.OleDb.OleDbDataAdapter
-            Dim wx As New zhucebiao() '注册表类
-            Dim sql As String '连接字符串
-            Dim tonghao, cha2, shiji2 As String '查库存表编号，盘点表差，盘点表实际数量
-            Dim tonghao2 As Integer '查盘点表编号
+            Dim bianhao, cha As String '查库存表编号，盘点表差
+            Dim pankushu As Integer '查盘点表编号
             Dim shiji As Integer
             connect2 = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=d:\Data\elbefen.mdb")
             connect2.Open()
             mysqlc2 = New System.Data.OleDb.OleDbCommand
             mysqlc2.Connection = connect2
-            tonghao = TextBox1.Text
+            bianhao = TextBox1.Text
             cangku = "01"
             ' Jet OLE DB binds parameters by position, not by name. This single parameter fills
             ' the first ? of every command text reused below. The @xiangmu added later fills the
             ' second ? of the insert, so the two must stay in this order.
-            mysqlc2.Parameters.AddWithValue("@bianhao", tonghao)
+            mysqlc2.Parameters.AddWithValue("@bianhao", bianhao)
             If RadioButton1.Checked Then
                 mysqlc2.CommandText = "select count(xiangmu) from kucun where bianhao=?" '判断在库存表中是否有这一编号的项目
             Else
@@ -80,28 +76,28 @@ Public Class panku
                     mysqlc2.CommandText = "select count(xiangmu) from panku where bianhao=?" '查盘点表中是否已有这一编号的项目
                     myread2 = mysqlc2.ExecuteReader
                     myread2.Read()
-                    tonghao2 = myread2(0)
+                    pankushu = myread2(0)
                     myread2.Close()
-                    ' First scan of a known code: 0 rows gives riqi = 1. With stock shuliang "5",
-                    ' cha2 = 1 - 5 = -4. Option Strict Off turns the string into a number here.
-                    riqi = tonghao2 + 1
-                    cha2 = (tonghao2 + 1) - shuliang
-                    If tonghao2 > 0 Then
+                    ' First scan of a known code: 0 rows gives xinshiji = 1. With stock shuliang "5",
+                    ' cha = 1 - 5 = -4. Option Strict Off turns the string into a number here.
+                    xinshiji = pankushu + 1
+                    cha = (pankushu + 1) - shuliang
+                    If pankushu > 0 Then
                         mysqlc2.CommandText = "select shiji,cha from panku where bianhao=?" '记录此项目已经盘点过几次
                         myread = mysqlc2.ExecuteReader
                         myread.Read()
                         shiji = myread(0)
                         myread.Close()
-                        ' Repeat scan: stored shiji 3 and stock 5 give riqi 4 and cha2 -1.
-                        riqi = shiji + 1
-                        cha2 = (shiji + 1) - shuliang
+                        ' Repeat scan: stored shiji 3 and stock 5 give xinshiji 4 and cha -1.
+                        xinshiji = shiji + 1
+                        cha = (shiji + 1) - shuliang
                         ' The new values are put into the text as quoted strings. The ? still
                         ' takes @bianhao.
-                        mysqlc2.CommandText = "update panku set shiji='" & riqi & "',cha='" & cha2 & "' where bianhao=?"
+                        mysqlc2.CommandText = "update panku set shiji='" & xinshiji & "',cha='" & cha & "' where bianhao=?"
                         mysqlc2.ExecuteNonQuery()
                     Else
                         mysqlc2.Parameters.AddWithValue("@xiangmu", If(xiangmu, ""))
-                        mysqlc2.CommandText = "insert into panku(bianhao,xiangmu,shuliang,shiji,cha)values(?,?,'" & shuliang & "','" & riqi & "','" & cha2 & "')"
+                        mysqlc2.CommandText = "insert into panku(bianhao,xiangmu,shuliang,shiji,cha)values(?,?,'" & shuliang & "','" & xinshiji & "','" & cha & "')"
                         mysqlc2.ExecuteNonQuery() '插入值
                     End If
                 Catch myex As System.Exception
@@ -115,12 +111,12 @@ Public Class panku
             Else
                 ' A code not found in kucun is still counted, with stock 0, count 1 and difference
                 ' 1.
-                riqi = 1
-                cha2 = 1
+                xinshiji = 1
+                cha = 1
                 shuliang = "0"
                 xiangmu = ""
                 mysqlc2.Parameters.AddWithValue("@xiangmu", xiangmu)
-                mysqlc2.CommandText = "insert into panku(bianhao,xiangmu,shuliang,shiji,cha)values(?,?,'" & shuliang & "','" & riqi & "','" & cha2 & "')"
+                mysqlc2.CommandText = "insert into panku(bianhao,xiangmu,shuliang,shiji,cha)values(?,?,'" & shuliang & "','" & xinshiji & "','" & cha & "')"
                 mysqlc2.ExecuteNonQuery() '插入值
             End If
             '取盘点记录
@@ -186,7 +182,6 @@ Public Class panku
         Dim connect As System.Data.OleDb.OleDbConnection
         Dim ds As System.Data.DataSet
         Dim mydata As System.Data.OleDb.OleDbDataAdapter
-        Dim wx As New zhucebiao() '注册表类
         connect = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=d:\Data\elbefen.mdb")
         connect.Open()
         '取盘点记录
@@ -208,18 +203,13 @@ Public Class panku
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim mydata As System.Data.OleDb.OleDbDataAdapter
         Dim connect As System.Data.OleDb.OleDbConnection
-        Dim sql As String '连接字符串
         Dim ds As System.Data.DataSet
-        Dim ziduan As String
-        Dim wx As New zhucebiao() '注册表类
-        sql = wx.str() & "initial catalog = fuzhuang"
         connect = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=d:\Data\elbefen.mdb")
         connect.Open() '打开到SQI数据库的连接
         mydata = New System.Data.OleDb.OleDbDataAdapter
         mydata.SelectCommand = New System.Data.OleDb.OleDbCommand
         mydata.SelectCommand.Connection = connect
         ds = New System.Data.DataSet
-        ziduan = wx.name() '注册表类
         mydata.SelectCommand.CommandText = "select bianhao as 条码号,xiangmu as 名称,shuliang as 电脑库存数量,shiji as 盘点数量,cha as 盘点与库存差 from panku"
         mydata.Fill(ds, "panku")
         Dim row_num As Integer '新增一个行变量
@@ -229,7 +219,6 @@ Public Class panku
         Dim colum_num As Integer '新增一个列号变量
         Dim Myexcel As Excel.Application
         Try
-            dv = New DataView()
             dv = ds.Tables("panku").DefaultView
             row_num = dv.Table.Rows.Count
             colum_num = dv.Table.Columns.Count
@@ -266,15 +255,11 @@ Public Class panku
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim mysqlc As System.Data.OleDb.OleDbCommand
         Dim connect As System.Data.OleDb.OleDbConnection
-        Dim sql, ziduan As String
-        Dim wx As New zhucebiao() '注册表类
-        ziduan = wx.name() '注册表类
         If MessageBox.Show("删除后数据不能恢复，是否确认删除?", "提示信息", MessageBoxButtons.YesNo) = DialogResult.No Then
             Exit Sub
         End If
         connect = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data Source=d:\Data\elbefen.mdb")
         connect.Open()
-        sql = wx.name() '注册表类
         mysqlc = New System.Data.OleDb.OleDbCommand
         mysqlc.Connection = connect
         mysqlc.CommandText = "delete from panku"
