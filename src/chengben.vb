@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Management
 ''' <summary>
 ''' Each query button follows one pattern. It binds the matching rows to DataGrid1, then runs
 ''' separate sum() queries for cost, revenue, pieces or discount over the same WHERE clause. The
@@ -42,22 +41,18 @@ Public Class chengben
     Private Sub chengben_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim cnn As OleDb.OleDbConnection
         Dim ntf As OleDb.OleDbCommand
-        Dim dryztj As OleDb.OleDbDataReader
         Dim dny As OleDb.OleDbDataAdapter
-        Dim dsy As DataSet
-      Dim dnd As OleDb.OleDbDataAdapter
-        Dim dsd As DataSet
+        Dim dsyanse As DataSet
+        Dim dsguige As DataSet
 
-        Dim dsm As DataSet
-        Dim dsj As DataSet
-        Dim ds As DataSet
-        Dim dsk As DataSet
+        Dim dsleibie As DataSet
+        Dim dspinpai As DataSet
+        Dim dsgongying As DataSet
+        Dim dskehu As DataSet
 
         Dim onm As String
-        Dim namei As String
         Dim za As New zhucebiao
 
-        namei = za.tai
 
         onm = za.name
 
@@ -69,10 +64,6 @@ Public Class chengben
             cangku.ReadOnly = False
         End If
         cangku.Text = "01"
-        Dim newconn As String
-
-        newconn = za.str & "initial catalog = fuzhuang"
-
         cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         cnn.Open()
         ntf = New OleDb.OleDbCommand
@@ -83,23 +74,23 @@ Public Class chengben
         dny.SelectCommand.CommandText = "select DISTINCT pinpai from xiaoshou"
         ' Each list gets a fresh DataSet. Filling one shared set under the same table name would
         ' add rows to the table that the earlier boxes are already bound to.
-        dsj = New DataSet
-        dny.Fill(dsj, "xiaoshou")
-        ComboBox6.DataSource = dsj.Tables("xiaoshou")
+        dspinpai = New DataSet
+        dny.Fill(dspinpai, "xiaoshou")
+        ComboBox6.DataSource = dspinpai.Tables("xiaoshou")
         ' DisplayMember names the column shown, so ComboBox6.Text is the pinpai value the brand
         ' filter later puts into its WHERE clause.
         ComboBox6.DisplayMember = "pinpai"
 
         dny.SelectCommand.CommandText = "select DISTINCT leibie from xiaoshou"
-        dsm = New DataSet
-        dny.Fill(dsm, "xiaoshou")
-        ComboBox4.DataSource = dsm.Tables("xiaoshou")
+        dsleibie = New DataSet
+        dny.Fill(dsleibie, "xiaoshou")
+        ComboBox4.DataSource = dsleibie.Tables("xiaoshou")
         ComboBox4.DisplayMember = "leibie"
 
         dny.SelectCommand.CommandText = "select DISTINCT guige from xiaoshou"
-        dsd = New DataSet
-        dny.Fill(dsd, "xiaoshou")
-        ComboBox2.DataSource = dsd.Tables("xiaoshou")
+        dsguige = New DataSet
+        dny.Fill(dsguige, "xiaoshou")
+        ComboBox2.DataSource = dsguige.Tables("xiaoshou")
         ComboBox2.DisplayMember = "guige"
         ' The connection is closed here, yet the fills below still run. DataAdapter.Fill opens a
         ' closed connection itself and closes it again afterwards, so the last four lists load the
@@ -107,23 +98,23 @@ Public Class chengben
         cnn.Close()
 
         dny.SelectCommand.CommandText = "select DISTINCT yanse from xiaoshou"
-        dsy = New DataSet
-        dny.Fill(dsy, "xiaoshou")
-        ComboBox3.DataSource = dsy.Tables("xiaoshou")
+        dsyanse = New DataSet
+        dny.Fill(dsyanse, "xiaoshou")
+        ComboBox3.DataSource = dsyanse.Tables("xiaoshou")
         ComboBox3.DisplayMember = "yanse"
 
 
         dny.SelectCommand.CommandText = "select DISTINCT gongying from xiaoshou"
-        ds = New DataSet
-        dny.Fill(ds, "xiaoshou")
-        ComboBox7.DataSource = ds.Tables("xiaoshou")
+        dsgongying = New DataSet
+        dny.Fill(dsgongying, "xiaoshou")
+        ComboBox7.DataSource = dsgongying.Tables("xiaoshou")
         ComboBox7.DisplayMember = "gongying"
 
         ' Only the customer list asks for an order.
         dny.SelectCommand.CommandText = "select DISTINCT kehu from xiaoshou order by kehu"
-        dsk = New DataSet
-        dny.Fill(dsk, "xiaoshou")
-        ComboBox5.DataSource = dsk.Tables("xiaoshou")
+        dskehu = New DataSet
+        dny.Fill(dskehu, "xiaoshou")
+        ComboBox5.DataSource = dskehu.Tables("xiaoshou")
         ComboBox5.DisplayMember = "kehu"
         cnn.Close()
 
@@ -141,13 +132,10 @@ Public Class chengben
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim tt As OleDb.OleDbDataReader
-        Dim rr As Decimal
-        Dim new2 As String
+        Dim zongchengben As Decimal
 
         Try
             Dim za As New zhucebiao
-
-            new2 = za.str & "initial catalog = fuzhuang"
 
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
@@ -202,7 +190,7 @@ Public Class chengben
 
             ' sum() over no matching rows returns NULL. Converting that DBNull to Decimal throws,
             ' which lands in the outer Catch with the "缺少数据" message.
-            rr = tt(0)
+            zongchengben = tt(0)
 
             tt.Close()
 
@@ -214,37 +202,37 @@ Public Class chengben
 
             r.Read()
 
-            Dim rmmm As Decimal
-            rmmm = r(0)
+            Dim zongjine As Decimal
+            zongjine = r(0)
             r.Close()
 
 
             ' The grid's 金额 column shows yingshou, while this revenue total sums money.
-            TextBox1.Text = FormatNumber(rr) & " 元"
-            TextBox2.Text = FormatNumber(rmmm) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben) & " 元"
+            TextBox2.Text = FormatNumber(zongjine) & " 元"
 
             ' Profit is revenue minus cost: 1,500 sold against 900 cost shows 600.00 元.
-            TextBox3.Text = FormatNumber(rmmm - rr) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
 
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & gh & "'"
 
             Dim jj As OleDb.OleDbDataReader
-            Dim jji As Decimal
+            Dim jianshu As Decimal
             ' Only the piece count is guarded. An empty match shows 0 件 here instead of raising
             ' the message.
             Try
                 jj = sqlda.SelectCommand.ExecuteReader
                 jj.Read()
 
-                jji = jj(0)
+                jianshu = jj(0)
                 jj.Close()
             Catch
-                jji = 0
+                jianshu = 0
                 jj.Close()
             End Try
-            Label15.Text = FormatNumber(jji) & "件"
+            Label15.Text = FormatNumber(jianshu) & "件"
 
             cnn.Close()
             cnn.Dispose()
@@ -276,22 +264,19 @@ Public Class chengben
 
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim cnn As OleDb.OleDbConnection
-        Dim new2 As String
         Dim aa, bb As OleDb.OleDbDataReader
         Dim cc As String
         Dim kk As OleDb.OleDbDataReader
-        Dim xsum As Decimal
+        Dim zongjine As Decimal
         Dim ds As DataSet
-        Dim shul As Decimal
-        Dim xsum3 As Integer
-        Dim youh As Decimal
+        Dim zongchengben As Decimal
+        Dim jianshu As Integer
+        Dim youhuijine As Decimal
 
         Try
 
             Dim za As New zhucebiao
 
-
-            new2 = za.str & "initial catalog = fuzhuang"
 
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
@@ -309,12 +294,6 @@ Public Class chengben
                                 DateTimePicker2.Value.Day, 23, 59, 59)
             sqlda.SelectCommand.Parameters.Add("@ck", OleDb.OleDbType.VarWChar).Value = cangku.Text
 
-
-            Dim do1, do2 As String
-
-            do1 = dayone.ToString("yyyy-MM-dd hh:mm:ss")
-
-            do2 = dayend.ToString("yyyy-MM-dd hh:mm:ss")
 
             If Trim(cc) = "001" Then
 
@@ -340,12 +319,12 @@ Public Class chengben
 
             aa.Read()
 
-            xsum = aa(0)
+            zongjine = aa(0)
 
             ' FormatNumber returns a string rounded to two places, and assigning it back rounds
             ' the Decimal. For example, 1234.567 becomes 1234.57, and that rounded revenue is what
             ' the profit below subtracts the cost from.
-            xsum = FormatNumber(xsum)
+            zongjine = FormatNumber(zongjine)
 
             aa.Close()
 
@@ -357,7 +336,7 @@ Public Class chengben
 
             bb.Read()
 
-            shul = bb(0)
+            zongchengben = bb(0)
 
             bb.Close()
 
@@ -370,10 +349,10 @@ Public Class chengben
 
             ' The piece total is held in an Integer, so a fractional sum is rounded to a whole
             ' number, with halves going to the even one.
-            xsum3 = kk(0)
+            jianshu = kk(0)
 
             kk.Close()
-            Label15.Text = "共：" & xsum3 & "件"
+            Label15.Text = "共：" & jianshu & "件"
             sqlda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & _
                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "#and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
 
@@ -383,23 +362,23 @@ Public Class chengben
 
             yy.Read()
 
-            youh = yy(0)
-            youh = FormatNumber(youh)
+            youhuijine = yy(0)
+            youhuijine = FormatNumber(youhuijine)
             yy.Close()
 
 
             ' Cost and profit depend on "001"; the discount at the end is shown to everyone.
             If Trim(cc) = "001" Then
 
-                TextBox1.Text = FormatNumber(shul) & " 元"
-                TextBox2.Text = FormatNumber(xsum) & " 元"
-                TextBox3.Text = FormatNumber(xsum - shul) & " 元"
+                TextBox1.Text = FormatNumber(zongchengben) & " 元"
+                TextBox2.Text = FormatNumber(zongjine) & " 元"
+                TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
             Else
                 TextBox1.Text = "0"
-                TextBox2.Text = FormatNumber(xsum) & " 元"
+                TextBox2.Text = FormatNumber(zongjine) & " 元"
 
             End If
-            Label9.Text = "优惠：" & FormatNumber(youh)
+            Label9.Text = "优惠：" & FormatNumber(youhuijine)
             cnn.Close()
 
         Catch ex As Exception
@@ -417,13 +396,11 @@ Public Class chengben
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim tt As OleDb.OleDbDataReader
-        Dim rr As Decimal
-        Dim new2 As String
+        Dim zongchengben As Decimal
 
         Try
             Dim za As New zhucebiao
 
-            new2 = za.str & "initial catalog = fuzhuang"
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
             sqlda = New OleDb.OleDbDataAdapter
@@ -460,7 +437,7 @@ Public Class chengben
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
 
-            rr = tt(0)
+            zongchengben = tt(0)
 
             tt.Close()
 
@@ -473,37 +450,37 @@ Public Class chengben
 
             r.Read()
 
-            Dim rmmm As Decimal
-            rmmm = r(0)
+            Dim zongjine As Decimal
+            zongjine = r(0)
             r.Close()
 
 
-            TextBox1.Text = FormatNumber(rr) & " 元"
-            TextBox2.Text = FormatNumber(rmmm) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben) & " 元"
+            TextBox2.Text = FormatNumber(zongjine) & " 元"
 
-            TextBox3.Text = FormatNumber(rmmm - rr) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & Replace(ComboBox4.Text, "'", "''") & "'"
             Dim rs As OleDb.OleDbDataReader
-            Dim rrs As Decimal
+            Dim jianshu As Decimal
             Try
 
                 rs = sqlda.SelectCommand.ExecuteReader
 
                 rs.Read()
 
-                rrs = rs(0)
+                jianshu = rs(0)
 
                 rs.Close()
 
             Catch
 
-                rrs = 0
+                jianshu = 0
                 rs.Close()
             End Try
 
-            Label15.Text = FormatNumber(rrs) & "件"
+            Label15.Text = FormatNumber(jianshu) & "件"
 
 
             cnn.Close()
@@ -529,23 +506,20 @@ Public Class chengben
     ''' </summary>
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
 
-        Dim new2 As String
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim pp1, pp2 As DateTime
-        Dim tt As OleDb.OleDbDataReader
         Dim shuihuo As String
         Dim qr As OleDb.OleDbDataReader
-        Dim rr As Decimal
+        Dim zongchengben As Decimal
         Dim mydataset As DataSet
-        Dim rmmm As Decimal
+        Dim zongjine As Decimal
 
 
         Try
 
             Dim za As New zhucebiao
 
-            new2 = za.str & "initial catalog = fuzhuang"
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
             sqlda = New OleDb.OleDbDataAdapter
@@ -578,28 +552,28 @@ Public Class chengben
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
-            rmmm = r(0)
+            zongjine = r(0)
             ' The same two-place rounding as in the other handlers: 99.995 becomes 100.00 before
             ' display.
-            rmmm = FormatNumber(rmmm)
+            zongjine = FormatNumber(zongjine)
             r.Close()
 
             sqlda.SelectCommand.CommandText = "select sum([money]) from chengben where shijian>@day and shijian<=@jd"
             qr = sqlda.SelectCommand.ExecuteReader
             qr.Read()
-            rr = qr(0)
+            zongchengben = qr(0)
             qr.Close()
 
 
             Dim ggh As New zhucebiao
             shuihuo = ggh.name
             If Trim(shuihuo) = "001" Then
-                TextBox1.Text = FormatNumber(rr) & " 元"
-                TextBox2.Text = FormatNumber(rmmm) & " 元"
+                TextBox1.Text = FormatNumber(zongchengben) & " 元"
+                TextBox2.Text = FormatNumber(zongjine) & " 元"
             Else
                 ' Non-"001" users get an empty cost box here rather than "0".
                 TextBox1.Text = ""
-                TextBox2.Text = FormatNumber(rmmm) & " 元"
+                TextBox2.Text = FormatNumber(zongjine) & " 元"
             End If
 
             cnn.Close()
@@ -619,38 +593,29 @@ Public Class chengben
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
 
-        Dim xsum, xtop, xright, xleft, ysum As Single
-        xleft = e.MarginBounds.Left - 30
-        Dim yig As Single = 0
+        Dim topMargin, linewidth, xpos, bottomMargin As Single
+        xpos = e.MarginBounds.Left - 30
+        Dim linesperpage As Single = 0
 
-        xtop = e.MarginBounds.Top - 2
-        ysum = e.MarginBounds.Height
-        Dim zong As Integer = 0
-        Dim printEnd As Decimal = 1
+        topMargin = e.MarginBounds.Top - 2
+        bottomMargin = e.MarginBounds.Height
+        Dim linecount As Integer = 0
         Dim printFont As New Font("Arial", 10)
         Dim printFont1 As New Font("Arial", 9)
-        yig = e.MarginBounds.Height / printFont.GetHeight(e.Graphics)
-        xright = e.MarginBounds.Width - 80
+        linesperpage = e.MarginBounds.Height / printFont.GetHeight(e.Graphics)
+        linewidth = e.MarginBounds.Width - 80
 
-        Dim zhou, strs As String
-        zhou = ""
-        ' zhou is a dash separator as many characters long as xright. A 650-unit margin width
-        ' gives xright = 570, so 570 dashes.
-        zhou = zhou.PadRight(CInt(xright), "-"c)
-
-
-        Dim za As New zhucebiao
-
-        strs = za.name
+        Dim line As String
+        line = ""
+        ' line is a dash separator as many characters long as linewidth. A 650-unit margin width
+        ' gives linewidth = 570, so 570 dashes.
+        line = line.PadRight(CInt(linewidth), "-"c)
 
 
         Dim adoDataConn As OleDb.OleDbConnection
-        Dim MyConn, new2 As String
         adoDataConn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         adoDataConn.Open()
-        ' Declared as Object, so each member call on cmm is late-bound and checked only at run
-        ' time. This compiles only with Option Strict off.
-        Dim cmm As Object = New OleDb.OleDbCommand
+        Dim cmm As New OleDb.OleDbCommand
 
         cmm.Connection = adoDataConn
         ' The header takes the revenue box and the end date as they stand at print time, not from
@@ -668,21 +633,21 @@ Public Class chengben
         cmm.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
 
 
-        e.Graphics.DrawString("销售报表 时间：" + pxiaoshi, printFont, Brushes.Black, xleft + 300, 20)
-        e.Graphics.DrawString("总金额： " + pmon, printFont, Brushes.Black, xleft + 50, 20)
-        e.Graphics.DrawString("页号  " & pagenum, printFont, Brushes.Black, xleft + 650, 40)
+        e.Graphics.DrawString("销售报表 时间：" + pxiaoshi, printFont, Brushes.Black, xpos + 300, 20)
+        e.Graphics.DrawString("总金额： " + pmon, printFont, Brushes.Black, xpos + 50, 20)
+        e.Graphics.DrawString("页号  " & pagenum, printFont, Brushes.Black, xpos + 650, 40)
         ' The column titles are drawn only under this condition. Their x offsets (50, 130, 180,
         ' 280, 360, 450, 550, 620) must match the ones each row uses below.
         If sumcount < 43 Then
             pagenum = 1
-            e.Graphics.DrawString("名称", printFont1, Brushes.Black, xleft + 50, 70)
-            e.Graphics.DrawString("单位", printFont1, Brushes.Black, xleft + 130, 70)
-            e.Graphics.DrawString("规格", printFont1, Brushes.Black, xleft + 180, 70)
-            e.Graphics.DrawString("数量", printFont1, Brushes.Black, xleft + 280, 70)
-            e.Graphics.DrawString("单价", printFont1, Brushes.Black, xleft + 360, 70)
-            e.Graphics.DrawString("金额", printFont1, Brushes.Black, xleft + 450, 70)
-            e.Graphics.DrawString("优惠", printFont1, Brushes.Black, xleft + 550, 70)
-            e.Graphics.DrawString("客户", printFont1, Brushes.Black, xleft + 620, 70)
+            e.Graphics.DrawString("名称", printFont1, Brushes.Black, xpos + 50, 70)
+            e.Graphics.DrawString("单位", printFont1, Brushes.Black, xpos + 130, 70)
+            e.Graphics.DrawString("规格", printFont1, Brushes.Black, xpos + 180, 70)
+            e.Graphics.DrawString("数量", printFont1, Brushes.Black, xpos + 280, 70)
+            e.Graphics.DrawString("单价", printFont1, Brushes.Black, xpos + 360, 70)
+            e.Graphics.DrawString("金额", printFont1, Brushes.Black, xpos + 450, 70)
+            e.Graphics.DrawString("优惠", printFont1, Brushes.Black, xpos + 550, 70)
+            e.Graphics.DrawString("客户", printFont1, Brushes.Black, xpos + 620, 70)
         End If
         cmm.CommandText = "select shijian,xiangmu,danwei,guige,shuliang,danjia,yingshou,youhui,kehu from xiaoshou where shijian>=@day and shijian<@jd"
 
@@ -724,31 +689,31 @@ Public Class chengben
         ' loop starts.
         For x As Integer = count To kaishishu - 1
 
-            Dim think As Single
-            ' Rows step down by 1.5 line heights of the 10-point font from xtop. With a 16-unit
-            ' line height, the fifth row (zong = 4) sits 96 below xtop.
-            think = xtop + ((zong) * printFont.GetHeight(e.Graphics) * 1.5)
-            e.Graphics.DrawString(CStr(armingcheng(x)), printFont1, Brushes.Black, xleft + 50, think, New StringFormat())
+            Dim ypos As Single
+            ' Rows step down by 1.5 line heights of the 10-point font from topMargin. With a
+            ' 16-unit line height, the fifth row (linecount = 4) sits 96 below topMargin.
+            ypos = topMargin + ((linecount) * printFont.GetHeight(e.Graphics) * 1.5)
+            e.Graphics.DrawString(CStr(armingcheng(x)), printFont1, Brushes.Black, xpos + 50, ypos, New StringFormat())
 
-            e.Graphics.DrawString(CStr(ardanwei(x)), printFont1, Brushes.Black, xleft + 130, think, New StringFormat())
-            e.Graphics.DrawString(CStr(arguige(x)), printFont1, Brushes.Black, xleft + 180, think, New StringFormat())
-            e.Graphics.DrawString(FormatNumber(arshuliang(x)), printFont1, Brushes.Black, xleft + 280, think, New StringFormat())
-            e.Graphics.DrawString(FormatNumber(ardanjia(x)), printFont1, Brushes.Black, xleft + 360, think, New StringFormat())
+            e.Graphics.DrawString(CStr(ardanwei(x)), printFont1, Brushes.Black, xpos + 130, ypos, New StringFormat())
+            e.Graphics.DrawString(CStr(arguige(x)), printFont1, Brushes.Black, xpos + 180, ypos, New StringFormat())
+            e.Graphics.DrawString(FormatNumber(arshuliang(x)), printFont1, Brushes.Black, xpos + 280, ypos, New StringFormat())
+            e.Graphics.DrawString(FormatNumber(ardanjia(x)), printFont1, Brushes.Black, xpos + 360, ypos, New StringFormat())
 
-            e.Graphics.DrawString(FormatNumber(armoney(x)), printFont1, Brushes.Black, xleft + 450, think, New StringFormat())
-            e.Graphics.DrawString(FormatNumber(aryouhui(x)), printFont1, Brushes.Black, xleft + 550, think, New StringFormat())
-            e.Graphics.DrawString(CStr(arkehu(x)), printFont1, Brushes.Black, xleft + 620, think, New StringFormat())
+            e.Graphics.DrawString(FormatNumber(armoney(x)), printFont1, Brushes.Black, xpos + 450, ypos, New StringFormat())
+            e.Graphics.DrawString(FormatNumber(aryouhui(x)), printFont1, Brushes.Black, xpos + 550, ypos, New StringFormat())
+            e.Graphics.DrawString(CStr(arkehu(x)), printFont1, Brushes.Black, xpos + 620, ypos, New StringFormat())
 
             ' The separator sits 10 units below the row's text and starts 20 units left of the
             ' first column.
-            e.Graphics.DrawString(zhou, printFont1, Brushes.Black, xleft + 30, think + 10)
+            e.Graphics.DrawString(line, printFont1, Brushes.Black, xpos + 30, ypos + 10)
 
 
             count += 1
-            zong += 1
+            linecount += 1
         Next
         e.HasMorePages = count < i
-        sumcount = sumcount + zong + 2
+        sumcount = sumcount + linecount + 2
         pagenum = pagenum + 1
         ' The lists are cleared, and the page state reset, after the last page. While rows remain
         ' they are kept, so the next call can continue from count.
@@ -788,19 +753,16 @@ Public Class chengben
 
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
-        Dim new2 As String
         Dim r As OleDb.OleDbDataReader
-        Dim aa, bb As OleDb.OleDbDataReader
+        Dim bb As OleDb.OleDbDataReader
         Dim cc As String
-        Dim a, b As Decimal
+        Dim zongjine, zongchengben As Decimal
 
         Try
 
 
             Dim za As New zhucebiao
 
-
-            new2 = za.str & "initial catalog = fuzhuang"
 
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
@@ -835,11 +797,11 @@ Public Class chengben
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
 
-            a = r(0)
+            zongjine = r(0)
             r.Close()
 
             ' Revenue sums money, while the grid's 金额 column shows yingshou.
-            TextBox2.Text = FormatNumber(a) & " 元"
+            TextBox2.Text = FormatNumber(zongjine) & " 元"
 
 
             sqlda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & _
@@ -849,15 +811,15 @@ Public Class chengben
 
             bb.Read()
 
-            b = bb(0)
+            zongchengben = bb(0)
 
             bb.Close()
 
 
-            TextBox1.Text = FormatNumber(b) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben) & " 元"
 
 
-            TextBox3.Text = FormatNumber(a - b) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
 
 
             cnn.Close()
@@ -886,13 +848,11 @@ Public Class chengben
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim tt As OleDb.OleDbDataReader
-        Dim rr As Decimal
-        Dim new2 As String
+        Dim zongchengben As Decimal
 
         Try
             Dim za As New zhucebiao
 
-            new2 = za.str & "initial catalog = fuzhuang"
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
             sqlda = New OleDb.OleDbDataAdapter
@@ -931,7 +891,7 @@ Public Class chengben
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
 
-            rr = tt(0)
+            zongchengben = tt(0)
 
             tt.Close()
 
@@ -944,34 +904,34 @@ Public Class chengben
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
-            Dim rmmm As Decimal
-            rmmm = r(0)
+            Dim zongjine As Decimal
+            zongjine = r(0)
             r.Close()
 
 
-            TextBox1.Text = FormatNumber(rr) & " 元"
-            TextBox2.Text = FormatNumber(rmmm) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben) & " 元"
+            TextBox2.Text = FormatNumber(zongjine) & " 元"
 
-            TextBox3.Text = FormatNumber(rmmm - rr) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
 
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & Replace(ComboBox6.Text, "'", "''") & "'"
 
             Dim rs As OleDb.OleDbDataReader
-            Dim rrs As Decimal
+            Dim jianshu As Decimal
 
             Try
                 rs = sqlda.SelectCommand.ExecuteReader
                 rs.Read()
-                rrs = rs(0)
+                jianshu = rs(0)
                 rs.Close()
             Catch
-                rrs = 0
+                jianshu = 0
                 rs.Close()
             End Try
 
-            Label15.Text = FormatNumber(rrs) & "件"
+            Label15.Text = FormatNumber(jianshu) & "件"
 
 
             cnn.Close()
@@ -996,12 +956,11 @@ Public Class chengben
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        Dim new2 As String
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim ds As DataSet
         Dim tt As OleDb.OleDbDataReader
-        Dim rr1, rr As Decimal
+        Dim jianshu, zongjine As Decimal
         Dim r As OleDb.OleDbDataReader
         Dim cc As String
 
@@ -1009,8 +968,6 @@ Public Class chengben
 
             Dim za As New zhucebiao
 
-
-            new2 = za.str & "initial catalog = fuzhuang"
 
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
 
@@ -1051,7 +1008,7 @@ Public Class chengben
 
             tt.Read()
 
-            rr = tt(0)
+            zongjine = tt(0)
 
             tt.Close()
 
@@ -1061,27 +1018,27 @@ Public Class chengben
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
 
-            rr1 = r(0)
+            jianshu = r(0)
             ' After rounding, the Decimal keeps two places, so the label reads "12.00件" for a
             ' total of 12.
-            rr1 = FormatNumber(rr1)
+            jianshu = FormatNumber(jianshu)
 
             r.Close()
 
             sqlda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & _
                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & Replace(TextBox4.Text, "'", "''") & "'"
-            Dim rh As Decimal
+            Dim youhuijine As Decimal
             Dim hj As OleDb.OleDbDataReader
 
             hj = sqlda.SelectCommand.ExecuteReader
 
             hj.Read()
-            rh = hj(0)
+            youhuijine = hj(0)
 
-            rh = FormatNumber(rh)
+            youhuijine = FormatNumber(youhuijine)
             hj.Close()
-            Label15.Text = rr1 & "件"
-            TextBox2.Text = FormatNumber(rr) & " 元"
+            Label15.Text = jianshu & "件"
+            TextBox2.Text = FormatNumber(zongjine) & " 元"
 
 
             ' Cost and profit are cleared for every user. Label9 is filled with the discount after
@@ -1098,7 +1055,7 @@ Public Class chengben
                 TextBox3.Text = ""
 
             End If
-            Label9.Text = "优惠：" & FormatNumber(rh)
+            Label9.Text = "优惠：" & FormatNumber(youhuijine)
 
         Catch ex As Exception
             MessageBox.Show("缺少数据" & ex.ToString)
@@ -1115,7 +1072,6 @@ Public Class chengben
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim cnn As OleDb.OleDbConnection
-        Dim new2 As String, malin, qqs As String
         Dim ds As DataSet
 
         Dim d1, d2 As New DateTime
@@ -1123,8 +1079,6 @@ Public Class chengben
 
         Dim za As New zhucebiao
 
-
-        new2 = za.str & "initial catalog = fuzhuang"
 
         cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
         cnn.Open()
@@ -1155,10 +1109,6 @@ Public Class chengben
             sqlda.SelectCommand.Parameters.Add("@jd", OleDb.OleDbType.Date).Value = d2
             sqlda.SelectCommand.Parameters.Add("@zhuang", OleDb.OleDbType.VarWChar).Value = "已结帐"
             sqlda.SelectCommand.Parameters.Add("@shuiwu", OleDb.OleDbType.Integer).Value = 1
-
-            malin = d1.ToString
-
-            qqs = d2.ToString
 
 
             If Trim(mls) = "001" Then
@@ -1228,19 +1178,16 @@ Public Class chengben
     ''' </summary>
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
 
-        Dim new2 As String
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim ds As DataSet
         Dim tt, pp As OleDb.OleDbDataReader
-        Dim rr1, rr, rr2, rr3 As Decimal
+        Dim zongchengben, zongjine, jianshu, youhuijine As Decimal
         Dim aa, bb As OleDb.OleDbDataReader
         Dim cc As String
 
         Try
             Dim za As New zhucebiao
-
-            new2 = za.str & "initial catalog = fuzhuang"
 
 
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
@@ -1286,10 +1233,10 @@ Public Class chengben
 
             tt.Read()
 
-            rr = tt(0)
+            zongjine = tt(0)
 
             ' Revenue is rounded to two places before the profit is taken from it.
-            rr = FormatNumber(rr)
+            zongjine = FormatNumber(zongjine)
 
             tt.Close()
 
@@ -1302,7 +1249,7 @@ Public Class chengben
 
             pp.Read()
 
-            rr1 = pp(0)
+            zongchengben = pp(0)
 
             pp.Close()
 
@@ -1315,11 +1262,11 @@ Public Class chengben
 
             aa.Read()
 
-            rr2 = aa(0)
-            rr2 = FormatNumber(rr2)
+            jianshu = aa(0)
+            jianshu = FormatNumber(jianshu)
             aa.Close()
 
-            Label15.Text = rr2 & "件"
+            Label15.Text = jianshu & "件"
 
             sqlda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & _
                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "#"
@@ -1329,21 +1276,21 @@ Public Class chengben
 
             bb.Read()
 
-            rr3 = bb(0)
-            rr3 = FormatNumber(rr3)
+            youhuijine = bb(0)
+            youhuijine = FormatNumber(youhuijine)
             bb.Close()
 
             If Trim(cc) = "001" Then
-                TextBox1.Text = FormatNumber(rr1) & " 元"
-                TextBox2.Text = FormatNumber(rr) & " 元"
-                TextBox3.Text = FormatNumber(rr - rr1) & " 元"
+                TextBox1.Text = FormatNumber(zongchengben) & " 元"
+                TextBox2.Text = FormatNumber(zongjine) & " 元"
+                TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
 
             Else
                 TextBox1.Text = "0"
 
-                TextBox2.Text = FormatNumber(rr) & " 元"
+                TextBox2.Text = FormatNumber(zongjine) & " 元"
             End If
-            Label9.Text = "优惠：" & FormatNumber(rr3)
+            Label9.Text = "优惠：" & FormatNumber(youhuijine)
 
 
             cnn.Close()
@@ -1365,14 +1312,12 @@ Public Class chengben
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim tt As OleDb.OleDbDataReader
-        Dim rr As Decimal
-        Dim new2 As String
+        Dim zongchengben As Decimal
 
         Try
 
             Dim za As New zhucebiao
 
-            new2 = za.str & "initial catalog = fuzhuang"
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
             sqlda = New OleDb.OleDbDataAdapter
@@ -1440,7 +1385,7 @@ Public Class chengben
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
 
-            rr = tt(0)
+            zongchengben = tt(0)
 
             tt.Close()
 
@@ -1456,14 +1401,14 @@ Public Class chengben
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
-            Dim rmmm As Decimal
-            rmmm = r(0)
+            Dim zongjine As Decimal
+            zongjine = r(0)
             r.Close()
 
-            TextBox1.Text = FormatNumber(rr) & " 元"
-            TextBox2.Text = FormatNumber(rmmm) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben) & " 元"
+            TextBox2.Text = FormatNumber(zongjine) & " 元"
 
-            TextBox3.Text = FormatNumber(rmmm - rr) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
 
             If TextBox8.Text = "" Then
                 sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
@@ -1473,17 +1418,17 @@ Public Class chengben
                   Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & Replace(ComboBox2.Text, "'", "''") & "'and haoma='" & Replace(TextBox8.Text, "'", "''") & "'"
             End If
             Dim rs As OleDb.OleDbDataReader
-            Dim rrs As Decimal
+            Dim jianshu As Decimal
             Try
                 rs = sqlda.SelectCommand.ExecuteReader
                 rs.Read()
-                rrs = rs(0)
+                jianshu = rs(0)
                 rs.Close()
             Catch
-                rrs = 0
+                jianshu = 0
                 rs.Close()
             End Try
-            Label15.Text = FormatNumber(rrs) & "件"
+            Label15.Text = FormatNumber(jianshu) & "件"
             cnn.Close()
             cnn.Dispose()
 
@@ -1509,13 +1454,11 @@ Public Class chengben
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim tt As OleDb.OleDbDataReader
-        Dim rr As Decimal
-        Dim new2 As String
+        Dim zongchengben As Decimal
 
         Try
             Dim za As New zhucebiao
 
-            new2 = za.str & "initial catalog = fuzhuang"
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
             sqlda = New OleDb.OleDbDataAdapter
@@ -1579,7 +1522,7 @@ Public Class chengben
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
 
-            rr = tt(0)
+            zongchengben = tt(0)
 
             tt.Close()
 
@@ -1596,15 +1539,15 @@ Public Class chengben
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
-            Dim rmmm As Decimal
-            rmmm = r(0)
+            Dim zongjine As Decimal
+            zongjine = r(0)
             r.Close()
 
 
-            TextBox1.Text = FormatNumber(rr) & " 元"
-            TextBox2.Text = FormatNumber(rmmm) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben) & " 元"
+            TextBox2.Text = FormatNumber(zongjine) & " 元"
 
-            TextBox3.Text = FormatNumber(rmmm - rr) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
 
 
             If TextBox8.Text = "" Then
@@ -1617,17 +1560,17 @@ Public Class chengben
 
             End If
             Dim rs As OleDb.OleDbDataReader
-            Dim rrs As Decimal
+            Dim jianshu As Decimal
             Try
                 rs = sqlda.SelectCommand.ExecuteReader
                 rs.Read()
-                rrs = rs(0)
+                jianshu = rs(0)
                 rs.Close()
             Catch
-                rrs = 0
+                jianshu = 0
                 rs.Close()
             End Try
-            Label15.Text = FormatNumber(rrs) & "件"
+            Label15.Text = FormatNumber(jianshu) & "件"
             cnn.Close()
             cnn.Dispose()
 
@@ -1672,14 +1615,11 @@ Public Class chengben
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim tt As OleDb.OleDbDataReader
-        Dim rr As Decimal
-        Dim new2 As String
+        Dim zongchengben As Decimal
 
         Try
 
             Dim za As New zhucebiao
-
-            new2 = za.str & "initial catalog = fuzhuang"
 
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
@@ -1716,7 +1656,7 @@ Public Class chengben
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
 
-            rr = tt(0)
+            zongchengben = tt(0)
 
             tt.Close()
 
@@ -1726,38 +1666,38 @@ Public Class chengben
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
-            Dim rmmm As Decimal
-            rmmm = r(0)
+            Dim zongjine As Decimal
+            zongjine = r(0)
             r.Close()
 
 
-            TextBox1.Text = FormatNumber(rr) & " 元"
-            TextBox2.Text = FormatNumber(rmmm) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben) & " 元"
+            TextBox2.Text = FormatNumber(zongjine) & " 元"
 
-            TextBox3.Text = FormatNumber(rmmm - rr) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
 
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & Replace(ComboBox5.Text, "'", "''") & "'"
 
             Dim rs As OleDb.OleDbDataReader
-            Dim rrs As Decimal
+            Dim jianshu As Decimal
 
             Try
 
                 rs = sqlda.SelectCommand.ExecuteReader
 
                 rs.Read()
-                rrs = rs(0)
+                jianshu = rs(0)
 
                 rs.Close()
             Catch
-                rrs = 0
+                jianshu = 0
                 rs.Close()
             End Try
 
 
-            Label15.Text = FormatNumber(rrs) & "件"
+            Label15.Text = FormatNumber(jianshu) & "件"
 
 
             cnn.Close()
@@ -1785,14 +1725,11 @@ Public Class chengben
         Dim cnn As OleDb.OleDbConnection
         Dim sqlda As OleDb.OleDbDataAdapter
         Dim tt As OleDb.OleDbDataReader
-        Dim rr As Decimal
-        Dim new2 As String
+        Dim zongchengben As Decimal
 
         Try
 
             Dim za As New zhucebiao
-
-            new2 = za.str & "initial catalog = fuzhuang"
 
             cnn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
             cnn.Open()
@@ -1829,7 +1766,7 @@ Public Class chengben
             tt = sqlda.SelectCommand.ExecuteReader
             tt.Read()
 
-            rr = tt(0)
+            zongchengben = tt(0)
 
             tt.Close()
 
@@ -1839,32 +1776,32 @@ Public Class chengben
             Dim r As OleDb.OleDbDataReader
             r = sqlda.SelectCommand.ExecuteReader
             r.Read()
-            Dim rmmm As Decimal
-            rmmm = r(0)
+            Dim zongjine As Decimal
+            zongjine = r(0)
             r.Close()
 
 
-            TextBox1.Text = FormatNumber(rr) & " 元"
-            TextBox2.Text = FormatNumber(rmmm) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben) & " 元"
+            TextBox2.Text = FormatNumber(zongjine) & " 元"
 
-            TextBox3.Text = FormatNumber(rmmm - rr) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben) & " 元"
 
 
             sqlda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & _
                 Format(dayone, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(dayend, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & Replace(ComboBox7.Text, "'", "''") & "'"
 
             Dim rs As OleDb.OleDbDataReader
-            Dim rrs As Decimal
+            Dim jianshu As Decimal
             Try
                 rs = sqlda.SelectCommand.ExecuteReader
                 rs.Read()
-                rrs = rs(0)
+                jianshu = rs(0)
                 rs.Close()
             Catch
-                rrs = 0
+                jianshu = 0
                 rs.Close()
             End Try
-            Label15.Text = FormatNumber(rrs) & "件"
+            Label15.Text = FormatNumber(jianshu) & "件"
             cnn.Close()
             cnn.Dispose()
             If Trim(onm) <> "001" Then

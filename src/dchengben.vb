@@ -1,7 +1,5 @@
-Imports System.Management
 Imports System.Data.SqlClient
 Imports System.Data.OleDb
-Imports System.IO.Ports
 Imports System.Drawing.Printing
 
 ''' <summary>
@@ -32,15 +30,15 @@ Public Class dchengben
     ''' Parallel lists, one entry per printed row at the same index. PrintPage appends to them and
     ''' reads them by index.
     ''' </summary>
-    Dim xiaoshi As New arraylist
-    Dim arguige As New arraylist
-    Dim armingcheng As New arraylist
-    Dim arshuliang As New arraylist
-    Dim armoney As New arraylist
-    Dim ardanjia As New arraylist
-    Dim ardanwei As New arraylist
-    Dim aryouhui As New arraylist
-    Dim arkehu As New arraylist
+    Dim xiaoshi As New ArrayList
+    Dim arguige As New ArrayList
+    Dim armingcheng As New ArrayList
+    Dim arshuliang As New ArrayList
+    Dim armoney As New ArrayList
+    Dim ardanjia As New ArrayList
+    Dim ardanwei As New ArrayList
+    Dim aryouhui As New ArrayList
+    Dim arkehu As New ArrayList
 
     Dim pmon, pxiaoshi As String
     Dim pagenum As Integer = 1
@@ -61,8 +59,6 @@ Public Class dchengben
 
         Dim a As New zhucebiao
         Dim c As String
-        Dim name As String
-        name = a.tai()
         c = a.name()
         ' Only account "001" may edit the warehouse code; everyone starts with "01".
         If Trim(c) <> "001" Then
@@ -71,8 +67,6 @@ Public Class dchengben
             Me.cangku.ReadOnly = False
         End If
         Me.cangku.Text = "01"
-        Dim varconnsrtingc As String
-        varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         conc.Open()
@@ -84,21 +78,21 @@ Public Class dchengben
         cmda.SelectCommand.Connection = conc
         cmda.SelectCommand.CommandText = "select DISTINCT pinpai from xiaoshou"
         ' Each list gets its own DataSet, so the combo boxes do not share a binding position.
-        Dim ds5 As New DataSet
-        cmda.Fill(ds5, "xiaoshou")
-        Me.ComboBox6.DataSource = ds5.Tables("xiaoshou")
+        Dim dspinpai As New DataSet
+        cmda.Fill(dspinpai, "xiaoshou")
+        Me.ComboBox6.DataSource = dspinpai.Tables("xiaoshou")
         Me.ComboBox6.DisplayMember = "pinpai"
 
         cmda.SelectCommand.CommandText = "select DISTINCT leibie from xiaoshou"
-        Dim ds3 As New DataSet
-        cmda.Fill(ds3, "xiaoshou")
-        Me.ComboBox4.DataSource = ds3.Tables("xiaoshou")
+        Dim dsleibie As New DataSet
+        cmda.Fill(dsleibie, "xiaoshou")
+        Me.ComboBox4.DataSource = dsleibie.Tables("xiaoshou")
         Me.ComboBox4.DisplayMember = "leibie"
 
         cmda.SelectCommand.CommandText = "select DISTINCT guige from xiaoshou"
-        Dim ds4 As New DataSet
-        cmda.Fill(ds4, "xiaoshou")
-        Me.ComboBox2.DataSource = ds4.Tables("xiaoshou")
+        Dim dsguige As New DataSet
+        cmda.Fill(dsguige, "xiaoshou")
+        Me.ComboBox2.DataSource = dsguige.Tables("xiaoshou")
         Me.ComboBox2.DisplayMember = "guige"
 
         conc.Close()
@@ -136,8 +130,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -146,8 +138,8 @@ Public Class dchengben
             cmda.SelectCommand.Connection = conc
 
             Dim name, btm As String
-            Dim chengben As Decimal
-            Dim xianjin As Decimal
+            Dim zongchengben As Decimal
+            Dim zongjine As Decimal
 
             name = a.name
             Dim ds As New DataSet
@@ -166,8 +158,7 @@ Public Class dchengben
             ' matches every non-Null huohao. Trim runs before the quotes are doubled.
             btm = "%" + zhuanyi(Trim(Me.TextBox8.Text)) + "%"
             If Trim(name) <> "001" Then
-                ' Both bounds go into the SQL text as #...# literals, using the Date's
-                ' current-culture string form.
+                ' Both bounds go into the SQL text as #...# literals, written year-first.
                 cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & btm & "'"
             Else
                 cmda.SelectCommand.CommandText = "select shijian AS 时间,haoma as 条码,xiangmu as 款式名称,huohao as 货号,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,danjia as 售价,yingshou as 金额,maoli as 毛利,zhiban as 营业员 from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & btm & "'"
@@ -184,37 +175,37 @@ Public Class dchengben
 
             ' With no matching rows SUM returns Null. Assigning DBNull to a Decimal throws, so an
             ' empty range ends in the outer Catch message before any box is updated.
-            chengben = mr(0)
+            zongchengben = mr(0)
             mr.Close()
 
             Dim reader As OleDbDataReader
             cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & btm & "'"
             reader = cmda.SelectCommand.ExecuteReader
             reader.Read()
-            xianjin = reader(0)
+            zongjine = reader(0)
             reader.Close()
 
-            TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-            Me.TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+            Me.TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
             ' Profit is revenue minus cost. For example, 1,250.00 sold at 800.00 cost shows
             ' "450.00 元".
-            TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
             Dim newreader As OleDbDataReader
 
-            Dim newsumcount As Decimal
+            Dim jianshu As Decimal
             cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and huohao like '" & btm & "'"
             ' A Null quantity sum lands in this Catch and shows as "0.00件".
             Try
                 newreader = cmda.SelectCommand.ExecuteReader
                 newreader.Read()
 
-                newsumcount = newreader(0)
+                jianshu = newreader(0)
                 newreader.Close()
             Catch
-                newsumcount = 0
+                jianshu = 0
                 newreader.Close()
             End Try
-            Label15.Text = FormatNumber(newsumcount, 2) & "件"
+            Label15.Text = FormatNumber(jianshu, 2) & "件"
             conc.Close()
             conc.Dispose()
 
@@ -240,19 +231,17 @@ Public Class dchengben
         Dim conc As New OleDB.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
             Dim cmda As New OleDB.OleDbDataAdapter
             cmda.SelectCommand = New OleDB.OleDbCommand
             cmda.SelectCommand.Connection = conc
 
-            Dim chengben As Decimal
+            Dim zongchengben As Decimal
             Dim ds2 As New DataSet
             Dim name As String
-            Dim shuliang As Integer
-            Dim ppl3 As Decimal
+            Dim jianshu As Integer
+            Dim youhuijine As Decimal
             Dim nys, nrs As Date
             Dim ys, ss As String
 
@@ -274,7 +263,7 @@ Public Class dchengben
             cmda.Fill(ds2, "xiaoshou")
             DataGrid1.DataSource = ds2.Tables("xiaoshou")
             cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "#"
-            Dim zong As Decimal
+            Dim zongjine As Decimal
             Dim newreader As OleDbDataReader
 
             newreader = cmda.SelectCommand.ExecuteReader
@@ -282,10 +271,10 @@ Public Class dchengben
             newreader.Read()
             ' As with every SUM read here, an empty range gives Null. The assignment then throws
             ' into the outer Catch.
-            zong = newreader(0)
+            zongjine = newreader(0)
             ' Round-trips through FormatNumber so zong keeps two decimals before the later
             ' subtraction. For example, 1234.567 becomes 1234.57.
-            zong = FormatNumber(zong, 2)
+            zongjine = FormatNumber(zongjine, 2)
             newreader.Close()
 
             cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "#"
@@ -293,7 +282,7 @@ Public Class dchengben
 
             mr = cmda.SelectCommand.ExecuteReader
             mr.Read()
-            chengben = mr(0)
+            zongchengben = mr(0)
             mr.Close()
 
             cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "#"
@@ -303,10 +292,10 @@ Public Class dchengben
 
             re1.Read()
 
-            shuliang = re1(0)
+            jianshu = re1(0)
             re1.Close()
 
-            Label15.Text = "共：" & shuliang & "件"
+            Label15.Text = "共：" & jianshu & "件"
 
 
             cmda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & Format(nys, "yyyy-MM-dd HH:mm:ss") & "#and shijian<=#" & Format(nrs, "yyyy-MM-dd HH:mm:ss") & "#"
@@ -314,23 +303,23 @@ Public Class dchengben
             Dim re3 As OleDbDataReader
             re3 = cmda.SelectCommand.ExecuteReader
             re3.Read()
-            ppl3 = re3(0)
-            ppl3 = FormatNumber(ppl3, 2)
+            youhuijine = re3(0)
+            youhuijine = FormatNumber(youhuijine, 2)
             re3.Close()
             ' Cost and profit are written only for "001". Other accounts get "0" in the cost box.
             If Trim(name) = "001" Then
 
-                TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-                TextBox2.Text = FormatNumber(zong, 2) & " 元"
+                TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+                TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
 
-                TextBox3.Text = FormatNumber(zong - chengben, 2) & " 元"
+                TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
             Else
                 TextBox1.Text = "0"
-                TextBox2.Text = FormatNumber(zong, 2) & " 元"
+                TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
             End If
 
             ' The discount total is shown to every account.
-            Label9.Text = "优惠：" & FormatNumber(ppl3, 2)
+            Label9.Text = "优惠：" & FormatNumber(youhuijine, 2)
 
             conc.Close()
         Catch ex As Exception
@@ -346,8 +335,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -355,8 +342,8 @@ Public Class dchengben
             cmda.SelectCommand = New OleDB.OleDbCommand
             cmda.SelectCommand.Connection = conc
 
-            Dim chengben As Decimal
-            Dim xianjin As Decimal
+            Dim zongchengben As Decimal
+            Dim zongjine As Decimal
 
             Dim ds As New DataSet
             Dim name As String
@@ -382,7 +369,7 @@ Public Class dchengben
             mr = cmda.SelectCommand.ExecuteReader
             mr.Read()
 
-            chengben = mr(0)
+            zongchengben = mr(0)
             mr.Close()
 
             cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
@@ -390,28 +377,28 @@ Public Class dchengben
             reader = cmda.SelectCommand.ExecuteReader
             reader.Read()
 
-            xianjin = reader(0)
+            zongjine = reader(0)
             reader.Close()
 
-            TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-            Me.TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
-            TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+            Me.TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
 
             Dim newreader As OleDbDataReader
 
-            Dim newsumcount As Decimal
+            Dim jianshu As Decimal
             cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and leibie='" & zhuanyi(Me.ComboBox4.Text) & "'"
             Try
                 newreader = cmda.SelectCommand.ExecuteReader
                 newreader.Read()
-                newsumcount = newreader(0)
+                jianshu = newreader(0)
                 newreader.Close()
             Catch
-                newsumcount = 0
+                jianshu = 0
                 newreader.Close()
             End Try
 
-            Label15.Text = FormatNumber(newsumcount, 2) & "件"
+            Label15.Text = FormatNumber(jianshu, 2) & "件"
             conc.Close()
             conc.Dispose()
 
@@ -435,8 +422,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -444,7 +429,7 @@ Public Class dchengben
             cmda.SelectCommand = New OleDB.OleDbCommand
             cmda.SelectCommand.Connection = conc
 
-            Dim chengben As Decimal
+            Dim zongchengben As Decimal
 
             Dim ds As New DataSet
             Dim ny, nr As Date
@@ -467,10 +452,10 @@ Public Class dchengben
             Dim newreader As OleDbDataReader
 
             newreader = cmda.SelectCommand.ExecuteReader
-            Dim zong As Decimal
+            Dim zongjine As Decimal
             newreader.Read()
-            zong = newreader(0)
-            zong = FormatNumber(zong, 2)
+            zongjine = newreader(0)
+            zongjine = FormatNumber(zongjine, 2)
             newreader.Close()
 
             ' Cost here is summed from the money column of a separate chengben table, not from the
@@ -480,7 +465,7 @@ Public Class dchengben
 
             mr = cmda.SelectCommand.ExecuteReader
             mr.Read()
-            chengben = mr(0)
+            zongchengben = mr(0)
             mr.Close()
 
 
@@ -490,12 +475,12 @@ Public Class dchengben
             ' Only "001" gets the cost figure. This query computes no profit.
             If Trim(namet) = "001" Then
 
-                TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-                TextBox2.Text = FormatNumber(zong, 2) & " 元"
+                TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+                TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
 
             Else
                 TextBox1.Text = ""
-                TextBox2.Text = FormatNumber(zong, 2) & " 元"
+                TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
 
             End If
             conc.Close()
@@ -512,29 +497,24 @@ Public Class dchengben
     ''' class-level lists and counters.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim lefta As Single = e.MarginBounds.Left - 30
-        Dim top As Single = e.MarginBounds.Top - 2
-        Dim bottom As Single = e.MarginBounds.Height
-        Dim lines As Decimal = 1
-        Dim topa, heightpoint As Single
-        Dim hang As Integer = 0
-        Dim font As Font = New Font("Arial", 10)
-        Dim font9 As Font = New Font("Arial", 9)
-        heightpoint = e.MarginBounds.Height / font.GetHeight(e.Graphics)
-        Dim width As Single = e.MarginBounds.Width() - 80
+        Dim xpos As Single = e.MarginBounds.Left - 30
+        Dim topMargin As Single = e.MarginBounds.Top - 2
+        Dim bottomMargin As Single = e.MarginBounds.Height
+        Dim ypos, linesperpage As Single
+        Dim linecount As Integer = 0
+        Dim printFont As Font = New Font("Arial", 10)
+        Dim printFont1 As Font = New Font("Arial", 9)
+        linesperpage = e.MarginBounds.Height / printFont.GetHeight(e.Graphics)
+        Dim linewidth As Single = e.MarginBounds.Width() - 80
 
-        Dim str As String = ""
+        Dim line As String = ""
         ' The rule drawn under each row is (margin width − 80) dashes. For example, a 650-unit
         ' margin gives 570 dashes.
-        str = str.PadRight(width, "-")
+        line = line.PadRight(linewidth, "-")
 
-        Dim name As String
-        Dim newdsc As New zhucebiao
-        name = newdsc.name
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         conc.Open()
-        Dim cmmand As Object
-        cmmand = New OleDb.OleDbCommand
+        Dim cmmand As New OleDb.OleDbCommand
         cmmand.Connection = conc
         Dim ns, nr As Date
 
@@ -550,21 +530,21 @@ Public Class dchengben
         cmmand.Parameters.Add("@jd", OleDbType.Date).Value = nr
         cmmand.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
 
-        e.Graphics.DrawString("销售报表 时间：" & pxiaoshi, font, Brushes.Black, lefta + 300, 20)
-        e.Graphics.DrawString("总金额： " & pmon, font, Brushes.Black, lefta + 50, 20)
-        e.Graphics.DrawString("页号  " & pagenum, font, Brushes.Black, lefta + 650, 40)
+        e.Graphics.DrawString("销售报表 时间：" & pxiaoshi, printFont, Brushes.Black, xpos + 300, 20)
+        e.Graphics.DrawString("总金额： " & pmon, printFont, Brushes.Black, xpos + 50, 20)
+        e.Graphics.DrawString("页号  " & pagenum, printFont, Brushes.Black, xpos + 650, 40)
 
         ' The column headings at y 70 are drawn only while sumcount is below 43.
         If sumcount < 43 Then
             pagenum = 1
-            e.Graphics.DrawString("名称", font9, Brushes.Black, lefta + 50, 70)
-            e.Graphics.DrawString("单位", font9, Brushes.Black, lefta + 130, 70)
-            e.Graphics.DrawString("规格", font9, Brushes.Black, lefta + 180, 70)
-            e.Graphics.DrawString("数量", font9, Brushes.Black, lefta + 280, 70)
-            e.Graphics.DrawString("单价", font9, Brushes.Black, lefta + 360, 70)
-            e.Graphics.DrawString("金额", font9, Brushes.Black, lefta + 450, 70)
-            e.Graphics.DrawString("优惠", font9, Brushes.Black, lefta + 550, 70)
-            e.Graphics.DrawString("客户", font9, Brushes.Black, lefta + 620, 70)
+            e.Graphics.DrawString("名称", printFont1, Brushes.Black, xpos + 50, 70)
+            e.Graphics.DrawString("单位", printFont1, Brushes.Black, xpos + 130, 70)
+            e.Graphics.DrawString("规格", printFont1, Brushes.Black, xpos + 180, 70)
+            e.Graphics.DrawString("数量", printFont1, Brushes.Black, xpos + 280, 70)
+            e.Graphics.DrawString("单价", printFont1, Brushes.Black, xpos + 360, 70)
+            e.Graphics.DrawString("金额", printFont1, Brushes.Black, xpos + 450, 70)
+            e.Graphics.DrawString("优惠", printFont1, Brushes.Black, xpos + 550, 70)
+            e.Graphics.DrawString("客户", printFont1, Brushes.Black, xpos + 620, 70)
         End If
 
         cmmand.CommandText = "select shijian,xiangmu,danwei,guige,shuliang,danjia,yingshou,youhui,kehu from xiaoshou where shijian>=@day and shijian<@jd"
@@ -598,23 +578,23 @@ Public Class dchengben
         For kaishi As Integer = count To kaishishu - 1
 
             ' Rows are spaced 1.5 font heights apart, measured from the top margin.
-            topa = top + hang * font.GetHeight(e.Graphics) * 1.5
-            e.Graphics.DrawString(armingcheng(kaishi), font9, Brushes.Black, lefta + 50, topa, New StringFormat)
-            e.Graphics.DrawString(ardanwei(kaishi), font9, Brushes.Black, lefta + 130, topa, New StringFormat)
-            e.Graphics.DrawString(arguige(kaishi), font9, Brushes.Black, lefta + 180, topa, New StringFormat)
-            e.Graphics.DrawString(FormatNumber(arshuliang(kaishi), 2), font9, Brushes.Black, lefta + 280, topa, New StringFormat)
-            e.Graphics.DrawString(FormatNumber(ardanjia(kaishi), 2), font9, Brushes.Black, lefta + 360, topa, New StringFormat)
-            e.Graphics.DrawString(FormatNumber(armoney(kaishi), 2), font9, Brushes.Black, lefta + 450, topa, New StringFormat)
-            e.Graphics.DrawString(FormatNumber(aryouhui(kaishi), 2), font9, Brushes.Black, lefta + 550, topa, New StringFormat)
-            e.Graphics.DrawString(arkehu(kaishi), font9, Brushes.Black, lefta + 620, topa, New StringFormat)
-            e.Graphics.DrawString(str, font9, Brushes.Black, lefta + 30, topa + 10)
+            ypos = topMargin + linecount * printFont.GetHeight(e.Graphics) * 1.5
+            e.Graphics.DrawString(armingcheng(kaishi), printFont1, Brushes.Black, xpos + 50, ypos, New StringFormat)
+            e.Graphics.DrawString(ardanwei(kaishi), printFont1, Brushes.Black, xpos + 130, ypos, New StringFormat)
+            e.Graphics.DrawString(arguige(kaishi), printFont1, Brushes.Black, xpos + 180, ypos, New StringFormat)
+            e.Graphics.DrawString(FormatNumber(arshuliang(kaishi), 2), printFont1, Brushes.Black, xpos + 280, ypos, New StringFormat)
+            e.Graphics.DrawString(FormatNumber(ardanjia(kaishi), 2), printFont1, Brushes.Black, xpos + 360, ypos, New StringFormat)
+            e.Graphics.DrawString(FormatNumber(armoney(kaishi), 2), printFont1, Brushes.Black, xpos + 450, ypos, New StringFormat)
+            e.Graphics.DrawString(FormatNumber(aryouhui(kaishi), 2), printFont1, Brushes.Black, xpos + 550, ypos, New StringFormat)
+            e.Graphics.DrawString(arkehu(kaishi), printFont1, Brushes.Black, xpos + 620, ypos, New StringFormat)
+            e.Graphics.DrawString(line, printFont1, Brushes.Black, xpos + 30, ypos + 10)
 
             count += 1
-            hang += 1
+            linecount += 1
 
         Next kaishi
         e.HasMorePages = count < i
-        sumcount = sumcount + hang + 2
+        sumcount = sumcount + linecount + 2
         pagenum = pagenum + 1
 
         ' The row lists are cleared, and the page state reset, after the last page.
@@ -651,8 +631,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -660,7 +638,7 @@ Public Class dchengben
             cmda.SelectCommand = New OleDB.OleDbCommand
             cmda.SelectCommand.Connection = conc
 
-            Dim chengben As Decimal
+            Dim zongchengben As Decimal
 
 
             Dim ds As New DataSet
@@ -686,25 +664,25 @@ Public Class dchengben
 
             newreader = cmda.SelectCommand.ExecuteReader
 
-            Dim zong As Decimal
+            Dim zongjine As Decimal
             newreader.Read()
 
             ' An empty range makes this Null and ends in the outer Catch.
-            zong = newreader(0)
+            zongjine = newreader(0)
             newreader.Close()
 
-            TextBox2.Text = FormatNumber(zong, 2) & " 元"
+            TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
 
             cmda.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and fangshi='" & zhuanyi(Me.ComboBox1.Text) & "'"
             Dim mr As OleDbDataReader
 
             mr = cmda.SelectCommand.ExecuteReader
             mr.Read()
-            chengben = mr(0)
+            zongchengben = mr(0)
             mr.Close()
 
-            TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-            TextBox3.Text = FormatNumber(zong - chengben, 2) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
             conc.Close()
             ' Must stay after the cost and profit boxes are filled, or the figures would remain
             ' visible to non-"001" accounts.
@@ -726,8 +704,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -736,8 +712,8 @@ Public Class dchengben
             cmda.SelectCommand.Connection = conc
 
 
-            Dim chengben As Decimal
-            Dim xianjin As Decimal
+            Dim zongchengben As Decimal
+            Dim zongjine As Decimal
 
 
             Dim ds As New DataSet
@@ -762,7 +738,7 @@ Public Class dchengben
 
             reda2 = cmda.SelectCommand.ExecuteReader
             reda2.Read()
-            chengben = reda2(0)
+            zongchengben = reda2(0)
             reda2.Close()
 
             cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
@@ -772,28 +748,28 @@ Public Class dchengben
 
             reb.Read()
 
-            xianjin = reb(0)
+            zongjine = reb(0)
             reb.Close()
 
-            TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-            Me.TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
-            TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+            Me.TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
             Dim re As OleDbDataReader
-            Dim newsumcount As Decimal
+            Dim jianshu As Decimal
 
             cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and pinpai='" & zhuanyi(Me.ComboBox6.Text) & "'"
 
             Try
                 re = cmda.SelectCommand.ExecuteReader
                 re.Read()
-                newsumcount = re(0)
+                jianshu = re(0)
                 re.Close()
             Catch
-                newsumcount = 0
+                jianshu = 0
                 re.Close()
             End Try
 
-            Label15.Text = FormatNumber(newsumcount, 2) & "件"
+            Label15.Text = FormatNumber(jianshu, 2) & "件"
 
             conc.Close()
             conc.Dispose()
@@ -817,8 +793,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -826,9 +800,9 @@ Public Class dchengben
             cmda.SelectCommand = New OleDB.OleDbCommand
             cmda.SelectCommand.Connection = conc
 
-            Dim shuliang As Decimal
-            Dim xianjin As Decimal
-            Dim youhui As Decimal
+            Dim jianshu As Decimal
+            Dim zongjine As Decimal
+            Dim youhuijine As Decimal
 
             Dim ds As New DataSet
             Dim name As String
@@ -855,7 +829,7 @@ Public Class dchengben
 
             reader1.Read()
             ' Null on an empty range, which throws into the outer Catch.
-            xianjin = reader1(0)
+            zongjine = reader1(0)
             reader1.Close()
             cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
 
@@ -863,8 +837,8 @@ Public Class dchengben
 
             re2.Read()
 
-            shuliang = re2(0)
-            shuliang = FormatNumber(shuliang, 2)
+            jianshu = re2(0)
+            jianshu = FormatNumber(jianshu, 2)
             re2.Close()
 
             cmda.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yingyeyuan='" & zhuanyi(Me.TextBox4.Text) & "'"
@@ -872,12 +846,12 @@ Public Class dchengben
             re3s = cmda.SelectCommand.ExecuteReader
 
             re3s.Read()
-            youhui = re3s(0)
-            youhui = FormatNumber(youhui, 2)
+            youhuijine = re3s(0)
+            youhuijine = FormatNumber(youhuijine, 2)
             re3s.Close()
 
-            Label15.Text = CStr(shuliang) & "件"
-            TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
+            Label15.Text = CStr(jianshu) & "件"
+            TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
             ' This query reads no cost, so the cost and profit boxes stay blank even for "001".
             TextBox3.Text = ""
             TextBox1.Text = ""
@@ -889,7 +863,7 @@ Public Class dchengben
                 TextBox3.Text = ""
             End If
             ' Set after the account check so the discount total reaches every account.
-            Label9.Text = "优惠：" & FormatNumber(youhui, 2)
+            Label9.Text = "优惠：" & FormatNumber(youhuijine, 2)
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
             conc.Close()
@@ -902,8 +876,6 @@ Public Class dchengben
     ''' </summary>
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim a As New zhucebiao
-        Dim varconnsrtingc As String
-        varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         conc.Open()
@@ -990,8 +962,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -1000,8 +970,8 @@ Public Class dchengben
             cmd1.SelectCommand.Connection = conc
 
 
-            Dim chengben As Decimal
-            Dim xianjin, youhui, shuliang As Decimal
+            Dim zongchengben As Decimal
+            Dim zongjine, youhuijine, jianshu As Decimal
 
             Dim ds As New DataSet
             Dim name As String
@@ -1034,8 +1004,8 @@ Public Class dchengben
             reader = cmd1.SelectCommand.ExecuteReader
 
             reader.Read()
-            xianjin = reader(0)
-            xianjin = FormatNumber(xianjin, 2)
+            zongjine = reader(0)
+            zongjine = FormatNumber(zongjine, 2)
             reader.Close()
             cmd1.SelectCommand.CommandText = "select sum(chengben) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "#"
 
@@ -1043,7 +1013,7 @@ Public Class dchengben
 
             mr = cmd1.SelectCommand.ExecuteReader
             mr.Read()
-            chengben = mr(0)
+            zongchengben = mr(0)
             mr.Close()
             cmd1.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "#"
 
@@ -1052,32 +1022,32 @@ Public Class dchengben
 
             newre.Read()
 
-            shuliang = newre(0)
-            shuliang = FormatNumber(shuliang, 2)
+            jianshu = newre(0)
+            jianshu = FormatNumber(jianshu, 2)
             newre.Close()
-            Label15.Text = CStr(shuliang) & "件"
+            Label15.Text = CStr(jianshu) & "件"
             cmd1.SelectCommand.CommandText = "select sum(youhui) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "#"
 
             Dim newrezhe As OleDbDataReader
             newrezhe = cmd1.SelectCommand.ExecuteReader
 
             newrezhe.Read()
-            youhui = newrezhe(0)
-            youhui = FormatNumber(youhui, 2)
+            youhuijine = newrezhe(0)
+            youhuijine = FormatNumber(youhuijine, 2)
             newrezhe.Close()
 
             If Trim(name) = "001" Then
 
-                TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-                TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
+                TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+                TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
 
-                TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
+                TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
 
             Else
                 TextBox1.Text = "0"
-                TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
+                TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
             End If
-            Label9.Text = "优惠：" & FormatNumber(youhui, 2)
+            Label9.Text = "优惠：" & FormatNumber(youhuijine, 2)
             conc.Close()
         Catch ex As Exception
             MessageBox.Show("缺少数据" + ex.ToString)
@@ -1092,8 +1062,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -1101,8 +1069,8 @@ Public Class dchengben
             cmda.SelectCommand = New OleDb.OleDbCommand
             cmda.SelectCommand.Connection = conc
 
-            Dim chengben As Decimal
-            Dim xianjin As Decimal
+            Dim zongchengben As Decimal
+            Dim zongjine As Decimal
 
             Dim name As String
             name = a.name
@@ -1145,7 +1113,7 @@ Public Class dchengben
 
             reda2 = cmda.SelectCommand.ExecuteReader
             reda2.Read()
-            chengben = reda2(0)
+            zongchengben = reda2(0)
             reda2.Close()
             If TextBox8.Text = "" Then
                 cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
@@ -1157,14 +1125,14 @@ Public Class dchengben
             reb = cmda.SelectCommand.ExecuteReader
 
             reb.Read()
-            xianjin = reb(0)
+            zongjine = reb(0)
             reb.Close()
 
-            TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-            Me.TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
-            TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+            Me.TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
             Dim re As OleDbDataReader
-            Dim newsumcount As Decimal
+            Dim jianshu As Decimal
             If TextBox8.Text = "" Then
                 cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and guige='" & zhuanyi(Me.ComboBox2.Text) & "'"
             Else
@@ -1174,14 +1142,14 @@ Public Class dchengben
 
                 re = cmda.SelectCommand.ExecuteReader
                 re.Read()
-                newsumcount = re(0)
+                jianshu = re(0)
                 re.Close()
             Catch
-                newsumcount = 0
+                jianshu = 0
                 re.Close()
             End Try
 
-            Label15.Text = FormatNumber(newsumcount, 2) & "件"
+            Label15.Text = FormatNumber(jianshu, 2) & "件"
 
             conc.Close()
             conc.Dispose()
@@ -1206,8 +1174,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -1215,8 +1181,8 @@ Public Class dchengben
             cmda.SelectCommand = New OleDb.OleDbCommand
             cmda.SelectCommand.Connection = conc
 
-            Dim chengben As Decimal
-            Dim xianjin As Decimal
+            Dim zongchengben As Decimal
+            Dim zongjine As Decimal
 
             Dim name As String
             name = a.name
@@ -1255,7 +1221,7 @@ Public Class dchengben
 
             reda2 = cmda.SelectCommand.ExecuteReader
             reda2.Read()
-            chengben = reda2(0)
+            zongchengben = reda2(0)
             reda2.Close()
             If TextBox8.Text = "" Then
                 cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
@@ -1267,14 +1233,14 @@ Public Class dchengben
             reb = cmda.SelectCommand.ExecuteReader
 
             reb.Read()
-            xianjin = reb(0)
+            zongjine = reb(0)
             reb.Close()
 
-            TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-            Me.TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
-            TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+            Me.TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
             Dim re As OleDbDataReader
-            Dim newsumcount As Decimal
+            Dim jianshu As Decimal
             If TextBox8.Text = "" Then
                 cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and yanse='" & zhuanyi(Me.ComboBox3.Text) & "'"
             Else
@@ -1284,14 +1250,14 @@ Public Class dchengben
 
                 re = cmda.SelectCommand.ExecuteReader
                 re.Read()
-                newsumcount = re(0)
+                jianshu = re(0)
                 re.Close()
             Catch
-                newsumcount = 0
+                jianshu = 0
                 re.Close()
             End Try
 
-            Label15.Text = FormatNumber(newsumcount, 2) & "件"
+            Label15.Text = FormatNumber(jianshu, 2) & "件"
 
             conc.Close()
             conc.Dispose()
@@ -1339,8 +1305,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -1348,8 +1312,8 @@ Public Class dchengben
             cmda.SelectCommand = New OleDb.OleDbCommand
             cmda.SelectCommand.Connection = conc
 
-            Dim chengben As Decimal
-            Dim xianjin As Decimal
+            Dim zongchengben As Decimal
+            Dim zongjine As Decimal
 
 
             Dim ds As New DataSet
@@ -1373,7 +1337,7 @@ Public Class dchengben
 
             reda2 = cmda.SelectCommand.ExecuteReader
             reda2.Read()
-            chengben = reda2(0)
+            zongchengben = reda2(0)
             reda2.Close()
 
             cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
@@ -1381,27 +1345,27 @@ Public Class dchengben
             reb = cmda.SelectCommand.ExecuteReader
 
             reb.Read()
-            xianjin = reb(0)
+            zongjine = reb(0)
             reb.Close()
 
-            TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-            Me.TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
-            TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+            Me.TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
             Dim re As OleDbDataReader
-            Dim newsumcount As Decimal
+            Dim jianshu As Decimal
             cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and kehu='" & zhuanyi(Me.ComboBox5.Text) & "'"
 
             Try
                 re = cmda.SelectCommand.ExecuteReader
                 re.Read()
-                newsumcount = re(0)
+                jianshu = re(0)
                 re.Close()
             Catch
-                newsumcount = 0
+                jianshu = 0
                 re.Close()
             End Try
 
-            Label15.Text = FormatNumber(newsumcount, 2) & "件"
+            Label15.Text = FormatNumber(jianshu, 2) & "件"
 
             conc.Close()
             conc.Dispose()
@@ -1424,8 +1388,6 @@ Public Class dchengben
         Dim conc As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
             Dim a As New zhucebiao
-            Dim varconnsrtingc As String
-            varconnsrtingc = a.str & "initial catalog = fuzhuang"
 
             conc.Open()
 
@@ -1433,8 +1395,8 @@ Public Class dchengben
             cmda.SelectCommand = New OleDb.OleDbCommand
             cmda.SelectCommand.Connection = conc
 
-            Dim chengben As Decimal
-            Dim xianjin As Decimal
+            Dim zongchengben As Decimal
+            Dim zongjine As Decimal
 
 
             Dim name As String
@@ -1462,7 +1424,7 @@ Public Class dchengben
 
             reda2 = cmda.SelectCommand.ExecuteReader
             reda2.Read()
-            chengben = reda2(0)
+            zongchengben = reda2(0)
             reda2.Close()
 
             cmda.SelectCommand.CommandText = "select sum([money]) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
@@ -1470,28 +1432,28 @@ Public Class dchengben
             reb = cmda.SelectCommand.ExecuteReader
 
             reb.Read()
-            xianjin = reb(0)
+            zongjine = reb(0)
             reb.Close()
 
-            TextBox1.Text = FormatNumber(chengben, 2) & " 元"
-            Me.TextBox2.Text = FormatNumber(xianjin, 2) & " 元"
-            TextBox3.Text = FormatNumber(xianjin - chengben, 2) & " 元"
+            TextBox1.Text = FormatNumber(zongchengben, 2) & " 元"
+            Me.TextBox2.Text = FormatNumber(zongjine, 2) & " 元"
+            TextBox3.Text = FormatNumber(zongjine - zongchengben, 2) & " 元"
             Dim re As OleDbDataReader
-            Dim newsumcount As Decimal
+            Dim jianshu As Decimal
             cmda.SelectCommand.CommandText = "select sum(shuliang) from xiaoshou where shijian>=#" & Format(ny, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(nr, "yyyy-MM-dd HH:mm:ss") & "# and gongying='" & zhuanyi(Me.ComboBox7.Text) & "'"
 
             Try
                 re = cmda.SelectCommand.ExecuteReader
                 re.Read()
-                newsumcount = re(0)
+                jianshu = re(0)
                 re.Close()
             Catch
-                newsumcount = 0
+                jianshu = 0
                 re.Close()
             End Try
 
 
-            Label15.Text = FormatNumber(newsumcount, 2) & "件"
+            Label15.Text = FormatNumber(jianshu, 2) & "件"
 
             conc.Close()
             conc.Dispose()
