@@ -36,9 +36,6 @@ Public Class caigoubaobiao
         '查询
         Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
-            Dim cnstr As String
-            Dim zhu As New zhucebiao
-            cnstr = zhu.str + "initial catalog = fuzhuang"
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -49,17 +46,8 @@ Public Class caigoubaobiao
             ' March 23:59:59.
             Dim day As New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
             Dim jiezhi As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
-            Dim cday1 As DateTime
-            Dim cday2 As DateTime
             '将价格定义为单价*销售量
-            cday1 = DateTimePicker1.Value
-            cday2 = DateTimePicker2.Value
-            Dim cdayst As String
-            Dim cjzst As String
-            cdayst = day.ToString
-            cjzst = jiezhi.ToString
-            ' The date bounds are written into the SQL as Jet #...# literals, using the default
-            ' text form of the DateTime values.
+            ' The date bounds are written into the SQL as Jet #...# literals, year-first.
             ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 进价,shoujia as 售价,pifa as 批发价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "#"
             ca.Fill(datagd, "caigou")
             DataGrid1.DataSource = datagd
@@ -67,27 +55,27 @@ Public Class caigoubaobiao
             ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian >=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "#"
             Dim drjin As OleDbDataReader
             drjin = ca.SelectCommand.ExecuteReader
-            Dim jineng As Decimal
+            Dim zongjine As Decimal
             While drjin.Read
                 ' The amount is worked out row by row as quantity × purchase price; the stored
                 ' money column is not used. For example, 3 pieces at 45.50 add 136.50. A Null in
                 ' either field makes the multiply throw, and the catch then handles it.
-                jineng = jineng + drjin(0) * drjin(1)
+                zongjine = zongjine + drjin(0) * drjin(1)
             End While
             drjin.Close()
             ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian >=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "#"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
-            Dim numeng As Integer
+            Dim jianshu As Integer
             ' Assigning the sum to an Integer rounds any fractional quantity to the nearest even
             ' number, so 2.5 becomes 2. A Null sum, when no rows match, throws here.
-            numeng = drnum(0)
+            jianshu = drnum(0)
             drnum.Close()
-            Label8.Text = "总金额：" & FormatNumber(jineng, 2)
+            Label8.Text = "总金额：" & FormatNumber(zongjine, 2)
             ' Only this query sets the piece count in Label13. The filtered queries update only
             ' Label8, so Label13 keeps the count from the last date-only query.
-            Label13.Text = "总件数：" & numeng
+            Label13.Text = "总件数：" & jianshu
             cn1.Close()
             cn1.Dispose()
         Catch ex As Exception
@@ -108,9 +96,6 @@ Public Class caigoubaobiao
             If TextBox1.Text = "" Then
                 Exit Sub
             End If
-            Dim cnstr As String
-            Dim zu As New zhucebiao
-            cnstr = zu.str + "initial catalog = fuzhuang"
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -124,8 +109,6 @@ Public Class caigoubaobiao
             ' Wrapping the code in % makes LIKE a contains match, so "12" finds "A120" and "312".
             ' Leading and trailing spaces are trimmed first.
             hao = "%" & Trim(TextBox1.Text) & "%"
-            Dim daystring As Date = day
-            Dim jiezhistring As Date = jiezhi
             ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,shoujia as 售价,pifa as 批发价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and bianhao like ?"
             ' OLE DB binds parameters by position, not by name, so this first parameter fills the
             ' only "?" in the query. The text of a parameter name has no effect on which
@@ -141,24 +124,24 @@ Public Class caigoubaobiao
             Dim drmon As OleDbDataReader
             drmon = ca.SelectCommand.ExecuteReader
             drmon.Read()
-            Dim mone As Decimal
+            Dim zongjine As Decimal
             ' When no row matches, SUM returns Null. Converting that to Decimal throws, so the
             ' catch shows the message instead of totals, after the grid has already been rebound
             ' to the empty result.
-            mone = drmon(0)
+            zongjine = drmon(0)
             drmon.Close()
             '总数量
             ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and bianhao like ?"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
-            Dim numb As Decimal
-            numb = drnum(0)
+            Dim jianshu As Decimal
+            jianshu = drnum(0)
             drnum.Close()
 
             ' FormatNumber uses the current culture with two decimals, so 1234.5 shows as
             ' "1,234.50".
-            Label8.Text = " 数量 " & FormatNumber(numb, 2) & "  总金额：" & FormatNumber(mone, 2)
+            Label8.Text = " 数量 " & FormatNumber(jianshu, 2) & "  总金额：" & FormatNumber(zongjine, 2)
             cn1.Close()
             cn1.Dispose()
 
@@ -176,8 +159,6 @@ Public Class caigoubaobiao
     ''' </summary>
     Private Sub caigoubaobiao_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Dim zz As New zhucebiao
-            Dim cnstr As String
             Try
                 Dim cnn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
                 cnn.Open()
@@ -186,31 +167,31 @@ Public Class caigoubaobiao
                 cmd.SelectCommand = New OleDbCommand
                 cmd.SelectCommand.Connection = cnn
                 cmd.SelectCommand.CommandText = "select DISTINCT leibie from caigou ORDER BY leibie"
-                Dim dataort As New DataSet
-                cmd.Fill(dataort, "caigou")
+                Dim dsleibie As New DataSet
+                cmd.Fill(dsleibie, "caigou")
                 ' Setting DataSource selects the first item. This raises SelectedIndexChanged and
                 ' moves focus to TextBox1.
-                ComboBox1.DataSource = dataort.Tables("caigou")
+                ComboBox1.DataSource = dsleibie.Tables("caigou")
                 ComboBox1.DisplayMember = "leibie"
                 cmd.SelectCommand.CommandText = "select DISTINCT pinpai from caigou ORDER BY pinpai"
-                Dim dataort1 As New DataSet
-                cmd.Fill(dataort1, "caigou")
-                ComboBox4.DataSource = dataort1.Tables("caigou")
+                Dim dspinpai As New DataSet
+                cmd.Fill(dspinpai, "caigou")
+                ComboBox4.DataSource = dspinpai.Tables("caigou")
                 ComboBox4.DisplayMember = "pinpai"
                 cmd.SelectCommand.CommandText = "select DISTINCT guige from caigou"
-                Dim datac As New DataSet
-                cmd.Fill(datac, "caigou")
-                ComboBox2.DataSource = datac.Tables("caigou")
+                Dim dsguige As New DataSet
+                cmd.Fill(dsguige, "caigou")
+                ComboBox2.DataSource = dsguige.Tables("caigou")
                 ComboBox2.DisplayMember = "guige"
                 cmd.SelectCommand.CommandText = "select DISTINCT yanse from caigou"
-                Dim dataas As New DataSet
-                cmd.Fill(dataas, "caigou")
-                ComboBox3.DataSource = dataas.Tables("caigou")
+                Dim dsyanse As New DataSet
+                cmd.Fill(dsyanse, "caigou")
+                ComboBox3.DataSource = dsyanse.Tables("caigou")
                 ComboBox3.DisplayMember = "yanse"
                 cmd.SelectCommand.CommandText = "select DISTINCT gongying from caigou"
-                Dim datagy As New DataSet
-                cmd.Fill(datagy, "caigou")
-                ComboBox5.DataSource = datagy.Tables("caigou")
+                Dim dsgongying As New DataSet
+                cmd.Fill(dsgongying, "caigou")
+                ComboBox5.DataSource = dsgongying.Tables("caigou")
                 ComboBox5.DisplayMember = "gongying"
 
                 cnn.Close()
@@ -226,9 +207,6 @@ Public Class caigoubaobiao
         '按类别查询
         Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
-            Dim cnstr As String
-            Dim zhucebiao As New zhucebiao
-            cnstr = zhucebiao.str + "initial catalog = fuzhuang"
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -236,10 +214,6 @@ Public Class caigoubaobiao
             Dim datagd As New DataSet
             Dim day As New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
             Dim jiezhi As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
-            Dim cday1 As DateTime
-            Dim cday2 As DateTime
-            cday1 = day
-            cday2 = jiezhi
             ca.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and leibie=?"
             ' The text typed into the box is used, so a value not in the list is still queried and
             ' may match nothing.
@@ -250,21 +224,21 @@ Public Class caigoubaobiao
             DataGrid1.DataSource = datagd
             DataGrid1.SetDataBinding(datagd, "caigou")
             Dim drjin As OleDbDataReader
-            Dim jin As Decimal
+            Dim zongjine As Decimal
             ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and leibie=?"
             drjin = ca.SelectCommand.ExecuteReader
             While drjin.Read
-                jin = jin + drjin(0) * drjin(1)
+                zongjine = zongjine + drjin(0) * drjin(1)
             End While
             drjin.Close()
             ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and leibie=?"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
-            Dim numbs As Decimal
-            numbs = drnum(0)
+            Dim jianshu As Decimal
+            jianshu = drnum(0)
             drnum.Close()
-            Label8.Text = " 数量 " & FormatNumber(numbs, 2) & " 总金额：" & FormatNumber(jin, 2)
+            Label8.Text = " 数量 " & FormatNumber(jianshu, 2) & " 总金额：" & FormatNumber(zongjine, 2)
             cn1.Close()
             cn1.Dispose()
         Catch ex6 As Exception
@@ -280,7 +254,6 @@ Public Class caigoubaobiao
         Dim strSeperator As String
         Dim marginLeft As Single
         marginLeft = e.MarginBounds.Left - 30
-        Dim marginTop As Single
         Dim marginText As Single = e.MarginBounds.Top - 2
         Dim pageHeight As Single = e.MarginBounds.Height
         Dim CurrentPageNumber As Decimal = 1
@@ -405,9 +378,6 @@ Public Class caigoubaobiao
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         '导出到EXCEL
-        Dim zhucebiao As New zhucebiao
-        Dim cnstr As String
-        cnstr = zhucebiao.str + "initial catalog = fuzhuang"
         ' Open and Fill run before the Try, so their exceptions are not turned into the message
         ' box below.
         Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
@@ -418,17 +388,12 @@ Public Class caigoubaobiao
         Dim datagd As New DataSet
         Dim day As New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
         Dim jiezhi As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
-        Dim cdayst As String
-        Dim cjzst As String
-        cdayst = day.ToString
-        cjzst = jiezhi.ToString
         ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "#"
         ca.Fill(datagd, "caigou")
         '方法二：无论GRIDVIEW中有无数据都可以导到EXCEL中
         Dim grid As System.Data.DataView
 
         Try
-            Dim excname(), position As Integer
             Dim excelApp As Excel.Application
             Dim row As Integer
             Dim column As Integer
@@ -481,9 +446,6 @@ Public Class caigoubaobiao
         '按尺码查询
         Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
-            Dim cnstr As String
-            Dim zhucebiao As New zhucebiao
-            cnstr = zhucebiao.str + "initial catalog = fuzhuang"
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -491,10 +453,6 @@ Public Class caigoubaobiao
             Dim datagd As New DataSet
             Dim day As New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
             Dim jiezhi As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
-            Dim cday1 As DateTime
-            Dim cday2 As DateTime
-            cday1 = day
-            cday2 = jiezhi
 
             ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 尺码,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and guige=?"
             ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox2.Text
@@ -509,8 +467,8 @@ Public Class caigoubaobiao
             Dim drmon As OleDbDataReader
             drmon = ca.SelectCommand.ExecuteReader
             drmon.Read()
-            Dim eraomony As Decimal
-            eraomony = drmon(0)
+            Dim zongjine As Decimal
+            zongjine = drmon(0)
             drmon.Close()
             '求总数量
 
@@ -518,10 +476,10 @@ Public Class caigoubaobiao
             Dim eraoshuliang As OleDbDataReader
             eraoshuliang = ca.SelectCommand.ExecuteReader
             eraoshuliang.Read()
-            Dim shuliang As Decimal
-            shuliang = eraoshuliang(0)
+            Dim jianshu As Decimal
+            jianshu = eraoshuliang(0)
             eraoshuliang.Close()
-            Label8.Text = " 数量 " & FormatNumber(shuliang, 2) & "总金额：" & FormatNumber(eraomony, 2)
+            Label8.Text = " 数量 " & FormatNumber(jianshu, 2) & "总金额：" & FormatNumber(zongjine, 2)
             cn1.Close()
             cn1.Dispose()
         Catch ex5 As Exception
@@ -543,9 +501,6 @@ Public Class caigoubaobiao
         '按颜色查询
         Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
-            Dim cnstr As String
-            Dim zhucebiao As New zhucebiao
-            cnstr = zhucebiao.str + "initial catalog = fuzhuang"
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -553,10 +508,6 @@ Public Class caigoubaobiao
             Dim datagd As New DataSet
             Dim day As New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
             Dim jiezhi As New DateTime(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
-            Dim cday1 As DateTime
-            Dim cday2 As DateTime
-            cday1 = day
-            cday2 = jiezhi
             ca.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and yanse=?"
             ca.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox3.Text
             ca.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
@@ -569,18 +520,18 @@ Public Class caigoubaobiao
             Dim drmon As OleDbDataReader
             drmon = ca.SelectCommand.ExecuteReader
             drmon.Read()
-            Dim eraomony As Decimal
-            eraomony = drmon(0)
+            Dim zongjine As Decimal
+            zongjine = drmon(0)
             drmon.Close()
             '求总数量
             ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and yanse=?"
             Dim eraoshuliang As OleDbDataReader
             eraoshuliang = ca.SelectCommand.ExecuteReader
             eraoshuliang.Read()
-            Dim shuliang As Decimal
-            shuliang = eraoshuliang(0)
+            Dim jianshu As Decimal
+            jianshu = eraoshuliang(0)
             eraoshuliang.Close()
-            Label8.Text = " 数量 " & FormatNumber(shuliang, 2) & " 总金额：" & FormatNumber(eraomony, 2)
+            Label8.Text = " 数量 " & FormatNumber(jianshu, 2) & " 总金额：" & FormatNumber(zongjine, 2)
             cn1.Close()
             cn1.Dispose()
 
@@ -604,7 +555,6 @@ Public Class caigoubaobiao
         '按品牌查询
         Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
-            Dim zhucebiao As New zhucebiao
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -624,21 +574,21 @@ Public Class caigoubaobiao
             DataGrid1.DataSource = datagd
             DataGrid1.SetDataBinding(datagd, "caigou")
             Dim drjin As OleDbDataReader
-            Dim jin As Decimal
+            Dim zongjine As Decimal
             ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and pinpai=?"
             drjin = ca.SelectCommand.ExecuteReader
             While drjin.Read
-                jin = jin + drjin(0) * drjin(1)
+                zongjine = zongjine + drjin(0) * drjin(1)
             End While
             drjin.Close()
             ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and pinpai=?"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
-            Dim numb As Decimal
-            numb = drnum(0)
+            Dim jianshu As Decimal
+            jianshu = drnum(0)
             drnum.Close()
-            Label8.Text = " 数量 " & FormatNumber(numb, 2) & " 总金额：" & FormatNumber(jin, 2)
+            Label8.Text = " 数量 " & FormatNumber(jianshu, 2) & " 总金额：" & FormatNumber(zongjine, 2)
             cn1.Close()
             cn1.Dispose()
         Catch ex6 As Exception
@@ -653,9 +603,6 @@ Public Class caigoubaobiao
         '按供应商查询
         Dim cn1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\elbefen.mdb")
         Try
-            Dim cnstr As String
-            Dim zhucebiao As New zhucebiao
-            cnstr = zhucebiao.str + "initial catalog = fuzhuang"
             cn1.Open()
             Dim ca As New OleDbDataAdapter
             ca.SelectCommand = New OleDbCommand
@@ -675,21 +622,21 @@ Public Class caigoubaobiao
             DataGrid1.DataSource = datagd
             DataGrid1.SetDataBinding(datagd, "caigou")
             Dim drjin As OleDbDataReader
-            Dim jin As Decimal
+            Dim zongjine As Decimal
             ca.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and gongying=?"
             drjin = ca.SelectCommand.ExecuteReader
             While drjin.Read
-                jin = jin + drjin(0) * drjin(1)
+                zongjine = zongjine + drjin(0) * drjin(1)
             End While
             drjin.Close()
             ca.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=#" & Format(day, "yyyy-MM-dd HH:mm:ss") & "# and shijian<=#" & Format(jiezhi, "yyyy-MM-dd HH:mm:ss") & "# and gongying=?"
             Dim drnum As OleDbDataReader
             drnum = ca.SelectCommand.ExecuteReader
             drnum.Read()
-            Dim numb As Decimal
-            numb = drnum(0)
+            Dim jianshu As Decimal
+            jianshu = drnum(0)
             drnum.Close()
-            Label8.Text = " 数量 " & FormatNumber(numb, 2) & " 总金额：" & FormatNumber(jin, 2)
+            Label8.Text = " 数量 " & FormatNumber(jianshu, 2) & " 总金额：" & FormatNumber(zongjine, 2)
             cn1.Close()
             cn1.Dispose()
         Catch ex7 As Exception

@@ -30,25 +30,19 @@ Public Class dcaigoubaobiao
         Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
-            Dim str As zhucebiao = New zhucebiao
-            Dim cons As String = str.str + "initial catalog = fuzhuang"
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
             da.SelectCommand.Connection = cn
             Dim ds As DataSet = New DataSet
-            Dim K1, K2 As DateTime
+            Dim day, jz As DateTime
             ' This range starts at 00:00:01 on the start day and ends at 23:59:59 on the end day,
             ' with both bounds inclusive.
-            K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
-            K2 = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
-            Dim day As Date = DateTimePicker1.Value
-            Dim jz As Date = DateTimePicker2.Value
-            Dim s As String = K1.ToString
-            Dim a As String = K2.ToString
+            day = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
+            jz = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             da.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 进价,shoujia as 售价,pifa as 批发价,[money] as 金额 from caigou where shijian>=? and shijian<=?"
-            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
-            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
+            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
+            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jz
             ' Every handler opens its own connection to the same Jet file and fills a fresh
             ' DataSet, so consecutive queries share no state except the grid and the labels.
             da.Fill(ds, "caigou")
@@ -56,7 +50,7 @@ Public Class dcaigoubaobiao
             Me.DataGrid1.SetDataBinding(ds, "caigou")
             Dim oder As OleDbDataReader
             Dim daer As OleDbDataReader
-            Dim daihuo As Decimal
+            Dim zongjine As Decimal
             ' OLE DB binds ? placeholders by position, not by name. The two parameters added above
             ' stay on the command when CommandText is swapped, so each follow-up query must keep
             ' the same number and order of placeholders as the main query.
@@ -67,20 +61,20 @@ Public Class dcaigoubaobiao
                 ' money column. For example, 3 × 45.50 + 2 × 10.00 gives 156.50. Button6, Button5
                 ' and Button2 use sum([money]) instead, so the two totals match only where money
                 ' equals shuliang × jinjia.
-                daihuo = daihuo + oder(0) * oder(1)
+                zongjine = zongjine + oder(0) * oder(1)
             End While
             oder.Close()
             da.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian >=? and shijian<=?"
             daer = da.SelectCommand.ExecuteReader
-            Dim shuliang As Integer
+            Dim jianshu As Integer
             daer.Read()
             ' SUM returns NULL when no row falls in the range. CInt then throws, so the catch
             ' below shows its message and both labels keep their old text, even though the grid
             ' has already been rebound.
-            shuliang = CInt(daer(0))
+            jianshu = CInt(daer(0))
             daer.Close()
-            Label8.Text = "总金额：" + FormatNumber(daihuo, 2)
-            Label13.Text = "总件数：" + CStr(shuliang)
+            Label8.Text = "总金额：" + FormatNumber(zongjine, 2)
+            Label13.Text = "总件数：" + CStr(jianshu)
             cn.Close()
             cn.Dispose()
         Catch ex As Exception
@@ -97,28 +91,23 @@ Public Class dcaigoubaobiao
             ' and becomes "%%", which matches every non-null bianhao.
             If TextBox1.Text = "" Then Exit Sub
             '数据连接
-            Dim str As zhucebiao = New zhucebiao
-            Dim cons As String = str.str + "initial catalog = fuzhuang"
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
             da.SelectCommand.Connection = cn
             Dim ds As DataSet = New DataSet
-            Dim K1, K2 As DateTime
+            Dim day, jz As DateTime
             ' This range runs from 00:00:01 on the start day to 23:59:59 on the end day, with both
             ' bounds inclusive.
-            K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
-            K2 = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
+            day = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
+            jz = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             Dim bianhao As String
             ' A LIKE pattern that matches the entered text anywhere in the item number. For
             ' example, "A12" becomes "%A12%" and matches both "A120" and "XA12".
             bianhao = "%" + Trim(TextBox1.Text) + "%"
-            Dim day, jz As DateTime
-            day = K1
-            jz = K2
             da.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,shoujia as 售价,pifa as 批发价,[money] as 金额 from caigou where shijian>=? and shijian<=? and bianhao like ?"
-            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
-            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
+            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
+            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jz
             ' The third placeholder must stay last, because the sum queries below reuse all three
             ' parameters in this order.
             da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = bianhao
@@ -127,21 +116,21 @@ Public Class dcaigoubaobiao
             Me.DataGrid1.SetDataBinding(ds, "caigou")
             Dim oder As OleDbDataReader
             Dim daer As OleDbDataReader
-            Dim daihuo As Decimal
-            Dim shuliang As Decimal
+            Dim zongjine As Decimal
+            Dim jianshu As Decimal
             da.SelectCommand.CommandText = "select sum([money]) from caigou where shijian>=? and shijian<=? and bianhao like ?"
             oder = da.SelectCommand.ExecuteReader
             oder.Read()
             ' With no matching rows, SUM returns NULL and CDec throws, so the user sees the catch
             ' message instead of zero totals.
-            daihuo = CDec(oder(0))
+            zongjine = CDec(oder(0))
             oder.Close()
             da.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=? and shijian<=? and bianhao like ?"
             daer = da.SelectCommand.ExecuteReader
             daer.Read()
-            shuliang = CDec(daer(0))
+            jianshu = CDec(daer(0))
             daer.Close()
-            Label8.Text = " 数量 " + FormatNumber(shuliang, 2) + "  总金额：" + FormatNumber(daihuo, 2)
+            Label8.Text = " 数量 " + FormatNumber(jianshu, 2) + "  总金额：" + FormatNumber(zongjine, 2)
             cn.Close()
             cn.Dispose()
         Catch ex As Exception
@@ -154,7 +143,6 @@ Public Class dcaigoubaobiao
     Private Sub dcaigoubaobiao_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
-            Dim str As zhucebiao = New zhucebiao
             ' Any failure here is swallowed, so the form still opens and the filter lists are
             ' simply empty.
             Try
@@ -168,35 +156,35 @@ Public Class dcaigoubaobiao
                 ' Only category and brand are sorted; size, colour and supplier come back in
                 ' whatever order Jet returns them.
                 da.SelectCommand.CommandText = "select DISTINCT leibie from caigou ORDER BY leibie"
-                Dim dss As DataSet = New DataSet
-                da.Fill(dss, "caigou")
+                Dim dsleibie As DataSet = New DataSet
+                da.Fill(dsleibie, "caigou")
                 ' Each combo box gets its own DataSet so that no two lists share one table or one
                 ' current position.
-                Me.ComboBox1.DataSource = dss.Tables("caigou")
+                Me.ComboBox1.DataSource = dsleibie.Tables("caigou")
                 Me.ComboBox1.DisplayMember = "leibie"
 
                 da.SelectCommand.CommandText = "select DISTINCT pinpai from caigou ORDER BY pinpai"
-                Dim dsss As DataSet = New DataSet
-                da.Fill(dsss, "caigou")
-                Me.ComboBox4.DataSource = dsss.Tables("caigou")
+                Dim dspinpai As DataSet = New DataSet
+                da.Fill(dspinpai, "caigou")
+                Me.ComboBox4.DataSource = dspinpai.Tables("caigou")
                 Me.ComboBox4.DisplayMember = "pinpai"
 
                 da.SelectCommand.CommandText = "select DISTINCT guige from caigou"
-                Dim dssp As DataSet = New DataSet
-                da.Fill(dssp, "caigou")
-                Me.ComboBox2.DataSource = dssp.Tables("caigou")
+                Dim dsguige As DataSet = New DataSet
+                da.Fill(dsguige, "caigou")
+                Me.ComboBox2.DataSource = dsguige.Tables("caigou")
                 Me.ComboBox2.DisplayMember = "guige"
 
                 da.SelectCommand.CommandText = "select DISTINCT yanse from caigou"
-                Dim dss2 As DataSet = New DataSet
-                da.Fill(dss2, "caigou")
-                Me.ComboBox3.DataSource = dss2.Tables("caigou")
+                Dim dsyanse As DataSet = New DataSet
+                da.Fill(dsyanse, "caigou")
+                Me.ComboBox3.DataSource = dsyanse.Tables("caigou")
                 Me.ComboBox3.DisplayMember = "yanse"
 
                 da.SelectCommand.CommandText = "select DISTINCT gongying from caigou"
-                Dim dss5 As DataSet = New DataSet
-                da.Fill(dss5, "caigou")
-                Me.ComboBox5.DataSource = dss5.Tables("caigou")
+                Dim dsgongying As DataSet = New DataSet
+                da.Fill(dsgongying, "caigou")
+                Me.ComboBox5.DataSource = dsgongying.Tables("caigou")
                 Me.ComboBox5.DisplayMember = "gongying"
                 cn.Close()
                 cn.Dispose()
@@ -210,36 +198,31 @@ Public Class dcaigoubaobiao
         Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
-            Dim str As zhucebiao = New zhucebiao
-            Dim cons As String = str.str + "initial catalog = fuzhuang"
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
             da.SelectCommand.Connection = cn
             Dim ds As DataSet = New DataSet
-            Dim K1, K2 As DateTime
-            K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
-            K2 = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             Dim day, jz As DateTime
-            day = K1
-            jz = K2
+            day = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
+            jz = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             ' Category is an exact match on the combo box text, so text typed into the box must
             ' equal a stored leibie value exactly.
             da.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=? and shijian<=? and leibie=?"
-            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
-            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
+            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
+            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jz
             da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox1.Text
             da.Fill(ds, "caigou")
             Me.DataGrid1.DataSource = ds
             Me.DataGrid1.SetDataBinding(ds, "caigou")
             Dim oder As OleDbDataReader
             Dim daer As OleDbDataReader
-            Dim daihuo As Decimal
-            Dim shuliang As Decimal
+            Dim zongjine As Decimal
+            Dim jianshu As Decimal
             da.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=? and shijian<=? and leibie=?"
             oder = da.SelectCommand.ExecuteReader
             While oder.Read
-                daihuo = daihuo + oder(0) * oder(1)
+                zongjine = zongjine + oder(0) * oder(1)
             End While
             oder.Close()
             da.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=? and shijian<=? and leibie=?"
@@ -247,9 +230,9 @@ Public Class dcaigoubaobiao
             daer.Read()
             ' If no row matches, the conversion from NULL throws and the catch reports it; the
             ' grid stays bound to the empty result.
-            shuliang = daer(0)
+            jianshu = daer(0)
             daer.Close()
-            Label8.Text = " 数量 " + FormatNumber(shuliang, 2) + " 总金额：" + FormatNumber(daihuo, 2)
+            Label8.Text = " 数量 " + FormatNumber(jianshu, 2) + " 总金额：" + FormatNumber(zongjine, 2)
             cn.Close()
             cn.Dispose()
         Catch ex As Exception
@@ -266,7 +249,6 @@ Public Class dcaigoubaobiao
         Dim myLeft As Single = e.MarginBounds.Left - 30
         Dim myTop As Single = e.MarginBounds.Top - 2
         Dim pageHeight As Single = e.MarginBounds.Height
-        Dim h As Decimal = 1
         Dim myFont1 As New Font("Arial", 10)
         Dim myFont2 As New Font("Arial", 9)
         Dim numOfLines As Single = e.MarginBounds.Height / myFont1.GetHeight(e.Graphics)
@@ -403,8 +385,6 @@ Public Class dcaigoubaobiao
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         '在窗体中..加入一个按扭.并添加 excel.dll..添加Imports System.Data.OleDb
-        Dim str As zhucebiao = New zhucebiao
-        Dim cons As String = str.str + "initial catalog = fuzhuang"
         Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         '数据连接
         cn.Open()
@@ -415,17 +395,15 @@ Public Class dcaigoubaobiao
 
         Dim ds As DataSet = New DataSet
         '设置日期
-        Dim K1, K2 As DateTime
-        K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
-        K2 = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
-        Dim s As String = K1.ToString
-        Dim a As String = K2.ToString
+        Dim day, jz As DateTime
+        day = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
+        jz = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
 
         ' The export reads the full date range only; the category, size, colour, item, brand and
         ' supplier filters are not applied here.
         da.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=? and shijian<=?"
-        da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
-        da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
+        da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
+        da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jz
         da.Fill(ds, "caigou")
 
         Try
@@ -482,45 +460,40 @@ Public Class dcaigoubaobiao
         Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
-            Dim str As zhucebiao = New zhucebiao
-            Dim cons As String = str.str + "initial catalog = fuzhuang"
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
             da.SelectCommand.Connection = cn
             Dim ds As DataSet = New DataSet
-            Dim K1, K2 As DateTime
-            K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
-            K2 = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             Dim day, jz As DateTime
-            day = K1
-            jz = K2
+            day = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
+            jz = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             ' Size is an exact match on the combo box text; in this result the guige column is
             ' shown under the heading 尺码.
             da.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 尺码,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=? and shijian<=? and guige=?"
-            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
-            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
+            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
+            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jz
             da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox2.Text
             da.Fill(ds, "caigou")
             Me.DataGrid1.DataSource = ds
             Me.DataGrid1.SetDataBinding(ds, "caigou")
             Dim oder As OleDbDataReader
             Dim daer As OleDbDataReader
-            Dim daihuo As Decimal
-            Dim shuliang As Decimal
+            Dim zongjine As Decimal
+            Dim jianshu As Decimal
             ' Both the amount and the quantity totals come from SUM, so an empty result throws on
             ' CDec and lands in the catch.
             da.SelectCommand.CommandText = "select sum([money]) from caigou where shijian>=? and shijian<=? and guige=?"
             oder = da.SelectCommand.ExecuteReader
             oder.Read()
-            daihuo = CDec(oder(0))
+            zongjine = CDec(oder(0))
             oder.Close()
             da.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=? and shijian<=? and guige=?"
             daer = da.SelectCommand.ExecuteReader
             daer.Read()
-            shuliang = CDec(daer(0))
+            jianshu = CDec(daer(0))
             daer.Close()
-            Label8.Text = " 数量 " + FormatNumber(shuliang, 2) + "总金额：" + FormatNumber(daihuo, 2)
+            Label8.Text = " 数量 " + FormatNumber(jianshu, 2) + "总金额：" + FormatNumber(zongjine, 2)
             cn.Close()
             cn.Dispose()
         Catch ex As Exception
@@ -538,42 +511,37 @@ Public Class dcaigoubaobiao
         Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
-            Dim str As zhucebiao = New zhucebiao
-            Dim cons As String = str.str + "initial catalog = fuzhuang"
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
             da.SelectCommand.Connection = cn
             Dim ds As DataSet = New DataSet
-            Dim K1, K2 As DateTime
-            K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
-            K2 = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             Dim day, jz As DateTime
-            day = K1
-            jz = K2
+            day = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
+            jz = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             ' Colour is an exact match on the combo box text.
             da.SelectCommand.CommandText = "select bianhao as 货号,shijian AS 时间,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=? and shijian<=? and yanse=?"
-            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
-            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
+            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
+            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jz
             da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox3.Text
             da.Fill(ds, "caigou")
             Me.DataGrid1.DataSource = ds
             Me.DataGrid1.SetDataBinding(ds, "caigou")
             Dim oder As OleDbDataReader
             Dim daer As OleDbDataReader
-            Dim daihuo As Decimal
-            Dim shuliang As Decimal
+            Dim zongjine As Decimal
+            Dim jianshu As Decimal
             da.SelectCommand.CommandText = "select sum([money]) from caigou where shijian>=? and shijian<=? and yanse=?"
             oder = da.SelectCommand.ExecuteReader
             oder.Read()
-            daihuo = CDec(oder(0))
+            zongjine = CDec(oder(0))
             oder.Close()
             da.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=? and shijian<=? and yanse=?"
             daer = da.SelectCommand.ExecuteReader
             daer.Read()
-            shuliang = CDec(daer(0))
+            jianshu = CDec(daer(0))
             daer.Close()
-            Label8.Text = " 数量 " + FormatNumber(shuliang, 2) + " 总金额：" + FormatNumber(daihuo, 2)
+            Label8.Text = " 数量 " + FormatNumber(jianshu, 2) + " 总金额：" + FormatNumber(zongjine, 2)
             cn.Close()
             cn.Dispose()
         Catch ex As Exception
@@ -594,23 +562,19 @@ Public Class dcaigoubaobiao
         Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
-            Dim str As zhucebiao = New zhucebiao
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
             da.SelectCommand.Connection = cn
             Dim ds As DataSet = New DataSet
-            Dim K1, K2 As DateTime
-            K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
-            K2 = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             Dim day, jz As DateTime
-            day = K1
-            jz = K2
+            day = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
+            jz = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             ' The total below is built from quantity times purchase price, the same way as in
             ' Button1, not from the money column.
             da.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=? and shijian<=? and pinpai=?"
-            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
-            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
+            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
+            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jz
             ' Brand text is sent as a wide-character string, matching the Unicode text stored in
             ' Jet.
             da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox4.Text
@@ -619,20 +583,20 @@ Public Class dcaigoubaobiao
             Me.DataGrid1.SetDataBinding(ds, "caigou")
             Dim oder As OleDbDataReader
             Dim daer As OleDbDataReader
-            Dim daihuo As Decimal
-            Dim shuliang As Decimal
+            Dim zongjine As Decimal
+            Dim jianshu As Decimal
             da.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=? and shijian<=? and pinpai=?"
             oder = da.SelectCommand.ExecuteReader
             While oder.Read
-                daihuo = daihuo + oder(0) * oder(1)
+                zongjine = zongjine + oder(0) * oder(1)
             End While
             oder.Close()
             da.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=? and shijian<=? and pinpai=?"
             daer = da.SelectCommand.ExecuteReader
             daer.Read()
-            shuliang = daer(0)
+            jianshu = daer(0)
             daer.Close()
-            Label8.Text = " 数量 " + FormatNumber(shuliang, 2) + " 总金额：" + FormatNumber(daihuo, 2)
+            Label8.Text = " 数量 " + FormatNumber(jianshu, 2) + " 总金额：" + FormatNumber(zongjine, 2)
             cn.Close()
             cn.Dispose()
         Catch ex As Exception
@@ -645,22 +609,17 @@ Public Class dcaigoubaobiao
         Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + "d:\Data\zhyof.mdb")
         Try
             '数据连接
-            Dim str As zhucebiao = New zhucebiao
-            Dim cons As String = str.str + "initial catalog = fuzhuang"
             cn.Open()
             Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter
             da.SelectCommand = New OleDb.OleDbCommand
             da.SelectCommand.Connection = cn
             Dim ds As DataSet = New DataSet
-            Dim K1, K2 As DateTime
-            K1 = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
-            K2 = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             Dim day, jz As DateTime
-            day = K1
-            jz = K2
+            day = New Date(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 1)
+            jz = New Date(DateTimePicker2.Value.Year, DateTimePicker2.Value.Month, DateTimePicker2.Value.Day, 23, 59, 59)
             da.SelectCommand.CommandText = "select shijian AS 时间,bianhao as 编号货号,tiaoma as 条码号,xiangmu as 品名,danwei as 单位,guige as 规格,yanse as 颜色,shuliang as 数量,jinjia as 单价,[money] as 金额 from caigou where shijian>=? and shijian<=? and gongying=?"
-            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = K1
-            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = K2
+            da.SelectCommand.Parameters.Add("@day", OleDbType.Date).Value = day
+            da.SelectCommand.Parameters.Add("@jd", OleDbType.Date).Value = jz
             ' Supplier is an exact match on the combo box text, bound as the third positional
             ' parameter.
             da.SelectCommand.Parameters.Add("@gh", OleDbType.VarWChar).Value = ComboBox5.Text
@@ -669,22 +628,22 @@ Public Class dcaigoubaobiao
             Me.DataGrid1.SetDataBinding(ds, "caigou")
             Dim oder As OleDbDataReader
             Dim daer As OleDbDataReader
-            Dim daihuo As Decimal
-            Dim shuliang As Decimal
+            Dim zongjine As Decimal
+            Dim jianshu As Decimal
             ' The same three parameters are reused, so this query keeps the order date, date,
             ' supplier.
             da.SelectCommand.CommandText = "select shuliang,jinjia from caigou where shijian>=? and shijian<=? and gongying=?"
             oder = da.SelectCommand.ExecuteReader
             While oder.Read
-                daihuo = daihuo + oder(0) * oder(1)
+                zongjine = zongjine + oder(0) * oder(1)
             End While
             oder.Close()
             da.SelectCommand.CommandText = "select sum(shuliang) from caigou where shijian>=? and shijian<=? and gongying=?"
             daer = da.SelectCommand.ExecuteReader
             daer.Read()
-            shuliang = daer(0)
+            jianshu = daer(0)
             daer.Close()
-            Label8.Text = " 数量 " + FormatNumber(shuliang, 2) + " 总金额：" + FormatNumber(daihuo, 2)
+            Label8.Text = " 数量 " + FormatNumber(jianshu, 2) + " 总金额：" + FormatNumber(zongjine, 2)
             cn.Close()
             cn.Dispose()
         Catch ex As Exception
