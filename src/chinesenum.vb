@@ -2,7 +2,7 @@ Imports System.Globalization
 
 ''' <summary>
 ''' Writes an amount in Chinese capital numerals as on an invoice: "264" gives 贰佰陆拾肆元整,
-''' "12.50" gives 壹拾贰元伍角. Set InputString, then read Valiad and OutString.
+''' "12.50" gives 壹拾贰元伍角. Set InputString, then read Valid and OutString.
 ''' </summary>
 Public Class chinesenum
     Const shuzi As String = "零壹贰叁肆伍陆柒捌玖"
@@ -13,7 +13,7 @@ Public Class chinesenum
     Public InputString As String
 
     ''' <summary>True when InputString is an amount that is not negative.</summary>
-    Public ReadOnly Property Valiad As Boolean
+    Public ReadOnly Property Valid As Boolean
         Get
             Return Decimal.TryParse(InputString, NumberStyles.Number, CultureInfo.CurrentCulture, jine) AndAlso jine >= 0
         End Get
@@ -21,7 +21,7 @@ Public Class chinesenum
 
     Public ReadOnly Property OutString As String
         Get
-            If Not Valiad Then Return ""
+            If Not Valid Then Return ""
             Dim fen As Integer = CInt(Math.Round(jine * 100) Mod 100)
             Dim zheng As String = Decimal.Truncate(Math.Round(jine, 2)).ToString()
             Dim s As String = ""

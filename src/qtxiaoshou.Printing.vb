@@ -414,7 +414,7 @@ Partial Public Class qtxiaoshou
                 Dim mychinese As chinesenum
                 mychinese = New chinesenum
                 mychinese.InputString = daxie
-                If mychinese.Valiad = True Then
+                If mychinese.Valid = True Then
                     pdaxie = mychinese.OutString
                 Else
                     pdaxie = String.Empty
@@ -426,7 +426,7 @@ Partial Public Class qtxiaoshou
                 Dim mychinese As chinesenum
                 mychinese = New chinesenum
                 mychinese.InputString = daxie
-                If mychinese.Valiad = True Then
+                If mychinese.Valid = True Then
                     pdaxie = mychinese.OutString
 
                 Else

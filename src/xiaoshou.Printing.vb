@@ -374,7 +374,7 @@ Partial Public Class xiaoshou
                 Dim myChineseNum As chinesenum
                 myChineseNum = New chinesenum()
                 myChineseNum.InputString = daxie
-                If myChineseNum.Valiad Then
+                If myChineseNum.Valid Then
                     pdaxie = myChineseNum.OutString
                 Else
                     pdaxie = String.Empty
@@ -387,7 +387,7 @@ Partial Public Class xiaoshou
                 Dim myChineseNum As chinesenum
                 myChineseNum = New chinesenum()
                 myChineseNum.InputString = daxie
-                If myChineseNum.Valiad Then
+                If myChineseNum.Valid Then
                     pdaxie = myChineseNum.OutString
                 Else
                     pdaxie = String.Empty

@@ -18,8 +18,8 @@ Public Class CaigouTests
     <Theory, InlineData(GetType(caigoubaobiao)), InlineData(GetType(dcaigoubaobiao))>
     Public Sub LoadFillsTheLists(ByVal chuang As Type)
         Dim f As Form = Kaichuang(chuang)
-        Assert.Equal("上衣,裤装", String.Join(",", DirectCast(Kj(f, "ComboBox1"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0))))
-        Assert.Equal("供货商乙,供货商甲", String.Join(",", DirectCast(Kj(f, "ComboBox5"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0)).OrderBy(Function(k) k)))
+        Assert.Equal("上衣,裤装", String.Join(",", DirectCast(Kongjian(f, "ComboBox1"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0))))
+        Assert.Equal("供货商乙,供货商甲", String.Join(",", DirectCast(Kongjian(f, "ComboBox5"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0)).OrderBy(Function(k) k)))
         Assert.Empty(Duihua)
     End Sub
 
@@ -27,12 +27,12 @@ Public Class CaigouTests
     Public Sub DetailCoversTheDateRangeWithTotals(ByVal chuang As Type)
         Dim f As Form = Kaichuang(chuang)
         Dian(f, "Button1")
-        Assert.Equal(2, Hang(Kj(f, "DataGrid1")).Count)
-        Assert.Equal({"总金额：" & FormatNumber(660, 2), "总件数：14"}, {Kj(f, "Label8").Text, Kj(f, "Label13").Text})
-        DirectCast(Kj(f, "DateTimePicker1"), DateTimePicker).Value = Today.AddDays(-3)
+        Assert.Equal(2, Hang(Kongjian(f, "DataGrid1")).Count)
+        Assert.Equal({"总金额：" & FormatNumber(660, 2), "总件数：14"}, {Kongjian(f, "Label8").Text, Kongjian(f, "Label13").Text})
+        DirectCast(Kongjian(f, "DateTimePicker1"), DateTimePicker).Value = Today.AddDays(-3)
         Dian(f, "Button1")
-        Assert.Equal(3, Hang(Kj(f, "DataGrid1")).Count)
-        Assert.Equal({"总金额：" & FormatNumber(1010, 2), "总件数：21"}, {Kj(f, "Label8").Text, Kj(f, "Label13").Text})
+        Assert.Equal(3, Hang(Kongjian(f, "DataGrid1")).Count)
+        Assert.Equal({"总金额：" & FormatNumber(1010, 2), "总件数：21"}, {Kongjian(f, "Label8").Text, Kongjian(f, "Label13").Text})
         Assert.Empty(Duihua)
     End Sub
 
@@ -41,11 +41,11 @@ Public Class CaigouTests
         Rixianyuehou()
         Dim f As Form = Kaichuang(chuang)
         For Each chaxun As String() In {({"TextBox1", "B6901", "Button6"}), ({"ComboBox1", "上衣", "Button7"}), ({"ComboBox2", "L", "Button5"}), ({"ComboBox3", "红", "Button2"}), ({"ComboBox4", "品牌甲", "Button8"}), ({"ComboBox5", "供货商甲", "Button4"})}
-            Kj(f, chaxun(0)).Text = chaxun(1)
+            Kongjian(f, chaxun(0)).Text = chaxun(1)
             Dian(f, chaxun(2))
-            Dim hangs As List(Of String) = Hang(Kj(f, "DataGrid1"))
+            Dim hangs As List(Of String) = Hang(Kongjian(f, "DataGrid1"))
             Assert.True(hangs.Count = 1 AndAlso hangs(0).Contains("衬衫"), chaxun(2) & ": " & String.Join(" / ", hangs))
-            Assert.Contains(FormatNumber(500, 2), Kj(f, "Label8").Text & Kj(f, "Label13").Text)
+            Assert.Contains(FormatNumber(500, 2), Kongjian(f, "Label8").Text & Kongjian(f, "Label13").Text)
         Next
         Assert.Empty(Duihua)
     End Sub
@@ -55,7 +55,7 @@ Public Class CaigouTests
         Kucun("zhyof", "6903", "外套", 0)
         Dim baobiao As dkucun = Dakai(Of dkucun)()
         Dim f As Form = Kaichuang(GetType(dcaigoubaobiao))
-        Kj(f, "TextBox1").Text = "Z"
+        Kongjian(f, "TextBox1").Text = "Z"
         Dian(f, "Button6")
         Assert.StartsWith("|缺少数据", Duihua.Single())
         Huida("Yes", "")

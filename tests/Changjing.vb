@@ -175,12 +175,12 @@ Public MustInherit Class Changjing
     End Function
 
     Protected Shared Sub Dian(ByVal f As Form, ByVal anniu As String)
-        DirectCast(Kj(f, anniu), Button).PerformClick()
+        DirectCast(Kongjian(f, anniu), Button).PerformClick()
         Dengdai(100)
     End Sub
 
     ''' <summary>The control of that name on the window.</summary>
-    Protected Shared Function Kj(ByVal f As Form, ByVal name As String) As Object
+    Protected Shared Function Kongjian(ByVal f As Form, ByVal name As String) As Object
         Return f.Controls.Find(name, True)(0)
     End Function
 
@@ -221,8 +221,8 @@ Public MustInherit Class Changjing
 
     ''' <summary>Types the barcode in a sale window and double-clicks it in the list, as the window says to.</summary>
     Protected Shared Sub Maichu(ByVal f As Form, ByVal tiaoma As String)
-        Kj(f, "bianhao").Text = tiaoma
-        Dim grid As DataGridView = Kj(f, "DataGridView2")
+        Kongjian(f, "bianhao").Text = tiaoma
+        Dim grid As DataGridView = Kongjian(f, "DataGridView2")
         Shuangji(grid, grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) tiaoma.Equals(r.Cells(0).Value)).Index)
         Dengdai(100)
     End Sub
@@ -233,8 +233,8 @@ Public MustInherit Class Changjing
     ''' </summary>
     Protected Sub Chazhao(ByVal f As Form, ByVal wenzi As String)
         Huida(New Action(Of Form)(Sub(w)
-                                      Kj(w, "TextBox1").Text = wenzi
-                                      Shuangji(Kj(w, "DataGridView1"), 0)
+                                      Kongjian(w, "TextBox1").Text = wenzi
+                                      Shuangji(Kongjian(w, "DataGridView1"), 0)
                                   End Sub))
         Dian(f, "Button2")
     End Sub

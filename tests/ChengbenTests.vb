@@ -24,8 +24,8 @@ Public Class ChengbenTests
     <Theory, InlineData(GetType(chengben)), InlineData(GetType(dchengben))>
     Public Sub LoadFillsTheLists(ByVal chuang As Type)
         Dim f As Form = Kaichuang(chuang)
-        Assert.Equal("上衣,裤装", String.Join(",", DirectCast(Kj(f, "ComboBox4"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0))))
-        Assert.Equal("客户乙,客户甲", String.Join(",", DirectCast(Kj(f, "ComboBox5"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0)).OrderBy(Function(k) k)))
+        Assert.Equal("上衣,裤装", String.Join(",", DirectCast(Kongjian(f, "ComboBox4"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0))))
+        Assert.Equal("客户乙,客户甲", String.Join(",", DirectCast(Kongjian(f, "ComboBox5"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0)).OrderBy(Function(k) k)))
         Assert.Empty(Duihua)
     End Sub
 
@@ -33,16 +33,16 @@ Public Class ChengbenTests
     Public Sub DetailSummaryAndRightClickCoverTheDateRange(ByVal chuang As Type)
         Dim f As Form = Kaichuang(chuang)
         Dian(f, "Button3")
-        Assert.Equal(2, Hang(Kj(f, "DataGrid1")).Count)
-        Assert.Equal({Yuan(150), Yuan(280), Yuan(130), "共：3件", "优惠：" & FormatNumber(10)}, {Kj(f, "TextBox1").Text, Kj(f, "TextBox2").Text, Kj(f, "TextBox3").Text, Kj(f, "Label15").Text, Kj(f, "Label9").Text})
+        Assert.Equal(2, Hang(Kongjian(f, "DataGrid1")).Count)
+        Assert.Equal({Yuan(150), Yuan(280), Yuan(130), "共：3件", "优惠：" & FormatNumber(10)}, {Kongjian(f, "TextBox1").Text, Kongjian(f, "TextBox2").Text, Kongjian(f, "TextBox3").Text, Kongjian(f, "Label15").Text, Kongjian(f, "Label9").Text})
         Dian(f, "Button9")
-        Assert.Equal({"衬衫,件,2,100,200", "裤子,件,1,80,80"}, Hang(Kj(f, "DataGrid1")))
+        Assert.Equal({"衬衫,件,2,100,200", "裤子,件,1,80,80"}, Hang(Kongjian(f, "DataGrid1")))
         f.ContextMenu.MenuItems(0).PerformClick()
-        Assert.Equal(2, Hang(Kj(f, "DataGrid1")).Count)
-        Assert.Equal({Yuan(120), Yuan(280)}, {Kj(f, "TextBox1").Text, Kj(f, "TextBox2").Text})
-        DirectCast(Kj(f, "DateTimePicker1"), DateTimePicker).Value = Today.AddDays(-10)
+        Assert.Equal(2, Hang(Kongjian(f, "DataGrid1")).Count)
+        Assert.Equal({Yuan(120), Yuan(280)}, {Kongjian(f, "TextBox1").Text, Kongjian(f, "TextBox2").Text})
+        DirectCast(Kongjian(f, "DateTimePicker1"), DateTimePicker).Value = Today.AddDays(-10)
         Dian(f, "Button3")
-        Assert.Equal(3, Hang(Kj(f, "DataGrid1")).Count)
+        Assert.Equal(3, Hang(Kongjian(f, "DataGrid1")).Count)
         Assert.Empty(Duihua)
     End Sub
 
@@ -52,12 +52,12 @@ Public Class ChengbenTests
         Dim f As Form = Kaichuang(chuang)
         For Each chaxun As String() In {({"TextBox8", "6901", "Button2"}), ({"ComboBox4", "上衣", "Button5"}), ({"ComboBox1", "现金", "Button8"}), ({"ComboBox6", "品牌甲", "Button10"}),
                                         ({"TextBox4", "张三", "Button1"}), ({"ComboBox2", "L", "Button11"}), ({"ComboBox3", "红", "Button12"}), ({"ComboBox5", "客户甲", "Button13"}), ({"ComboBox7", "供货商甲", "Button4"})}
-            Kj(f, "TextBox8").Text = ""
-            Kj(f, chaxun(0)).Text = chaxun(1)
+            Kongjian(f, "TextBox8").Text = ""
+            Kongjian(f, chaxun(0)).Text = chaxun(1)
             Dian(f, chaxun(2))
-            Dim hangs As List(Of String) = Hang(Kj(f, "DataGrid1"))
+            Dim hangs As List(Of String) = Hang(Kongjian(f, "DataGrid1"))
             Assert.True(hangs.Count = 1 AndAlso hangs(0).Contains("衬衫"), chaxun(2) & ": " & String.Join(" / ", hangs))
-            Assert.Equal(Yuan(200), Kj(f, "TextBox2").Text)
+            Assert.Equal(Yuan(200), Kongjian(f, "TextBox2").Text)
         Next
         Assert.Empty(Duihua)
     End Sub
@@ -66,10 +66,10 @@ Public Class ChengbenTests
     Public Sub CostAndProfitOnlyForOperator001(ByVal chuang As Type)
         Sheding("name", "002")
         Dim f As Form = Kaichuang(chuang)
-        Kj(f, "TextBox8").Text = "6902"
+        Kongjian(f, "TextBox8").Text = "6902"
         Dian(f, "Button2")
-        Assert.DoesNotContain("毛利", Lie(Kj(f, "DataGrid1")))
-        Assert.Equal({"0", Yuan(80), ""}, {Kj(f, "TextBox1").Text, Kj(f, "TextBox2").Text, Kj(f, "TextBox3").Text})
+        Assert.DoesNotContain("毛利", Lie(Kongjian(f, "DataGrid1")))
+        Assert.Equal({"0", Yuan(80), ""}, {Kongjian(f, "TextBox1").Text, Kongjian(f, "TextBox2").Text, Kongjian(f, "TextBox3").Text})
     End Sub
 
     <Theory, InlineData(GetType(chengben)), InlineData(GetType(dchengben))>

@@ -13,11 +13,11 @@ Public Class DkucunTests
     <Fact>
     Public Sub LoadShowsWarehouse01WithTotalsAndFillsTheLists()
         Dim f As dkucun = Dakai(Of dkucun)()
-        Assert.Equal("名称,货号,条码,尺码,颜色,数量,成本价,成本金额,售价,售价金额", Lie(Kj(f, "DataGrid1")))
-        Assert.Equal({"衬衫,B6901,6901,L,红,10,50,500,100,1000", "裤子,B6902,6902,L,红,4,50,200,80,320"}, Hang(Kj(f, "DataGrid1")))
-        Assert.Equal(FormatNumber(14, 1), Kj(f, "Label6").Text)
-        Assert.Equal("进价金额：" & FormatNumber(820, 2) & " 售价金额：" & FormatNumber(1720, 2), Kj(f, "Label2").Text)
-        Assert.Equal({"上衣", "裤装", "外套"}, DirectCast(Kj(f, "ComboBox1"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0)))
+        Assert.Equal("名称,货号,条码,尺码,颜色,数量,成本价,成本金额,售价,售价金额", Lie(Kongjian(f, "DataGrid1")))
+        Assert.Equal({"衬衫,B6901,6901,L,红,10,50,500,100,1000", "裤子,B6902,6902,L,红,4,50,200,80,320"}, Hang(Kongjian(f, "DataGrid1")))
+        Assert.Equal(FormatNumber(14, 1), Kongjian(f, "Label6").Text)
+        Assert.Equal("进价金额：" & FormatNumber(820, 2) & " 售价金额：" & FormatNumber(1720, 2), Kongjian(f, "Label2").Text)
+        Assert.Equal({"上衣", "裤装", "外套"}, DirectCast(Kongjian(f, "ComboBox1"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0)))
         Assert.Empty(Duihua)
     End Sub
 
@@ -25,29 +25,29 @@ Public Class DkucunTests
     Public Sub CostColumnsAndAmountsOnlyForOperator001()
         Sheding("name", "002")
         Dim f As dkucun = Dakai(Of dkucun)()
-        Assert.Equal("名称,货号,条码,尺码,颜色,数量,售价,售价金额", Lie(Kj(f, "DataGrid1")))
-        Assert.Equal(" 售价金额：" & FormatNumber(1720, 2), Kj(f, "Label2").Text)
+        Assert.Equal("名称,货号,条码,尺码,颜色,数量,售价,售价金额", Lie(Kongjian(f, "DataGrid1")))
+        Assert.Equal(" 售价金额：" & FormatNumber(1720, 2), Kongjian(f, "Label2").Text)
         Dian(f, "Button5")
-        Assert.DoesNotContain("成本价", Lie(Kj(f, "DataGrid1")))
-        Kj(f, "TextBox2").Text = "衬衫"
-        Kj(f, "ComboBox2").Text = "红"
-        Kj(f, "ComboBox3").Text = "L"
+        Assert.DoesNotContain("成本价", Lie(Kongjian(f, "DataGrid1")))
+        Kongjian(f, "TextBox2").Text = "衬衫"
+        Kongjian(f, "ComboBox2").Text = "红"
+        Kongjian(f, "ComboBox3").Text = "L"
         For Each anniu As String In {"Button8", "Button9", "Button2", "Button6"}
             Dian(f, anniu)
-            Assert.StartsWith(" 售价金额：", Kj(f, "Label2").Text)
+            Assert.StartsWith(" 售价金额：", Kongjian(f, "Label2").Text)
         Next
     End Sub
 
     <Fact>
     Public Sub QueryByCodeMatchesPartOfTheCode()
         Dim f As dkucun = Dakai(Of dkucun)()
-        Kj(f, "TextBox7").Text = "690"
+        Kongjian(f, "TextBox7").Text = "690"
         Dian(f, "Button1")
-        Assert.Equal(2, Hang(Kj(f, "DataGrid1")).Count)
-        Assert.Equal(FormatNumber(14, 2) & "件", Kj(f, "Label6").Text)
-        Kj(f, "TextBox7").Text = "Z"
+        Assert.Equal(2, Hang(Kongjian(f, "DataGrid1")).Count)
+        Assert.Equal(FormatNumber(14, 2) & "件", Kongjian(f, "Label6").Text)
+        Kongjian(f, "TextBox7").Text = "Z"
         Dian(f, "Button1")
-        Assert.Empty(Hang(Kj(f, "DataGrid1")))
+        Assert.Empty(Hang(Kongjian(f, "DataGrid1")))
         Assert.StartsWith("|缺少数据", Duihua.Single())
     End Sub
 
@@ -55,34 +55,34 @@ Public Class DkucunTests
     Public Sub DetailAndSummaryQueries()
         Dim f As dkucun = Dakai(Of dkucun)()
         Dian(f, "Button5")
-        Assert.Equal({"衬衫,B6901,6901,件,L,红,10,50,100,1000,90", "裤子,B6902,6902,件,L,红,4,50,80,320,90"}, Hang(Kj(f, "DataGrid1")))
-        Assert.Equal("款式数量" & FormatNumber(2, 1), Kj(f, "Label4").Text)
-        Assert.Equal("进价金额：" & FormatNumber(700, 2) & " 售价金额：" & FormatNumber(1320, 2), Kj(f, "Label2").Text)
+        Assert.Equal({"衬衫,B6901,6901,件,L,红,10,50,100,1000,90", "裤子,B6902,6902,件,L,红,4,50,80,320,90"}, Hang(Kongjian(f, "DataGrid1")))
+        Assert.Equal("款式数量" & FormatNumber(2, 1), Kongjian(f, "Label4").Text)
+        Assert.Equal("进价金额：" & FormatNumber(700, 2) & " 售价金额：" & FormatNumber(1320, 2), Kongjian(f, "Label2").Text)
         Dian(f, "Button8")
-        Assert.Equal({"B6901,衬衫,10,500,1000", "B6902,裤子,4,200,320", "B7,外套,2,120,400"}, Hang(Kj(f, "DataGrid1")))
-        Assert.Equal("品种：" & FormatNumber(2, 2), Kj(f, "Label4").Text)
+        Assert.Equal({"B6901,衬衫,10,500,1000", "B6902,裤子,4,200,320", "B7,外套,2,120,400"}, Hang(Kongjian(f, "DataGrid1")))
+        Assert.Equal("品种：" & FormatNumber(2, 2), Kongjian(f, "Label4").Text)
         Sql("zhyof", "insert into kucun values ('B6901','6903','衬衫','件','M','红','上衣','品牌甲','供货商甲','01',1,50,50,100,100,90)")
         Dian(f, "Button5")
-        Assert.Equal("款式数量" & FormatNumber(2, 1), Kj(f, "Label4").Text)
+        Assert.Equal("款式数量" & FormatNumber(2, 1), Kongjian(f, "Label4").Text)
     End Sub
 
     <Fact>
     Public Sub QueriesByEachFilter()
         Sql("zhyof", "insert into kucun values ('B8','8','夹克','件','L','红','外套','品牌乙','供货商乙','02',2,60,120,200,400,150)")
         Dim f As dkucun = Dakai(Of dkucun)()
-        Dim grid As Object = Kj(f, "DataGrid1")
+        Dim grid As Object = Kongjian(f, "DataGrid1")
         For Each chaxun As String() In {({"ComboBox1", "裤装", "Button10", "裤子"}), ({"ComboBox4", "品牌甲", "Button12", "衬衫,裤子"}), ({"TextBox2", "衬衫", "Button9", "衬衫"}), ({"ComboBox5", "供货商甲", "Button3", "衬衫,裤子"})}
-            Kj(f, chaxun(0)).Text = chaxun(1)
+            Kongjian(f, chaxun(0)).Text = chaxun(1)
             Dian(f, chaxun(2))
             Assert.Equal(chaxun(3), String.Join(",", Hang(grid).Select(Function(r) r.Split(","c)(0))))
         Next
         For Each chaxun As String() In {({"ComboBox2", "红", "Button2"}), ({"ComboBox3", "L", "Button6"})}
-            Kj(f, chaxun(0)).Text = chaxun(1)
+            Kongjian(f, chaxun(0)).Text = chaxun(1)
             Dian(f, chaxun(2))
             Assert.Equal(2, Hang(grid).Count)
-            Assert.Equal(FormatNumber(14, 1), Kj(f, "Label6").Text)
+            Assert.Equal(FormatNumber(14, 1), Kongjian(f, "Label6").Text)
         Next
-        Kj(f, "TextBox7").Text = "B6902"
+        Kongjian(f, "TextBox7").Text = "B6902"
         Dian(f, "Button6")
         Assert.Equal({"裤子,B6902,4,件,L,红,80,320"}, Hang(grid))
         Assert.Empty(Duihua)
@@ -104,7 +104,7 @@ Public Class DkucunTests
         Sql("zhyof", "insert into xiaoshou(haoma) values ('B6901')")
         Dim f As dkucun = Dakai(Of dkucun)()
         Sql("zhyof", "update yonghu set kucun=0")
-        Kj(f, "TextBox7").Text = "B6901"
+        Kongjian(f, "TextBox7").Text = "B6901"
         Huida("Yes", "", "Yes", "")
         Dian(f, "Button13")
         Dian(f, "Button4")

@@ -5,9 +5,9 @@ Public Class PankuTests
     Inherits Changjing
 
     Private Function Saomiao(ByVal f As panku, ByVal ma As String) As DataGrid
-        Kj(f, "TextBox1").Text = ma
-        Huiche(Kj(f, "TextBox1"))
-        Return Kj(f, "DataGrid1")
+        Kongjian(f, "TextBox1").Text = ma
+        Huiche(Kongjian(f, "TextBox1"))
+        Return Kongjian(f, "DataGrid1")
     End Function
 
     <Fact>
@@ -17,7 +17,7 @@ Public Class PankuTests
         Assert.Equal({"B6901,衬衫,10,1,-9"}, Hang(Saomiao(f, "B6901")))
         Assert.Equal({"B6901,衬衫,10,2,-8"}, Hang(Saomiao(f, "B6901")))
         Assert.Equal({"B6901,衬衫,10,2,-8", "X1,,0,1,1"}, Hang(Saomiao(f, "X1")))
-        Assert.Equal("", Kj(f, "TextBox1").Text)
+        Assert.Equal("", Kongjian(f, "TextBox1").Text)
         Assert.Empty(Duihua)
     End Sub
 
@@ -32,7 +32,7 @@ Public Class PankuTests
     Public Sub ScanningByBarcodeLooksUpTiaoma()
         Kucun("elbefen", "6901", "衬衫", 3)
         Dim f As panku = Dakai(Of panku)()
-        DirectCast(Kj(f, "RadioButton2"), RadioButton).Checked = True
+        DirectCast(Kongjian(f, "RadioButton2"), RadioButton).Checked = True
         Assert.Equal({"6901,衬衫,3,1,-2"}, Hang(Saomiao(f, "6901")))
         Assert.Equal({"6901,衬衫,3,1,-2", "B6901,,0,1,1"}, Hang(Saomiao(f, "B6901")))
     End Sub
@@ -41,7 +41,7 @@ Public Class PankuTests
     Public Sub QueryShowsCountAndClearEmptiesItOnlyAfterYes()
         Sql("elbefen", "insert into panku values ('B1','裤子',4,5,1)")
         Dim f As panku = Dakai(Of panku)()
-        Dim grid As DataGrid = Kj(f, "DataGrid1")
+        Dim grid As DataGrid = Kongjian(f, "DataGrid1")
         Dian(f, "Button3")
         Assert.Equal({"B1,裤子,4,5,1"}, Hang(grid))
         Huida("No")

@@ -24,13 +24,13 @@ Public Class QtxiaoshouTests
     End Sub
 
     Private Function Piaohang() As List(Of String)
-        Return DirectCast(Kj(f, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value & "," & r.Cells(4).Value & "," & r.Cells(6).Value)).ToList()
+        Return DirectCast(Kongjian(f, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value & "," & r.Cells(4).Value & "," & r.Cells(6).Value)).ToList()
     End Function
 
     <Fact>
     Public Sub TypingABarcodeListsMatchingStock()
-        Kj(f, "bianhao").Text = "690"
-        Dim grid As DataGridView = Kj(f, "DataGridView2")
+        Kongjian(f, "bianhao").Text = "690"
+        Dim grid As DataGridView = Kongjian(f, "DataGridView2")
         Assert.Equal("款号,颜色,尺码,单价", String.Join(",", grid.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText)))
         Assert.Equal({"6901", "6902"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value))
     End Sub
@@ -40,8 +40,8 @@ Public Class QtxiaoshouTests
         Maichu(f, "6901")
         Maichu(f, "6901")
         Assert.Equal({"衬衫,1,100", "衬衫,1,100"}, Piaohang())
-        Assert.Equal("200", Kj(f, "Label7").Text)
-        Assert.Equal("", Kj(f, "bianhao").Text)
+        Assert.Equal("200", Kongjian(f, "Label7").Text)
+        Assert.Equal("", Kongjian(f, "bianhao").Text)
         Assert.Equal("8,400,800", String.Join(",", Sql("zhyof", "select shuliang,money,shoujiamoney from kucun where tiaoma='6901'").Rows(0).ItemArray))
         Assert.Equal("衬衫,6901,1,100,100,50,001,未打印,上衣,01,品牌甲", String.Join(",", Sql("zhyof", "select xiangmu,haoma,shuliang,danjia,yingshou,chengben,zhiban,zhuangtai,leibie,cangku,pinpai from xiaoshou").Rows(1).ItemArray))
         Assert.Equal("8,1,100", String.Join(",", Sql("zhyof", "select yushuliang,xiaoshoushu,xiaoshoujin from huizong").Rows(1).ItemArray))
@@ -50,9 +50,9 @@ Public Class QtxiaoshouTests
 
     <Fact>
     Public Sub AScanThatFailsIsShownAndNotSoldAgain()
-        Kj(f, "bianhao").Text = "6901"
+        Kongjian(f, "bianhao").Text = "6901"
         Sql("zhyof", "delete from kucun where tiaoma='6901'")
-        Shuangji(Kj(f, "DataGridView2"), 0)
+        Shuangji(Kongjian(f, "DataGridView2"), 0)
         Assert.Equal("|当前条码没有库存，请选择正确条码", Duihua.Single())
         Sql("zhyof", "update kucun set shoujiamoney=NULL where tiaoma='6902'")
         Maichu(f, "6902")
@@ -71,17 +71,17 @@ Public Class QtxiaoshouTests
 
     <Fact>
     Public Sub PriceFollowsSaleTypeCardLevelAndDiscount()
-        DirectCast(Kj(f, "ComboBox2"), ComboBox).Text = "批发"
+        DirectCast(Kongjian(f, "ComboBox2"), ComboBox).Text = "批发"
         Maichu(f, "6901")
-        DirectCast(Kj(f, "ComboBox2"), ComboBox).Text = "零售"
-        Kj(f, "Label17").Text = "金卡"
+        DirectCast(Kongjian(f, "ComboBox2"), ComboBox).Text = "零售"
+        Kongjian(f, "Label17").Text = "金卡"
         Maichu(f, "6901")
         Huida("80")
         f.Menu.MenuItems(2).PerformClick()
         Maichu(f, "6902")
         Assert.Equal({"衬衫,1,90", "衬衫,1,85", "裤子,1,64"}, Piaohang())
-        Assert.Equal("239", Kj(f, "Label7").Text)
-        Assert.Equal("31", Kj(f, "Label19").Text)
+        Assert.Equal("239", Kongjian(f, "Label7").Text)
+        Assert.Equal("31", Kongjian(f, "Label19").Text)
         Assert.Equal("320", CStr(Zhi("zhyof", "select shoujiamoney from kucun where tiaoma='6902'")))
         Sheding("jibie", "否")
         Maichu(f, "6901")
@@ -96,13 +96,13 @@ Public Class QtxiaoshouTests
         Huida("", "")
         Anjian(f, Keys.F8)
         f.Menu.MenuItems(2).PerformClick()
-        Assert.Equal({"1", ""}, {Kj(f, "shuliang").Text, Kj(f, "Label29").Text})
+        Assert.Equal({"1", ""}, {Kongjian(f, "shuliang").Text, Kongjian(f, "Label29").Text})
         f.Menu.MenuItems(1).PerformClick()
-        Assert.Equal("-1", Kj(f, "shuliang").Text)
+        Assert.Equal("-1", Kongjian(f, "shuliang").Text)
         Maichu(f, "6901")
         Assert.Equal(11D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6901'"))
-        Assert.Equal("-100", Kj(f, "Label7").Text)
-        Assert.Equal("1", Kj(f, "shuliang").Text)
+        Assert.Equal("-100", Kongjian(f, "Label7").Text)
+        Assert.Equal("1", Kongjian(f, "shuliang").Text)
         Huida("3")
         Anjian(f, Keys.F8)
         Maichu(f, "6902")
@@ -112,14 +112,14 @@ Public Class QtxiaoshouTests
     <Fact>
     Public Sub CardNumberOrPhoneShowsPointsAndLevel()
         Huiyuan("K1", 1200, "银卡")
-        Kj(f, "TextBox1").Text = "K1"
-        Huiche(Kj(f, "TextBox1"))
-        Assert.Equal({"1200", "银卡"}, {Kj(f, "Label24").Text, Kj(f, "Label17").Text})
-        DirectCast(Kj(f, "RadioButton2"), RadioButton).Checked = True
-        Kj(f, "TextBox1").Text = "1390000K1"
-        Kj(f, "Label17").Text = ""
-        Huiche(Kj(f, "TextBox1"))
-        Assert.Equal("银卡", Kj(f, "Label17").Text)
+        Kongjian(f, "TextBox1").Text = "K1"
+        Huiche(Kongjian(f, "TextBox1"))
+        Assert.Equal({"1200", "银卡"}, {Kongjian(f, "Label24").Text, Kongjian(f, "Label17").Text})
+        DirectCast(Kongjian(f, "RadioButton2"), RadioButton).Checked = True
+        Kongjian(f, "TextBox1").Text = "1390000K1"
+        Kongjian(f, "Label17").Text = ""
+        Huiche(Kongjian(f, "TextBox1"))
+        Assert.Equal("银卡", Kongjian(f, "Label17").Text)
         Assert.Empty(Duihua)
     End Sub
 
@@ -127,27 +127,27 @@ Public Class QtxiaoshouTests
     Public Sub TheNextCustomerSeesTheCardPointsToo()
         Huiyuan("K1", 900, "普通卡")
         Huiyuan("K2", 1200, "银卡")
-        Kj(f, "TextBox1").Text = "K1"
+        Kongjian(f, "TextBox1").Text = "K1"
         Maichu(f, "6901")
         Huida("1")
         Dian(f, "Button1")
         Dayin()
         Sql("zhyof", "update ziliao set dayin='不打印'")
-        Kj(f, "TextBox1").Text = "K2"
-        Huiche(Kj(f, "TextBox1"))
-        Assert.True(Kj(f, "Label24").Visible)
+        Kongjian(f, "TextBox1").Text = "K2"
+        Huiche(Kongjian(f, "TextBox1"))
+        Assert.True(Kongjian(f, "Label24").Visible)
         Maichu(f, "6901")
         Huida("1")
         Dian(f, "Button1")
-        Assert.True(Kj(f, "Label23").Visible)
-        Assert.Equal("总积分：" & FormatNumber(1290, 2), Kj(f, "Label23").Text)
+        Assert.True(Kongjian(f, "Label23").Visible)
+        Assert.Equal("总积分：" & FormatNumber(1290, 2), Kongjian(f, "Label23").Text)
     End Sub
 
     <Fact>
     Public Sub CheckoutByCashPrintsTheReceiptAndRaisesTheCard()
         Huiyuan("K1", 900, "普通卡")
-        Kj(f, "TextBox1").Text = "K1"
-        Huiche(Kj(f, "TextBox1"))
+        Kongjian(f, "TextBox1").Text = "K1"
+        Huiche(Kongjian(f, "TextBox1"))
         Maichu(f, "6901")
         Maichu(f, "6902")
         Huida("1")
@@ -162,7 +162,7 @@ Public Class QtxiaoshouTests
         Assert.Equal("1071,银卡", String.Join(",", Sql("zhyof", "select jifen,yhfangshi from huiyuanka").Rows(0).ItemArray))
         Assert.Equal("K1,171,001", String.Join(",", Sql("zhyof", "select cardkey,money,zhiban from xiaofei").Rows(0).ItemArray))
         Assert.Equal(1D, Zhi("zhyof", "select hao from danju"))
-        Assert.Equal({"0", "0"}, {Kj(f, "Label7").Text, Kj(f, "Label19").Text})
+        Assert.Equal({"0", "0"}, {Kongjian(f, "Label7").Text, Kongjian(f, "Label19").Text})
         Assert.Empty(Piaohang())
     End Sub
 
@@ -173,7 +173,7 @@ Public Class QtxiaoshouTests
         For Each jifen As Integer In {850, 950, 2950, 4950}
             Huiyuan("K" & jifen, jifen, "")
             Maichu(f, "6901")
-            Kj(f, "TextBox1").Text = "K" & jifen
+            Kongjian(f, "TextBox1").Text = "K" & jifen
             Huida("1")
             Dian(f, "Button1")
             jibie.Add(Zhi("zhyof", "select yhfangshi from huiyuanka where cardkey=?", "K" & jifen))
@@ -187,7 +187,7 @@ Public Class QtxiaoshouTests
         Assert.Equal("|没有未结账的销售单", Duihua.Last())
         Sql("zhyof", "update ziliao set dayin='不打印'")
         Huiyuan("K1", 900, "普通卡")
-        Kj(f, "TextBox1").Text = "K1"
+        Kongjian(f, "TextBox1").Text = "K1"
         Maichu(f, "6901")
         Huida("0", "")
         Dian(f, "Button1")
@@ -195,7 +195,7 @@ Public Class QtxiaoshouTests
         Assert.Equal("未打印", Zhi("zhyof", "select zhuangtai from xiaoshou"))
         Assert.Equal(0L, Zhi("zhyof", "select count(*) from xiaofei"))
         Huida("4")
-        Kj(f, "ComboBox1").Text = "客户甲"
+        Kongjian(f, "ComboBox1").Text = "客户甲"
         Dian(f, "Button1")
         Maichu(f, "6902")
         Huida("2")
@@ -212,11 +212,11 @@ Public Class QtxiaoshouTests
         Sql("zhyof", "update ziliao set dayin='发票'")
         Maichu(f, "6901")
         Maichu(f, "6902")
-        Kj(f, "TextBox1").Text = "K1"
-        Kj(f, "ComboBox1").Text = "客户甲"
+        Kongjian(f, "TextBox1").Text = "K1"
+        Kongjian(f, "ComboBox1").Text = "客户甲"
         Huida("4")
         Dian(f, "Button1")
-        Assert.Equal("", Kj(f, "TextBox1").Text)
+        Assert.Equal("", Kongjian(f, "TextBox1").Text)
         Maichu(f, "6902")
         Huida("5")
         Dian(f, "Button1")
@@ -236,14 +236,14 @@ Public Class QtxiaoshouTests
         Assert.Equal("", Dayin(0))
         Assert.Equal("已打印,现金", String.Join(",", Sql("zhyof", "select zhuangtai,fangshi from xiaoshou").Rows(0).ItemArray))
         Assert.Empty(Piaohang())
-        Assert.Equal("0", Kj(f, "Label7").Text)
+        Assert.Equal("0", Kongjian(f, "Label7").Text)
     End Sub
 
     <Fact>
     Public Sub QuickCheckoutSettlesByCash()
         Huiyuan("K1", 3500, "金卡")
-        Kj(f, "TextBox1").Text = "K1"
-        Huiche(Kj(f, "TextBox1"))
+        Kongjian(f, "TextBox1").Text = "K1"
+        Huiche(Kongjian(f, "TextBox1"))
         Maichu(f, "6901")
         f.Menu.MenuItems(9).PerformClick()
         Assert.Contains("总计：85", Dayin())
@@ -278,9 +278,9 @@ Public Class QtxiaoshouTests
         Sql("zhyof", "insert into huiyuanka values ('C1','','',0,0,350.5)")
         Dim yue As String = ""
         Huida(New Action(Of Form)(Sub(w)
-                                      Kj(w, "TextBox1").Text = "C1"
-                                      Huiche(Kj(w, "TextBox1"))
-                                      yue = Kj(w, "Label2").Text
+                                      Kongjian(w, "TextBox1").Text = "C1"
+                                      Huiche(Kongjian(w, "TextBox1"))
+                                      yue = Kongjian(w, "Label2").Text
                                       w.Close()
                                   End Sub))
         f.Menu.MenuItems(0).PerformClick()

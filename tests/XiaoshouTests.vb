@@ -27,14 +27,14 @@ Public Class XiaoshouTests
     <Fact>
     Public Sub LoadListsTheCustomers()
         Sql("zhyof", "insert into xiaoshou(kehu,zhuangtai) values ('客户乙','未打印')")
-        Assert.Equal("客户乙,客户甲", String.Join(",", DirectCast(Kj(f, "ComboBox1"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0))))
+        Assert.Equal("客户乙,客户甲", String.Join(",", DirectCast(Kongjian(f, "ComboBox1"), ComboBox).Items.Cast(Of DataRowView)().Select(Function(r) r(0))))
         Assert.Equal(0L, Zhi("zhyof", "select count(*) from xiaoshou where zhuangtai<>'已打印'"))
     End Sub
 
     <Fact>
     Public Sub TypingABarcodeListsMatchingStock()
-        Kj(f, "bianhao").Text = "6902"
-        Dim grid As DataGridView = Kj(f, "DataGridView2")
+        Kongjian(f, "bianhao").Text = "6902"
+        Dim grid As DataGridView = Kongjian(f, "DataGridView2")
         Assert.Equal("条码,颜色,尺码", String.Join(",", grid.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText)))
         Assert.Equal({"6902"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value))
     End Sub
@@ -47,8 +47,8 @@ Public Class XiaoshouTests
         Assert.Equal({"衬衫,1,100,张三,供货商甲,未打印"}, Xiaoshouhang("xiangmu,shuliang,yingshou,yingyeyuan,gongying,zhuangtai"))
         Assert.Equal(9D, Zhi("zhyof", "select shuliang from kucun where tiaoma='6901'"))
         Assert.Equal("9,1,100", String.Join(",", Sql("zhyof", "select yushuliang,xiaoshoushu,xiaoshoujin from huizong").Rows(0).ItemArray))
-        Assert.Equal("100", Kj(f, "Label7").Text)
-        Assert.Equal(1, DirectCast(Kj(f, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+        Assert.Equal("100", Kongjian(f, "Label7").Text)
+        Assert.Equal(1, DirectCast(Kongjian(f, "DataGridView1"), DataGridView).Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
         Assert.Equal({"输入提示|"}, Duihua)
     End Sub
 
@@ -88,9 +88,9 @@ Public Class XiaoshouTests
     Public Sub PriceKeyAndReturnKey()
         Huida("", "66.5")
         f.Menu.MenuItems(3).PerformClick()
-        Assert.Equal("", Kj(f, "danjia").Text)
+        Assert.Equal("", Kongjian(f, "danjia").Text)
         f.Menu.MenuItems(3).PerformClick()
-        Assert.Equal("66.5", Kj(f, "danjia").Text)
+        Assert.Equal("66.5", Kongjian(f, "danjia").Text)
         Maichu(f, "6901")
         f.Menu.MenuItems(1).PerformClick()
         Maichu(f, "6902")
@@ -117,7 +117,7 @@ Public Class XiaoshouTests
         Assert.Contains("总计：180", piao)
         Assert.Equal({"已打印,现金", "已打印,现金"}, Xiaoshouhang("zhuangtai,fangshi"))
         Assert.Equal("9,3", String.Join(",", Sql("zhyof", "select shuliang from kucun order by tiaoma").Rows.Cast(Of DataRow)().Select(Function(r) r(0))))
-        Assert.Equal("0", Kj(f, "Label7").Text)
+        Assert.Equal("0", Kongjian(f, "Label7").Text)
     End Sub
 
     <Fact>
@@ -128,14 +128,14 @@ Public Class XiaoshouTests
         Dian(f, "Button1")
         Dian(f, "Button1")
         Assert.Equal({"未打印"}, Xiaoshouhang("zhuangtai"))
-        Kj(f, "ComboBox1").Text = "客户乙"
+        Kongjian(f, "ComboBox1").Text = "客户乙"
         Huida("4")
         Dian(f, "Button1")
         Sheding("fangshi", "否")
         Maichu(f, "6901")
         Dian(f, "Button1")
         Assert.Equal({"已打印,挂账,客户乙", "已打印,现金,"}, Xiaoshouhang("zhuangtai,fangshi,kehu"))
-        Assert.Equal("0", Kj(f, "Label7").Text)
+        Assert.Equal("0", Kongjian(f, "Label7").Text)
     End Sub
 
     <Fact>
@@ -143,7 +143,7 @@ Public Class XiaoshouTests
         Sql("zhyof", "update ziliao set dayin='发票'")
         Maichu(f, "6901")
         Maichu(f, "6901")
-        Kj(f, "ComboBox1").Text = "客户乙"
+        Kongjian(f, "ComboBox1").Text = "客户乙"
         Huida("4")
         Dian(f, "Button1")
         Maichu(f, "6902")
