@@ -43,7 +43,7 @@ Partial Public Class qtxiaoshou
 
             cn.Open()
 
-            Dim rr As String
+            Dim dayinf As String
             Dim sqlcmd As OleDbCommand
             Dim mydater As OleDbDataReader
             sqlcmd = New OleDbCommand
@@ -54,25 +54,25 @@ Partial Public Class qtxiaoshou
             mydater = sqlcmd.ExecuteReader
             If mydater.Read Then
 
-                rr = mydater.Item(0)
+                dayinf = mydater.Item(0)
 
             End If
             mydater.Close()
 
-            Dim nmy As String
+            Dim zhiban As String
             sqlcmd.Parameters.Add("@kh", OleDbType.Integer).Value = Now.Day
             sqlcmd.Parameters.Add("@noww", OleDbType.Date).Value = Now
             sqlcmd.Parameters.Add("@yey", OleDbType.Integer).Value = Now.Year
             sqlcmd.Parameters.Add("@mon", OleDbType.Integer).Value = Now.Month
 
-            nmy = mzhucebiao.name
+            zhiban = mzhucebiao.name
 
             Dim ri As String = Now.Day.ToString
             Dim nian As String = Now.Year.ToString
             Dim yue As String = Now.Month.ToString
 
 
-            sqlcmd.Parameters.Add("@zhi", OleDbType.WChar).Value = nmy
+            sqlcmd.Parameters.Add("@zhi", OleDbType.WChar).Value = zhiban
             sqlcmd.Parameters.Add("@zhuang", OleDbType.VarWChar).Value = "已结帐"
             sqlcmd.Parameters.Add("@shuiwu", OleDbType.Integer).Value = 1
             sqlcmd.Parameters.Add("@xj", OleDbType.VarWChar).Value = "现金"
@@ -91,7 +91,7 @@ Partial Public Class qtxiaoshou
 
             ' Matches today's day, year and month, one payment method and this cashier. Single
             ' quotes in the cashier name are doubled so the SQL literal stays closed.
-            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsyinhang + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsyinhang + "' and zhiban = '" + Replace(zhiban, "'", "''") + "'"
 
             mydater = sqlcmd.ExecuteReader
 
@@ -113,7 +113,7 @@ Partial Public Class qtxiaoshou
             ' All five must be set before Print is called.
             yinhang = CStr(dyinhang)
 
-            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsxianjin + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsxianjin + "' and zhiban = '" + Replace(zhiban, "'", "''") + "'"
 
             Dim drxianjin As OleDbDataReader
             drxianjin = sqlcmd.ExecuteReader
@@ -131,7 +131,7 @@ Partial Public Class qtxiaoshou
             ' FormatNumber gives text with two decimals, for example 35 becomes "35.00".
             xianjin = FormatNumber(dxianj, 2)
 
-            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsxianjinka + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsxianjinka + "' and zhiban = '" + Replace(zhiban, "'", "''") + "'"
 
             Dim drchuzhi As OleDbDataReader
             drchuzhi = sqlcmd.ExecuteReader
@@ -150,7 +150,7 @@ Partial Public Class qtxiaoshou
 
 
             sqlcmd.Parameters.Add("@shui", OleDbType.Integer).Value = 1
-            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsguazhang + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum([money]) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and fangshi = '" + fsguazhang + "' and zhiban = '" + Replace(zhiban, "'", "''") + "'"
 
             Dim drguazhang As OleDbDataReader
             drguazhang = sqlcmd.ExecuteReader
@@ -176,7 +176,7 @@ Partial Public Class qtxiaoshou
 
             ' The discount total is not filtered by payment method, so it covers every sale this
             ' cashier made today.
-            sqlcmd.CommandText = "select sum(youhui) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and zhiban = '" + Replace(nmy, "'", "''") + "'"
+            sqlcmd.CommandText = "select sum(youhui) from xiaoshou where day(shijian) = '" + ri + "' and year(shijian)='" + nian + "' and month(shijian) = '" + yue + "' and zhiban = '" + Replace(zhiban, "'", "''") + "'"
 
             Dim dryouhui As OleDbDataReader
             dryouhui = sqlcmd.ExecuteReader
@@ -251,11 +251,11 @@ Partial Public Class qtxiaoshou
             ' 显示信息、标题和缺省值。
 
             Dim mzhucebiao As New zhucebiao
-            Dim dingz As String = mzhucebiao.fangshi
+            Dim wenfangshi As String = mzhucebiao.fangshi
 
             ' The payment prompt appears only when zhucebiao.fangshi is "是". Otherwise the sale
             ' settles as cash (1).
-            If Trim(dingz) = "是" Then
+            If Trim(wenfangshi) = "是" Then
                 nmyinfo = InputBox(prompt, title, defaults, 300, 100)
                 ' Cancel or text that is not a number counts as 0 退出.
                 If Not IsNumeric(nmyinfo) Then nmyinfo = "0"
@@ -276,13 +276,11 @@ Partial Public Class qtxiaoshou
             ppshishou = Label7.Text
             ppzhaoling = ""
 
-            Dim nmy As New zhucebiao
-
             cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
 
             cn.Open()
 
-            Dim rr As String
+            Dim dayinf As String
             sqlcmd = New OleDbCommand
             sqlcmd.Connection = cn
 
@@ -293,15 +291,13 @@ Partial Public Class qtxiaoshou
 
             If drdayin.Read Then
 
-                rr = drdayin.Item(0)
+                dayinf = drdayin.Item(0)
 
             End If
             drdayin.Close()
 
             ' Points earned equal the sale total, at one point per unit of money.
             pjifen = Label7.Text
-
-            Dim ckahao As String = TextBox1.Text
 
             Dim zhuce As zhucebiao = New zhucebiao
 
@@ -376,24 +372,24 @@ Partial Public Class qtxiaoshou
                     sqlcmd.ExecuteNonQuery()
                 End If
 
-                Dim dianl As String
-                dianl = zhuce.jibie
+                Dim jibie As String
+                jibie = zhuce.jibie
 
                 ' When jibie is "是", the member's discount type is recalculated from the new
                 ' balance. For example, 300 + 120 passes 420 to leixing.
-                If dianl = "是" Then
-                    Dim fangsh As String
+                If jibie = "是" Then
+                    Dim kaleixing As String
 
 
-                    Dim lexingn As Integer = CInt(jifen) + CInt(Label7.Text)
-                    Dim ijibie As zhekou = New zhekou
-                    fangsh = ijibie.leixing(lexingn)
+                    Dim xinjifen As Integer = CInt(jifen) + CInt(Label7.Text)
+                    Dim mzhekou As zhekou = New zhekou
+                    kaleixing = mzhekou.leixing(xinjifen)
 
                     If RadioButton2.Checked Then
-                        sqlcmd.CommandText = "update huiyuanka set yhfangshi='" + fangsh + "' where dianhua=?"
+                        sqlcmd.CommandText = "update huiyuanka set yhfangshi='" + kaleixing + "' where dianhua=?"
                         sqlcmd.ExecuteNonQuery()
                     Else
-                        sqlcmd.CommandText = "update huiyuanka set yhfangshi='" + fangsh + "' where cardkey=?"
+                        sqlcmd.CommandText = "update huiyuanka set yhfangshi='" + kaleixing + "' where cardkey=?"
                         sqlcmd.ExecuteNonQuery()
                     End If
 
@@ -402,8 +398,6 @@ Partial Public Class qtxiaoshou
             '------------------------------------
 
 
-            cn.Close()
-            cn.Dispose()
             cn.Close()
             cn.Dispose()
 
@@ -436,7 +430,6 @@ Partial Public Class qtxiaoshou
     ''' Draws the daily summary at fixed positions, using the totals stored by MenuItem17_Click.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim mypiazhu As New Font("宋体", 9)
         Dim myfont As New Font("宋体", 13)
         e.Graphics.DrawString("销售日结单", myfont, Brushes.Black, 70, 30)
 
@@ -504,13 +497,11 @@ Partial Public Class qtxiaoshou
             ppshishou = Label7.Text
             ppzhaoling = ""
 
-            Dim nmy As New zhucebiao
-
             cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
 
             cn.Open()
 
-            Dim rr As String
+            Dim dayinf As String
             sqlcmd = New OleDbCommand
             sqlcmd.Connection = cn
 
@@ -521,14 +512,12 @@ Partial Public Class qtxiaoshou
 
             If drdayin.Read Then
 
-                rr = drdayin.Item(0)
+                dayinf = drdayin.Item(0)
 
             End If
             drdayin.Close()
 
             pjifen = Label7.Text
-
-            Dim ckahao As String = TextBox1.Text
 
             Dim zhuce As zhucebiao = New zhucebiao
 
@@ -584,8 +573,6 @@ Partial Public Class qtxiaoshou
 
             cn.Close()
             cn.Dispose()
-            cn.Close()
-            cn.Dispose()
 
             Label17.Text = ""
             Label29.Text = ""
@@ -603,19 +590,14 @@ Partial Public Class qtxiaoshou
             Dim myadta As OleDbDataReader
             Dim cn As OleDbConnection
             Dim sqlcmd As OleDbCommand
-            Dim huiyj As String
-            Dim huiyf As String
+            Dim huiyuanjifen As String
+            Dim huiyuanleixing As String
             Try
                 pjifen = Label7.Text
-                Dim ckahao As String = TextBox1.Text
-
-                Dim zhuce As zhucebiao = New zhucebiao
-
                 cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
                 cn.Open()
                 sqlcmd = New OleDbCommand
                 sqlcmd.Connection = cn
-                Dim zhiban As String = zhuce.name
 
                 If RadioButton2.Checked Then
                     sqlcmd.CommandText = "select zongjifen,yhfangshi from huiyuanka where dianhua=?"
@@ -629,13 +611,13 @@ Partial Public Class qtxiaoshou
                 ' When several rows match, the last one wins. When none match, both labels end up
                 ' empty.
                 Do While myadta.Read
-                    huiyj = myadta.Item(0)
-                    huiyf = myadta.Item(1)
+                    huiyuanjifen = myadta.Item(0)
+                    huiyuanleixing = myadta.Item(1)
                 Loop
                 myadta.Close()
-                Label24.Text = huiyj
+                Label24.Text = huiyuanjifen
                 Label24.Visible = True
-                Label17.Text = huiyf
+                Label17.Text = huiyuanleixing
                 cn.Close()
                 cn.Dispose()
                 bianhao.Focus()

@@ -330,20 +330,20 @@ Partial Public Class qtxiaoshou
             mycomd.Parameters.Add("@chu", OleDbType.WChar).Value = "现金卡"
             mycomd.Parameters.Add("@gua", OleDbType.WChar).Value = "挂账"
 
-            Dim hky, hyn As Integer
+            Dim yumonth, yuyear As Integer
             '年月代码
             If Now.Month = 1 Then
-                hyn = Now.Year - 1
-                hky = 12
+                yuyear = Now.Year - 1
+                yumonth = 12
             Else
-                hyn = Now.Year
-                hky = Now.Month - 1
+                yuyear = Now.Year
+                yumonth = Now.Month - 1
             End If
             '结算载入======
             mycomd.Parameters.Add("@yumy", OleDbType.Currency).Value = 0
             mycomd.Parameters.Add("@yusl", OleDbType.Currency).Value = 0
-            mycomd.Parameters.Add("@hky", OleDbType.Integer).Value = hky
-            mycomd.Parameters.Add("@hyn", OleDbType.Integer).Value = hyn
+            mycomd.Parameters.Add("@hky", OleDbType.Integer).Value = yumonth
+            mycomd.Parameters.Add("@hyn", OleDbType.Integer).Value = yuyear
             mycomd.Parameters.Add("@hkh", OleDbType.Integer).Value = Now.Month
             mycomd.Parameters.Add("@hyear", OleDbType.Integer).Value = Now.Year
             Dim hao As Integer
@@ -360,32 +360,32 @@ Partial Public Class qtxiaoshou
             End If
             '
             danjuh = hao + 1
-            Dim mpan, rpan As String
+            Dim yuestr, ristr As String
             ' Pads month and day to two digits so the number keeps a fixed width, e.g. 0 & 5 gives
             ' "05".
             If (Now.Month > 9) Then
-                mpan = Now.Month
+                yuestr = Now.Month
             Else
-                mpan = 0 & Now.Month
+                yuestr = 0 & Now.Month
             End If
             If (Now.Day > 9) Then
                 '判断日超过10日
 
-                rpan = Now.Day
+                ristr = Now.Day
             Else
-                rpan = 0 & Now.Day
+                ristr = 0 & Now.Day
             End If
             ' Builds the receipt number as "NO." + year + two-digit month + two-digit day + "0" +
             ' (hao + 1). Because + binds tighter than &, the counter is added before joining. For
             ' example, hao 41 on the 5th of March gives "NO." & year & "0305042". The counter
             ' never restarts by day, so its digits simply grow.
-            danjuh = "NO." & Now.Year & mpan & rpan & "0" & hao + 1
+            danjuh = "NO." & Now.Year & yuestr & ristr & "0" & hao + 1
             mycomd.Parameters.Add("@newd", OleDbType.BigInt).Value = hao + 1
-            Dim phao As Integer
-            phao = hao + 1
+            Dim xinhao As Integer
+            xinhao = hao + 1
             ' The new counter is saved before anything prints, so a failure further on still uses
             ' up this number.
-            mycomd.CommandText = "update danju set hao='" & phao & "'"
+            mycomd.CommandText = "update danju set hao='" & xinhao & "'"
             mycomd.ExecuteNonQuery()
             count = 0
             shuliang.Text = "1"

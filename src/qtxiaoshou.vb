@@ -53,7 +53,7 @@ Partial Public Class qtxiaoshou
                 qtai = sk.tai
                 Dim shijia As Decimal
                 Dim spleibie As String
-                Dim a As Integer
+                Dim tiaomashu As Integer
                 Dim yingyeyuan As String
 
                 Dim conn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=d:\Data\zhyof.mdb")
@@ -65,9 +65,9 @@ Partial Public Class qtxiaoshou
                 Dim ty As OleDbDataReader
                 ty = comm.ExecuteReader()
                 ty.Read()
-                a = ty(0)
+                tiaomashu = ty(0)
                 ty.Close()
-                If a = 0 Then
+                If tiaomashu = 0 Then
                     MessageBox.Show("当前条码没有库存，请选择正确条码")
                     conn.Close()
                     sptiaoma = ""
