@@ -305,43 +305,43 @@ Partial Public Class xiaoshou
             com.Parameters.Add("@hyear", OleDbType.Integer).Value = Now.Year
             com.CommandText = "select hao from danju"
             Dim dd As OleDbDataReader = com.ExecuteReader
-            Dim ddh As Integer
-            Dim zhangqian As String
-            Dim zbxs As String
-            Dim nydz As Integer
-            ' Only the first row of danju is read. With no row, ddh stays 0, the number ends in
+            Dim hao As Integer
+            Dim yuestr As String
+            Dim ristr As String
+            Dim xinhao As Integer
+            ' Only the first row of danju is read. With no row, hao stays 0, the number ends in
             ' "01", and the update below has no row to write to.
             If dd.Read() Then
-                ddh = dd.Item(0)
+                hao = dd.Item(0)
                 dd.Close()
             Else
                 dd.Close()
             End If
-            danjuh = ddh + 1
+            danjuh = hao + 1
             ' Month and day are padded to two digits so the date part of the number keeps a fixed
             ' width; 3 becomes "03".
             If Now.Month > 9 Then
-                zhangqian = Now.Month
+                yuestr = Now.Month
             Else
-                zhangqian = "0" & Now.Month
+                yuestr = "0" & Now.Month
 
             End If
             If Now.Day > 9 Then
-                zbxs = Now.Day
+                ristr = Now.Day
             Else
-                zbxs = "0" & Now.Day
+                ristr = "0" & Now.Day
             End If
 
 
             ' The receipt number is "NO." + year + two-digit month + two-digit day + "0" + the
             ' counter plus one. For example, counter 41 on the 7th of March gives
             ' "NO.<year>0307042". The counter is not padded, so at 99 the suffix becomes "0100".
-            danjuh = "NO." & Now.Year & zhangqian & zbxs & "0" & (ddh + 1)
-            com.Parameters.Add("@newd", OleDbType.BigInt).Value = ddh + 1
-            nydz = ddh + 1
+            danjuh = "NO." & Now.Year & yuestr & ristr & "0" & (hao + 1)
+            com.Parameters.Add("@newd", OleDbType.BigInt).Value = hao + 1
+            xinhao = hao + 1
             ' The counter is stored before anything is printed, and the Catch below does not undo
             ' it, so a failed print still uses up this number.
-            com.CommandText = "update danju set hao='" & nydz & "'"
+            com.CommandText = "update danju set hao='" & xinhao & "'"
             com.ExecuteNonQuery()
 
             Dim dumin As Decimal

@@ -64,8 +64,8 @@ Partial Public Class xiaoshou
                 Dim cx As New zhucebiao
 
                 qtai = cx.tai
-                Dim qq As Integer
-                Dim db As String
+                Dim tiaomashu As Integer
+                Dim dayinf As String
 
                 Dim xiangmu As String
                 Dim maoli As String
@@ -94,9 +94,9 @@ Partial Public Class xiaoshou
                 Dim ty As OleDbDataReader = comm.ExecuteReader
 
                 ty.Read()
-                qq = CInt(ty.Item(0))
+                tiaomashu = CInt(ty.Item(0))
                 ty.Close()
-                If qq = 0 Then
+                If tiaomashu = 0 Then
                     MessageBox.Show("当前条码没有库存，请选择正确条码")
                     conn.Close()
                     sptiaoma = ""
@@ -116,7 +116,7 @@ Partial Public Class xiaoshou
                 Dim ctiao As OleDbDataReader
                 ctiao = comm.ExecuteReader
                 If ctiao.Read = True Then
-                    db = CType((ctiao.Item(0)), String)
+                    dayinf = CStr(ctiao.Item(0))
 
                 End If
                 ctiao.Close()
