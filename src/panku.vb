@@ -23,7 +23,7 @@ Public Class panku
     ''' scan.
     ''' </summary>
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = vbCr Then
             Dim cangku, xinshiji As String
             Dim count As Integer
             Dim shuliang As String '查库存表数量

@@ -437,8 +437,8 @@ Partial Public Class qtxiaoshou
     End Sub
 
     Private Sub cangku_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        ' Enter (Chr(13)) sends focus back to the barcode box.
-        If e.KeyChar = Chr(13) Then
+        ' Enter (vbCr) sends focus back to the barcode box.
+        If e.KeyChar = vbCr Then
             bianhao.Focus()
         End If
     End Sub

@@ -598,7 +598,7 @@ Partial Public Class xiaoshou
     Private Sub shuliang_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles shuliang.KeyPress
         ' Enter moves focus to the checkout button, which has TabStop off, so Tab alone never
         ' lands there.
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = vbCr Then
             Button1.Focus()
         End If
     End Sub

@@ -193,7 +193,7 @@ Partial Public Class xiaoshou
     End Sub
     Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         ' Pressing Enter returns focus to the barcode box.
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = vbCr Then
             bianhao.Focus()
         End If
     End Sub

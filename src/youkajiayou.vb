@@ -39,7 +39,7 @@ Public Class youkajiayou
     End Sub
 
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = vbCr Then
             Dim ka As New oldmoney
             Label2.Text = "卡内余额：" & FormatNumber(ka.oldmy(Trim(TextBox1.Text)), 2)
         End If

@@ -196,7 +196,7 @@ Public MustInherit Class Changjing
     End Sub
 
     Protected Shared Sub Huiche(ByVal c As Control)
-        Shijian(c, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+        Shijian(c, "OnKeyPress", New KeyPressEventArgs(ControlChars.Cr))
     End Sub
 
     Protected Shared Sub Shuangji(ByVal grid As DataGridView, ByVal hang As Integer)
